@@ -1,0 +1,53 @@
+Partial Class StakeoutForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TextBox139 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox138 As System.Windows.Forms.TextBox
+    Friend WithEvents Label149 As System.Windows.Forms.Label
+    Friend WithEvents Label148 As System.Windows.Forms.Label
+    Friend WithEvents Label147 As System.Windows.Forms.Label
+    Friend WithEvents Label146 As System.Windows.Forms.Label
+    Friend WithEvents Label151 As System.Windows.Forms.Label
+    Friend WithEvents TextBox143 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox142 As System.Windows.Forms.TextBox
+    Friend WithEvents Label150 As System.Windows.Forms.Label
+    Friend WithEvents Button37 As System.Windows.Forms.Button
+    Friend WithEvents Button36 As System.Windows.Forms.Button
+    Friend WithEvents PictureBox8 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label117 As System.Windows.Forms.Label
+    Friend WithEvents TextBox144 As System.Windows.Forms.TextBox
+    Friend WithEvents Label152 As System.Windows.Forms.Label
+    Friend WithEvents TextBox132 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox131 As System.Windows.Forms.TextBox
+    Friend WithEvents Label140 As System.Windows.Forms.Label
+    Friend WithEvents Label139 As System.Windows.Forms.Label
+    Friend WithEvents Button38 As System.Windows.Forms.Button
+    Friend WithEvents ComboBox11 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox10 As System.Windows.Forms.ComboBox
+    Friend WithEvents Button29 As System.Windows.Forms.Button
+    Friend WithEvents Label108 As System.Windows.Forms.Label
+    Friend WithEvents Label99 As System.Windows.Forms.Label
+    Friend WithEvents TextBox145 As System.Windows.Forms.TextBox
+    Friend WithEvents Label153 As System.Windows.Forms.Label
+    Friend WithEvents TextBox146 As System.Windows.Forms.TextBox
+    Friend WithEvents Label154 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox10 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox9 As System.Windows.Forms.PictureBox
+    Friend WithEvents ComboBox12 As System.Windows.Forms.ComboBox
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents ComboBox13 As System.Windows.Forms.ComboBox
+    Friend WithEvents HScrollBar1 As System.Windows.Forms.HScrollBar
+    Friend WithEvents Label155 As System.Windows.Forms.Label
+    Friend WithEvents TextBox148 As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBox5 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox147 As System.Windows.Forms.TextBox
+    Friend WithEvents Label156 As System.Windows.Forms.Label
+    Friend WithEvents Label157 As System.Windows.Forms.Label
+    Friend WithEvents Label158 As System.Windows.Forms.Label
+    Friend WithEvents TextBox149 As System.Windows.Forms.TextBox
+    Friend WithEvents Label159 As System.Windows.Forms.Label
+    Friend WithEvents TextBox150 As System.Windows.Forms.TextBox
+    Friend WithEvents Label160 As System.Windows.Forms.Label
+    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents Button39 As System.Windows.Forms.Button
+End Class
