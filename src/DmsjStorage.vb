@@ -6,9 +6,9 @@ Module DmsjStorage
         Dim dmName As String
     End Structure
     Structure DmRecord
-        Dim KeywordText As String
-        Dim ParamText As String
-        Dim GcqText As String
+        Dim KwFile As String
+        Dim PmFile As String
+        Dim GcqFile As String
     End Structure
     Public CurrentRecord As DmRecord
     Public KwEntries() As SddmName

@@ -22,36 +22,36 @@ Module LineJoinData
     Public LeftLjPoints(), RightLjPoints(), LeftPoints(), RightPoints(), Sum(), JdCoords(), MjPoints() As LjPoint
 
     Private ljz, ljzH, BPfwj, SjH, SjY As Double
-    Private Y1, H1, Y2, H2 As Double
+    Public Y1, H1, Y2, H2 As Double
     Private jdA As Boolean
 
 
 #Region "定义结构"
     '定义结构，存贮成甘断面变化信息
     Public Structure CgjkData
-        Dim ZhValue As Double
+        Dim zh As Double
         Dim TzValue As String
-        Dim LeftJk As Double
-        Dim LeftCg As Double
-        Dim RightJk As Double
-        Dim RightCg As Double
+        Dim Ljk As Double
+        Dim Lcg As Double
+        Dim Rjk As Double
+        Dim Rcg As Double
     End Structure
     ' 定义结构存贮左右点滑点
     Public Structure HdmYhRange
-        Dim LeftY, LeftH, RightY, RightH As Double
+        Dim Ly, Lh, Ry, Rh As Double
 
     End Structure
     '定义结构存储控制变量（路基宽及成甘宽）
     Public Structure JkCgjsRange
-        Dim LeftJk As Double
-        Dim LeftCg As Double
-        Dim RightJk As Double
-        Dim RightCg As Double
+        Dim Ljk As Double
+        Dim Lcg As Double
+        Dim Rjk As Double
+        Dim Rcg As Double
 
     End Structure
     '定义结构 存贮控制变量(路基宽及成甘宽等）
     Public Structure KgValues
-        Dim LeftK, LeftCg, RightK, RightCg, LeftPb, RightPb, LeftPj, RightPj, TValue, WValue, SumT, SumW As Double
+        Dim Lk, Lcg, Rk, Rcg, Lpb, Rpb, Lpj, Rpj, T, W, ST, SW As Double
     End Structure
     '定义结构，存贮上边坡落地点
     Public Structure EdgeSpan
@@ -80,16 +80,14 @@ Module LineJoinData
     End Structure
     ' 定义结构，存储边沟其他状态 '定义结构，存贮边沟参数
     Public Structure BgBjData
-        Dim NgValue, NpValue, BValue, WgValue, WpValue As Double
-        Dim NdValue, BdValue, WdValue As Double
+        Dim Ng, Np, B, Wg, Wp As Double
+        Dim Nd, Bd, Wd As Double
 
     End Structure
     ''定义结构体其他地层的信息
     Public Structure DpStore
-        Dim DValues() As Single
-        Dim PValues() As Single
-        Dim HValues() As Single
-        Dim LcValues() As Single
+        Dim LeftDistances(), LeftPositions(), LeftHeights(), LeftLengths() As Single
+        Dim RightDistances(), RightPositions(), RightHeights(), RightLengths() As Single
     End Structure
     '定义结构存贮路基上点的信息
     Public Structure LjPoint

@@ -85,7 +85,7 @@ Partial Public Class StakeoutForm
         g.Clear(Color.Indigo)
 
         Dim pn16 As New Pen(Color.Cyan, 1)
-        Dim Cx, Cx1, Cy, Cy1 As Double
+        Dim Cx, Cx1, Cy, Cy1 As Single
         Cx = 0 : Cy = 0
         Cx1 = 0 : Cy1 = 0
         Dim crgx As Integer, Int1 As Integer
@@ -98,9 +98,9 @@ Partial Public Class StakeoutForm
             ' (Mh, Mw). For example, with Mface 20, My 5 and pixel Mh 176, world x 0 lands at
             ' pixel 76. These three lines draw a triangle with its apex at world (0, 0) and a base
             ' 0.6 wide and 0.5 below.
-            .DrawLine(pn, (0 - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - 0) * Mface + Mw, (0.3 - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - 0.5) * Mface + Mw)
-            .DrawLine(pn, (0.3 - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - 0.5) * Mface + Mw, (-0.3 - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - 0.5) * Mface + Mw)
-            .DrawLine(pn, (-0.3 - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - 0.5) * Mface + Mw, (0 - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - 0) * Mface + Mw)
+            .DrawLine(pn, CSng((0 - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - 0) * Mface + Mw), CSng((0.3 - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - 0.5) * Mface + Mw))
+            .DrawLine(pn, CSng((0.3 - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - 0.5) * Mface + Mw), CSng((-0.3 - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - 0.5) * Mface + Mw))
+            .DrawLine(pn, CSng((-0.3 - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - 0.5) * Mface + Mw), CSng((0 - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - 0) * Mface + Mw))
         End With
 
         Dim crglb As String, crgn As Integer, glnum, Cir_px, Cir_py, csjname As Double, VIntj As Integer
@@ -192,16 +192,16 @@ Partial Public Class StakeoutForm
                                 If crgn = CoordM Then
                                     Select Case Int1
                                         Case 1
-                                            e.Graphics.DrawLine(pn, (XyBulge.x(crgn) - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - XyBulge.y(crgn)) * Mface + Mw, (XyBulge.x(1) - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - XyBulge.y(1)) * Mface + Mw)
+                                            e.Graphics.DrawLine(pn, CSng((XyBulge.x(crgn) - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - XyBulge.y(crgn)) * Mface + Mw), CSng((XyBulge.x(1) - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - XyBulge.y(1)) * Mface + Mw))
                                         Case Else
-                                            e.Graphics.DrawLine(pn_red, (XyBulge.x(crgn) - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - XyBulge.y(crgn)) * Mface + Mw, (XyBulge.x(1) - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - XyBulge.y(1)) * Mface + Mw)
+                                            e.Graphics.DrawLine(pn_red, CSng((XyBulge.x(crgn) - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - XyBulge.y(crgn)) * Mface + Mw), CSng((XyBulge.x(1) - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - XyBulge.y(1)) * Mface + Mw))
                                     End Select
                                 Else
                                     Select Case Int1
                                         Case 1
-                                            e.Graphics.DrawLine(pn, (XyBulge.x(crgn) - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - XyBulge.y(crgn)) * Mface + Mw, (XyBulge.x(crgn + 1) - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - XyBulge.y(crgn + 1)) * Mface + Mw)
+                                            e.Graphics.DrawLine(pn, CSng((XyBulge.x(crgn) - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - XyBulge.y(crgn)) * Mface + Mw), CSng((XyBulge.x(crgn + 1) - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - XyBulge.y(crgn + 1)) * Mface + Mw))
                                         Case Else
-                                            e.Graphics.DrawLine(pn_red, (XyBulge.x(crgn) - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - XyBulge.y(crgn)) * Mface + Mw, (XyBulge.x(crgn + 1) - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - XyBulge.y(crgn + 1)) * Mface + Mw)
+                                            e.Graphics.DrawLine(pn_red, CSng((XyBulge.x(crgn) - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - XyBulge.y(crgn)) * Mface + Mw), CSng((XyBulge.x(crgn + 1) - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - XyBulge.y(crgn + 1)) * Mface + Mw))
                                     End Select
                                 End If
                             Case Is <= -(10 ^ (-16))
@@ -277,7 +277,7 @@ Partial Public Class StakeoutForm
                 e.Graphics.DrawLine(pn2, (Cx - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - Cy) * Mface + Mw, (Cx1 - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - Cy1) * Mface + Mw)
             Next
             ' The dashed line runs level from the design point to x = CzJdY.
-            e.Graphics.DrawLine(pn1, (CurrentJz - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw, (CzJdY - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw)
+            e.Graphics.DrawLine(pn1, CSng((CurrentJz - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw), CSng((CzJdY - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw))
         Else
             TextBox71.Text = "垂向不交"
         End If
@@ -299,7 +299,7 @@ Partial Public Class StakeoutForm
                 e.Graphics.DrawLine(pn2, (Cx - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - Cy) * Mface + Mw, (Cx1 - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - Cy1) * Mface + Mw)
             Next
             ' The dashed line runs vertically from the design point to height CzJdH.
-            e.Graphics.DrawLine(pn1, (CurrentJz - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw, (CurrentJz - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - (CzJdH - CurrentZpIndex)) * Mface + Mw)
+            e.Graphics.DrawLine(pn1, CSng((CurrentJz - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw), CSng((CurrentJz - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CzJdH - CurrentZpIndex)) * Mface + Mw))
         Else
             TextBox72.Text = "横向不交"
         End If
@@ -308,7 +308,7 @@ Partial Public Class StakeoutForm
         ' at exactly (0, 0) is not drawn.
         If SurveyPx <> 0 Or SurveyPy <> 0 Then
             '实际变坡点
-            e.Graphics.DrawLine(pn16, (CurrentJz - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw, (SurveyPx - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - (SurveyPy - CurrentZpIndex)) * Mface + Mw)
+            e.Graphics.DrawLine(pn16, CSng((CurrentJz - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw), CSng((SurveyPx - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (SurveyPy - CurrentZpIndex)) * Mface + Mw))
         End If
 
         '写文字

@@ -19,10 +19,10 @@ Partial Public Class StakeoutForm
         Dim YS As Integer
         Dim ZJ1, ZJ2, ZH1, ZH2 As Double
         Dim BW, BH As Single
-        Dim ms, hw, hh, hc As Double
+        Dim ms, hw, hh, hc As Single
         Dim g As Graphics
 
-        Dim LX, LY As Double
+        Dim LX, LY As Single
         Dim PurQDZh As Long
 
         Dim h1 As Double
@@ -567,7 +567,7 @@ Partial Public Class StakeoutForm
 
         ms = PictureBox2.Width / (KgParams.Rk + KgParams.Lk + 2)
         hh = PictureBox2.Height / 6
-        Dim CKZ, ckh As Double
+        Dim CKZ, ckh As Single
 
         CKZ = CurrentJz
         ckh = LjCoordinate
@@ -588,7 +588,7 @@ Partial Public Class StakeoutForm
             ckh = -2
         End If
 
-        Dim hw1, hh1, hw2, hh2 As Double
+        Dim hw1, hh1, hw2, hh2 As Single
 
         hw1 = 0 : hh1 = 0 : hw2 = 0 : hh2 = 0
 
@@ -605,15 +605,15 @@ Partial Public Class StakeoutForm
 
         ' Heights are drawn relative to CurrentZpIndex, which maps to the box's vertical centre
         ' hc.
-        e.Graphics.DrawLine(Pen_Green, CKZ * ms + hw, -ckh * hh + hc, CKZ * ms + hw, -(h2 - CurrentZpIndex) * hh + hc)
+        e.Graphics.DrawLine(Pen_Green, CSng(CKZ * ms + hw), CSng(-ckh * hh + hc), CSng(CKZ * ms + hw), CSng(-(h2 - CurrentZpIndex) * hh + hc))
         ' The chevron tip sits on the design height. When ckh >= 0 its arms rise from the tip so
         ' it points down toward the design line; otherwise it points up.
         If ckh >= 0 Then
-            e.Graphics.DrawLine(Pen_Bai, (-0.3 + CKZ) * ms + hw, -0.3 * hh - (h2 - CurrentZpIndex) * hh + hc, CKZ * ms + hw, -(h2 - CurrentZpIndex) * hh + hc)
-            e.Graphics.DrawLine(Pen_Bai, CKZ * ms + hw, -(h2 - CurrentZpIndex) * hh + hc, (0.3 + CKZ) * ms + hw, -0.3 * hh - (h2 - CurrentZpIndex) * hh + hc)
+            e.Graphics.DrawLine(Pen_Bai, CSng((-0.3 + CKZ) * ms + hw), CSng(-0.3 * hh - (h2 - CurrentZpIndex) * hh + hc), CSng(CKZ * ms + hw), CSng(-(h2 - CurrentZpIndex) * hh + hc))
+            e.Graphics.DrawLine(Pen_Bai, CSng(CKZ * ms + hw), CSng(-(h2 - CurrentZpIndex) * hh + hc), CSng((0.3 + CKZ) * ms + hw), CSng(-0.3 * hh - (h2 - CurrentZpIndex) * hh + hc))
         Else
-            e.Graphics.DrawLine(Pen_Bai, (-0.3 + CKZ) * ms + hw, 0.3 * hh - (h2 - CurrentZpIndex) * hh + hc, CKZ * ms + hw, -(h2 - CurrentZpIndex) * hh + hc)
-            e.Graphics.DrawLine(Pen_Bai, CKZ * ms + hw, -(h2 - CurrentZpIndex) * hh + hc, (0.3 + CKZ) * ms + hw, 0.3 * hh - (h2 - CurrentZpIndex) * hh + hc)
+            e.Graphics.DrawLine(Pen_Bai, CSng((-0.3 + CKZ) * ms + hw), CSng(0.3 * hh - (h2 - CurrentZpIndex) * hh + hc), CSng(CKZ * ms + hw), CSng(-(h2 - CurrentZpIndex) * hh + hc))
+            e.Graphics.DrawLine(Pen_Bai, CSng(CKZ * ms + hw), CSng(-(h2 - CurrentZpIndex) * hh + hc), CSng((0.3 + CKZ) * ms + hw), CSng(0.3 * hh - (h2 - CurrentZpIndex) * hh + hc))
         End If
 
         ' A positive depth is prefixed 下 and a negative one 上, both shown as a magnitude to 3

@@ -13,6 +13,10 @@ Partial Public Class StakeoutForm
     Private OnLine_Y As Double
     Private OnLine_H As Double
     Private _chainage As Double
+    ' Shared state of the coordinate screens (TabPage9, TabPage10) and the pipeline page.
+    Private X0, Y0, X1, Y1, A1, B1, PmF, FwA, Ds, Sx, Sy, Sa, Sb, Ex, Ey, Ea, Eb As Double
+    ' Scratch values of the slope drawing (PictureBox5_Paint).
+    Private BPzh, MDH, Yy1 As Double
 
     ''' <summary>
     ''' Returns the design height at the current chainage and offset. It interpolates widening and
@@ -674,6 +678,64 @@ Partial Public Class StakeoutForm
         Button4.Enabled = False
 
         TextBox21.Focus()
+    End Sub
+
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        On Error Resume Next
+        If Not (System.IO.File.Exists(LzhRecord.ProjectFilePath)) Then Exit Sub
+        Dim SR4 As String
+        ' The point line: chainage, offset, Y, X, H, as Button3 writes it.
+        SR4 = TextBox31.Text.ToString & "," & TextBox36.Text.ToString & "," & TextBox33.Text.ToString & "," & TextBox32.Text.ToString & "," & TextBox34.Text.ToString
+        Write_Dat(FileSettingsData.SectionCoordFile, SR4)
+        If DmMode = 1 Then
+            SR4 = Xm_name & "项目断面测量记录"
+            Write_Dat(FileSettingsData.dm_txt, SR4)
+            SR4 = "坐标X, 坐标Y, 实测H, 断面里程, 偏差, 距中, 设计H, 高差, 切线方位角a, 保存时间"
+            Write_Dat(FileSettingsData.dm_txt, SR4)
+            DmMode = 0
+        End If
+        SR4 = "X=" & TextBox32.Text & ",Y=" & TextBox33.Text & ",H=" & TextBox34.Text & ",里程=" & TextBox31.Text & ",偏差=" & TextBox35.Text & ",距中=" & TextBox36.Text & _
+        ",设计H=" & TextBox37.Text & ",高差=" & TextBox38.Text & ",切线方位角a=" & TextBox39.Text & "," & DateString.ToString & "/" & TimeString.ToString
+        Write_Dat(FileSettingsData.dm_txt, SR4)
+        Button7.Enabled = False
+        TextBox32.Focus()
+    End Sub
+
+    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
+        On Error Resume Next
+        If Not (System.IO.File.Exists(LzhRecord.ProjectFilePath)) Then Exit Sub
+        Dim SR4 As String
+        SR4 = TextBox44.Text.ToString & "," & TextBox45.Text.ToString & "," & TextBox42.Text.ToString & "," & TextBox41.Text.ToString & "," & TextBox43.Text.ToString
+        Write_Dat(FileSettingsData.TunnelCoordFile, SR4)
+        If SdMode = 1 Then
+            SR4 = Xm_name & "项目隧道超欠挖记录"
+            Write_Dat(FileSettingsData.sd_txt, SR4)
+            SR4 = "坐标X, 坐标Y, 实测H, 里程, 距中, 设计H, 高差, 阶段, 径向超欠, 垂直超欠, 水平超欠, 保存时间"
+            Write_Dat(FileSettingsData.sd_txt, SR4)
+            SdMode = 0
+        End If
+        SR4 = "X=" & TextBox41.Text & ",Y=" & TextBox42.Text & ",H=" & TextBox43.Text & ",里程=" & TextBox44.Text & ",距中=" & TextBox45.Text & ",设计H=" & TextBox46.Text & _
+        ",高差=" & TextBox47.Text & ",阶段=" & ComboBox9.Text & ",径向=" & TextBox70.Text & ",垂直=" & TextBox71.Text & ",水平=" & TextBox72.Text & "," & DateString.ToString & "/" & TimeString.ToString
+        Write_Dat(FileSettingsData.sd_txt, SR4)
+        Button10.Enabled = False
+        TextBox41.Focus()
+    End Sub
+
+    Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button19.Click
+        On Error Resume Next
+        If Not (System.IO.File.Exists(LzhRecord.ProjectFilePath)) Then Exit Sub
+        Dim SR4 As String
+        If BpMode = 1 Then
+            SR4 = Xm_name & "项目边坡放样记录"
+            Write_Dat(FileSettingsData.bp_txt, SR4)
+            SR4 = "坐标X, 坐标Y, 实测H, 桩号, 距中, 水平, 保存时间"
+            Write_Dat(FileSettingsData.bp_txt, SR4)
+            BpMode = 0
+        End If
+        SR4 = "X=" & TextBox77.Text & ",Y=" & TextBox79.Text & ",H=" & TextBox80.Text & ",桩号=" & TextBox75.Text & ",距中=" & TextBox76.Text & ",水平=" & TextBox78.Text & "," & DateString.ToString & "/" & TimeString.ToString
+        Write_Dat(FileSettingsData.bp_txt, SR4)
+        Button19.Enabled = False
+        TextBox77.Focus()
     End Sub
 
 End Class

@@ -441,6 +441,102 @@ Partial Public Class StakeoutForm
 #End Region
 
 
+    ''' <summary>
+    ''' Pipeline: chainage and offset of the point in TextBox99/100 against the pipe from the start
+    ''' point (TextBox91/92, chainage TextBox94, height TextBox93) to the end point (TextBox95/96,
+    ''' height TextBox97), the pipe's azimuth, its design height there and the 上/下 difference to
+    ''' the measured height TextBox101. BeginForm runs it for the values it loads.
+    ''' </summary>
+    Private Sub Button27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button27.Click
+        On Error Resume Next
+        Dim SLJJS, X2, Y2, SD2, SLJSDCL, SMA, SYKC, SY, BLdiff As Double
+
+        X0 = CDbl(TextBox91.Text)
+        Y0 = CDbl(TextBox92.Text)
+        SLJJS = CDbl(TextBox94.Text)
+        X2 = CDbl(TextBox95.Text)
+        Y2 = CDbl(TextBox96.Text)
+        X1 = CDbl(TextBox95.Text)
+        Y1 = CDbl(TextBox96.Text)
+
+        Call CoordinateMath.RotateWithOffset(X0, Y0, SLJJS, X2, Y2, X1, Y1, A1, B1)
+
+        TextBox98.Text = Format(A1, "##########0.000")
+        TextBox98.ReadOnly = True
+
+        SLJSDCL = CDbl(TextBox93.Text)
+        SMA = CDbl(TextBox97.Text)
+
+        ' The middle point defaults to the midpoint of the two ends, and its measured height to
+        ' the mean of the end heights. With 100 and 102 it is 101.
+        If TextBox99.Text = "" Then TextBox99.Text = Format((X0 + X2) / 2, "##########0.000")
+        If TextBox100.Text = "" Then TextBox100.Text = Format((Y0 + Y2) / 2, "##########0.000")
+
+        If TextBox101.Text = "" Then TextBox101.Text = Format((SLJSDCL + SMA) / 2, "##########0.000")
+
+        X1 = CDbl(TextBox99.Text)
+        Y1 = CDbl(TextBox100.Text)
+        SYKC = CDbl(TextBox101.Text)
+
+        Call CoordinateMath.RotateWithOffset(X0, Y0, SLJJS, X2, Y2, X1, Y1, A1, B1)
+        TextBox102.Text = Format(A1, "##########0.000")
+        TextBox102.ReadOnly = True
+
+        TextBox105.Text = Format(B1, "##########0.000")
+        TextBox105.ReadOnly = True
+
+        ' The direction is returned and the horizontal length from start to end is written to SD2.
+        publicA.LeadingStation = GeometryAngles.AngleAndLength(X0, Y0, X2, Y2, SD2)
+
+        CoordinateMath.FormatRadiansDmsSymbols(publicA.LeadingStation, publicA.CurrentF)
+
+        TextBox103.Text = publicA.CurrentF
+
+        TextBox103.ReadOnly = True
+        TextBox104.ReadOnly = True
+        TextBox106.ReadOnly = True
+        ' The design height is interpolated linearly along the pipe. With end heights 100 and 102,
+        ' start chainage 0, length 50 and a point at 25, SY = 100 + 2 × 25 / 50 = 101. A zero
+        ' length would divide by zero, so the start height is used instead.
+        If SD2 <> 0 Then
+            SY = SLJSDCL + (SMA - SLJSDCL) * (A1 - SLJJS) / SD2
+            TextBox106.Text = Format(SY, "##########0.000")
+
+            BLdiff = SLJSDCL + (SMA - SLJSDCL) * (A1 - SLJJS) / SD2 - SYKC
+
+            ' A positive difference (design height above the entered height) shows 上. Zero or
+            ' negative shows 下 with the magnitude, so an exact match reads 下0.000m.
+            If BLdiff > 0 Then
+                TextBox104.Text = "上" + Format(BLdiff, "##########0.000") + "m"
+
+            Else
+
+                TextBox104.Text = "下" + Format(-BLdiff, "##########0.000") + "m"
+            End If
+        Else
+            SY = SLJSDCL
+            TextBox106.Text = Format(SY, "##########0.000")
+            TextBox104.Text = "距离为0"
+        End If
+
+        Button28.Enabled = True
+        If Button26.Enabled = False Then Button26.Enabled = True
+    End Sub
+
+    Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button28.Click
+        On Error Resume Next
+        If System.IO.File.Exists(LzhRecord.ProjectFilePath) Then
+            CjMode = CjMode + 1
+            Dim recordLine As String
+            Dim fileName As String = FileSettingsData.Coord3DFile
+            ' Index, empty name, Y, X and the measured height of the pipeline point.
+            recordLine = Str(CjMode) & ",," & TextBox100.Text.ToString() & "," & TextBox99.Text.ToString() & "," & TextBox101.Text.ToString()
+            Save_dat.Write_Dat(fileName, recordLine)
+            Button28.Enabled = False
+            TextBox99.Focus()
+        End If
+    End Sub
+
 #Region "【桩号设置】【删除测站】9b.2007年05月13日"
 
     ''' <summary>

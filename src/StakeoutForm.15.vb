@@ -228,6 +228,11 @@ Partial Public Class StakeoutForm
 #Region "给32位设备添加DeviceID的计算方法，提供如下函数"
 
 
+    ' Windows CE's coredll; stubs/coredll stands in for it on this machine.
+    <DllImport("coredll.dll")> _
+    Private Shared Function GetDeviceUniqueID(ByVal appData As Byte(), ByVal cbApplicationData As Integer, ByVal dwDeviceIDVersion As Integer, ByVal deviceIDOutput As Byte(), ByRef pcbDeviceIDOutput As UInteger) As Integer
+    End Function
+
     Private Function GetDeviceID(ByVal AppString As String) As Byte()
         Dim appData As Byte() = System.Text.Encoding.GetEncoding(936).GetBytes(AppString)
         Dim cbAppData As Integer = appData.Length

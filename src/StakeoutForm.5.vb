@@ -93,6 +93,94 @@ Partial Public Class StakeoutForm
         End If
     End Sub
 
+    ''' <summary>
+    ''' The chosen instrument (ComboBox1), under the name ONMLoadA compares.
+    ''' </summary>
+    Public OnLine_TPS As String = ""
+
+    ''' <summary>
+    ''' Opens the port with the settings of ComboBox2-6 and sends the chosen instrument's measure
+    ''' request. Timer1 then retries until the reply comes. False when nothing went out: the
+    ''' instrument has no request (蔡司, 天宝) or the port is offline or cannot be opened.
+    ''' </summary>
+    Public Function OnLine_Survey() As Boolean
+        Dim request As String = ""
+        OnLine_Survey = False
+        OnLine_TPS = ComboBox1.Text
+        Select Case OnLine_TPS
+            Case "徕卡", "中纬", "三鼎"
+                request = "GET/M/WI21/WI22/WI32/WI81/WI82/WI83" & vbCrLf
+            Case "徕卡2"
+                request = "%R1Q,2008:1" & vbCrLf
+            Case "拓普康", "拓普康2", "拓普康3", "南方", "南方2", "博飞"
+                request = "C067" & Chr(3) & vbCrLf
+            Case "科维"
+                request = "C067" & Chr(3)
+            Case "索佳", "科力达"
+                request = "Ed" & vbCrLf
+            Case "苏一光"
+                request = "Ea" & vbCrLf
+            Case "宾得"
+                request = "d" & vbCrLf
+            Case "宾得2"
+                request = "a" & vbCrLf
+            Case "博飞2", "欧波"
+                request = Chr(2) & "RD" & Chr(13)
+            Case "尼康", "瑞得"
+                request = Chr(17)
+        End Select
+        If request = "" Then Exit Function
+        Online_Initialize()
+        Try
+            SerialPort1.Write(request)
+            OnLine_Survey = True
+            Timer1.Enabled = True
+        Catch ex As Exception
+        End Try
+    End Function
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        On Error Resume Next
+        Button2.Enabled = False
+        ConnectStep = 0
+        OnLine_Yes = OnLine_Survey()
+    End Sub
+
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+        On Error Resume Next
+        Button5.Enabled = False
+        ConnectStep = 1
+        OnLine_Yes = OnLine_Survey()
+    End Sub
+
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+        On Error Resume Next
+        Button8.Enabled = False
+        ConnectStep = 2
+        OnLine_Yes = OnLine_Survey()
+    End Sub
+
+    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
+        On Error Resume Next
+        Button11.Enabled = False
+        ConnectStep = 3
+        OnLine_Yes = OnLine_Survey()
+    End Sub
+
+    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
+        On Error Resume Next
+        Button18.Enabled = False
+        ConnectStep = 4
+        OnLine_Yes = OnLine_Survey()
+    End Sub
+
+    Private Sub Button26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button26.Click
+        On Error Resume Next
+        Button26.Enabled = False
+        ConnectStep = 5
+        OnLine_Yes = OnLine_Survey()
+    End Sub
+
     Private Sub RadioButton5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton5.CheckedChanged
         On Error Resume Next
         If RadioButton5.Checked = True Then

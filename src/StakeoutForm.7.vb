@@ -215,15 +215,15 @@ Partial Public Class StakeoutForm
                     publicA.Degrees = publicA.Degrees + 1
                     ReDim Preserve publicA.XdlList(publicA.Degrees)
                     publicA.XdlList(publicA.Degrees).come = CDbl(Mid(rstr, 1, str_buf(1) - 1))
-                    publicA.XdlList(publicA.Degrees).Departure = CDbl(Mid(rstr, str_buf(1) + 1, Len(rstr) - str_buf(1)))
+                    publicA.XdlList(publicA.Degrees).go = CDbl(Mid(rstr, str_buf(1) + 1, Len(rstr) - str_buf(1)))
                     ' SegmentLength is the running total of (departure - come) over all breaks so
                     ' far. Breaks (100,105) and (200,198) give 5 and then 5 + (-2) = 3. The list
                     ' is 1-based and slot 0 stays unused.
-                    D0 = publicA.XdlList(publicA.Degrees).Departure - publicA.XdlList(publicA.Degrees).come
+                    D0 = publicA.XdlList(publicA.Degrees).go - publicA.XdlList(publicA.Degrees).come
                     If publicA.Degrees = 1 Then
-                        publicA.XdlList(publicA.Degrees).SegmentLength = D0
+                        publicA.XdlList(publicA.Degrees).cd = D0
                     Else
-                        publicA.XdlList(publicA.Degrees).SegmentLength = D0 + publicA.XdlList(publicA.Degrees - 1).SegmentLength
+                        publicA.XdlList(publicA.Degrees).cd = D0 + publicA.XdlList(publicA.Degrees - 1).cd
                     End If
                     j = 0
                 End If
@@ -270,20 +270,20 @@ Partial Public Class StakeoutForm
 
                     ReDim Preserve publicA.XysjList(KH)
                     n = KH
-                    publicA.XysjList(n).StartStation = CDbl(Mid(rstr, 1, str_buf(1) - 1))
+                    publicA.XysjList(n).Qd = CDbl(Mid(rstr, 1, str_buf(1) - 1))
 
                     publicA.XysjList(n).X = CDbl(Mid(rstr, str_buf(1) + 1, (str_buf(2) - str_buf(1) - 1)))
                     publicA.XysjList(n).Y = CDbl(Mid(rstr, str_buf(2) + 1, (str_buf(3) - str_buf(2) - 1)))
-                    publicA.XysjList(n).Azimuth = CDbl(Mid(rstr, str_buf(3) + 1, (str_buf(4) - str_buf(3) - 1)))
-                    publicA.XysjList(n).CurveType = CDbl(Mid(rstr, str_buf(4) + 1, (str_buf(5) - str_buf(4) - 1)))
-                    publicA.XysjList(n).EndStation = CDbl(Mid(rstr, str_buf(5) + 1, (str_buf(6) - str_buf(5) - 1)))
-                    publicA.XysjList(n).SpiralLength = CDbl(Mid(rstr, str_buf(6) + 1, (str_buf(7) - str_buf(6) - 1)))
-                    publicA.XysjList(n).Radius3 = CDbl(Mid(rstr, str_buf(7) + 1, (str_buf(8) - str_buf(7) - 1)))
+                    publicA.XysjList(n).Fw = CDbl(Mid(rstr, str_buf(3) + 1, (str_buf(4) - str_buf(3) - 1)))
+                    publicA.XysjList(n).Tz = CDbl(Mid(rstr, str_buf(4) + 1, (str_buf(5) - str_buf(4) - 1)))
+                    publicA.XysjList(n).Zd = CDbl(Mid(rstr, str_buf(5) + 1, (str_buf(6) - str_buf(5) - 1)))
+                    publicA.XysjList(n).Ls = CDbl(Mid(rstr, str_buf(6) + 1, (str_buf(7) - str_buf(6) - 1)))
+                    publicA.XysjList(n).R = CDbl(Mid(rstr, str_buf(7) + 1, (str_buf(8) - str_buf(7) - 1)))
 
                     ' A curve element (non-zero CurveType) never keeps a radius of exactly 0; it
                     ' is stored as 0.001. Straight elements (type 0) keep 0.
-                    If publicA.XysjList(n).Radius3 = 0 And publicA.XysjList(n).CurveType <> 0 Then publicA.XysjList(n).Radius3 = 0.001
-                    publicA.XysjList(n).Parameter = CDbl(Mid(rstr, str_buf(8) + 1, Len(rstr) - str_buf(8)))
+                    If publicA.XysjList(n).R = 0 And publicA.XysjList(n).Tz <> 0 Then publicA.XysjList(n).R = 0.001
+                    publicA.XysjList(n).A = CDbl(Mid(rstr, str_buf(8) + 1, Len(rstr) - str_buf(8)))
                     j = 0
                 End If
             End While
@@ -296,15 +296,15 @@ Partial Public Class StakeoutForm
 
             ReDim Preserve publicA.XysjList(KH)
             n = KH
-            publicA.XysjList(n).StartStation = 380
+            publicA.XysjList(n).Qd = 380
             publicA.XysjList(n).X = 5000
             publicA.XysjList(n).Y = 10000
-            publicA.XysjList(n).Azimuth = 276.05452
-            publicA.XysjList(n).CurveType = 0
-            publicA.XysjList(n).EndStation = 616.712
-            publicA.XysjList(n).SpiralLength = 0
-            publicA.XysjList(n).Radius3 = 0
-            publicA.XysjList(n).Parameter = 0
+            publicA.XysjList(n).Fw = 276.05452
+            publicA.XysjList(n).Tz = 0
+            publicA.XysjList(n).Zd = 616.712
+            publicA.XysjList(n).Ls = 0
+            publicA.XysjList(n).R = 0
+            publicA.XysjList(n).A = 0
         End If
 
         ' XsjMode holds the number of plan elements, counted from 1.
@@ -580,12 +580,12 @@ Partial Public Class StakeoutForm
                     ReDim Preserve LineJoinData.CgjkDataArray(LineJoinData.HdmCjkCount)
 
                     n = LineJoinData.HdmCjkCount
-                    LineJoinData.CgjkDataArray(n).ZhValue = CDbl(Mid(rstr, 1, str_buf(1) - 1))
+                    LineJoinData.CgjkDataArray(n).zh = CDbl(Mid(rstr, 1, str_buf(1) - 1))
                     LineJoinData.CgjkDataArray(n).TzValue = CDbl(Mid(rstr, str_buf(1) + 1, (str_buf(2) - str_buf(1) - 1)))
-                    LineJoinData.CgjkDataArray(n).LeftCg = CDbl(Mid(rstr, str_buf(2) + 1, (str_buf(3) - str_buf(2) - 1)))
-                    LineJoinData.CgjkDataArray(n).LeftJk = CDbl(Mid(rstr, str_buf(3) + 1, (str_buf(4) - str_buf(3) - 1)))
-                    LineJoinData.CgjkDataArray(n).RightCg = CDbl(Mid(rstr, str_buf(4) + 1, (str_buf(5) - str_buf(4) - 1)))
-                    LineJoinData.CgjkDataArray(n).RightJk = CDbl(Mid(rstr, str_buf(5) + 1, Len(rstr) - str_buf(5)))
+                    LineJoinData.CgjkDataArray(n).Lcg = CDbl(Mid(rstr, str_buf(2) + 1, (str_buf(3) - str_buf(2) - 1)))
+                    LineJoinData.CgjkDataArray(n).Ljk = CDbl(Mid(rstr, str_buf(3) + 1, (str_buf(4) - str_buf(3) - 1)))
+                    LineJoinData.CgjkDataArray(n).Rcg = CDbl(Mid(rstr, str_buf(4) + 1, (str_buf(5) - str_buf(4) - 1)))
+                    LineJoinData.CgjkDataArray(n).Rjk = CDbl(Mid(rstr, str_buf(5) + 1, Len(rstr) - str_buf(5)))
 
                     j = 0
 
@@ -874,15 +874,15 @@ Partial Public Class StakeoutForm
         publicA.SD_old_LXK = ""
 
         '**********************   测量反算置初值         **************************
-        publicA.CurrentZh = CDbl(Format((publicA.XysjList(1).StartStation + publicA.XysjList(1).EndStation) / 2, "##########0.000"))
+        publicA.CurrentZh = CDbl(Format((publicA.XysjList(1).Qd + publicA.XysjList(1).Zd) / 2, "##########0.000"))
         ' StartCoordX and EndCoordX always hold the smaller and the larger station of the first
         ' element, whichever direction the element runs.
-        If publicA.XysjList(1).StartStation > publicA.XysjList(1).EndStation Then
-            publicA.StartCoordX = publicA.XysjList(1).EndStation
-            publicA.EndCoordX = publicA.XysjList(1).StartStation
+        If publicA.XysjList(1).Qd > publicA.XysjList(1).Zd Then
+            publicA.StartCoordX = publicA.XysjList(1).Zd
+            publicA.EndCoordX = publicA.XysjList(1).Qd
         Else
-            publicA.StartCoordX = publicA.XysjList(1).StartStation
-            publicA.EndCoordX = publicA.XysjList(1).EndStation
+            publicA.StartCoordX = publicA.XysjList(1).Qd
+            publicA.EndCoordX = publicA.XysjList(1).Zd
         End If
         ChainageConverter.ComputeDesignStake(publicA.CurrentZh, publicA.CurrentText)
         publicA.CurrentJz = 0
@@ -1093,8 +1093,8 @@ Partial Public Class StakeoutForm
         '******************                坐标准换里程          ****************************
         TextBox54.Text = Format(publicA.XysjList(1).X, "##########0.000")
         TextBox53.Text = Format(publicA.XysjList(1).Y, "##########0.000")
-        TextBox55.Text = Format(publicA.XysjList(1).StartStation, "##########0.000")
-        TextBox52.Text = Format(publicA.XysjList(1).Azimuth, "####0.000000")
+        TextBox55.Text = Format(publicA.XysjList(1).Qd, "##########0.000")
+        TextBox52.Text = Format(publicA.XysjList(1).Fw, "####0.000000")
         TextBox51.Text = Format(publicA.CurrentX, "##########0.000")
         TextBox17.Text = Format(publicA.CurrentY, "##########0.000")
 
@@ -1102,8 +1102,8 @@ Partial Public Class StakeoutForm
         ' on exactly the numbers the user sees.
         X0 = CDbl(Format(publicA.XysjList(1).X, "##########0.000"))
         Y0 = CDbl(Format(publicA.XysjList(1).Y, "##########0.000"))
-        _chainage = CDbl(Format(publicA.XysjList(1).StartStation, "##########0.000"))
-        PmF = CDbl(Format(publicA.XysjList(1).Azimuth, "####0.000000"))
+        _chainage = CDbl(Format(publicA.XysjList(1).Qd, "##########0.000"))
+        PmF = CDbl(Format(publicA.XysjList(1).Fw, "####0.000000"))
         X1 = CDbl(Format(publicA.CurrentX, "##########0.000"))
         Y1 = CDbl(Format(publicA.CurrentY, "##########0.000"))
 
@@ -1128,7 +1128,7 @@ Partial Public Class StakeoutForm
         TextBox18.ReadOnly = True
         TextBox63.Text = Format(publicA.XysjList(1).X, "##########0.000")
         TextBox62.Text = Format(publicA.XysjList(1).Y, "##########0.000")
-        TextBox56.Text = Format(publicA.XysjList(1).StartStation, "##########0.000")
+        TextBox56.Text = Format(publicA.XysjList(1).Qd, "##########0.000")
         TextBox61.Text = Format(0, "##########0.000")
         TextBox48.Text = Format(publicA.CurrentX, "##########0.000")
         TextBox49.Text = Format(publicA.CurrentY, "##########0.000")
@@ -1499,7 +1499,7 @@ Partial Public Class StakeoutForm
             If TextBox91.Text = "" Then TextBox91.Text = Format(publicA.XysjList(1).X, "##########0.000")
             If TextBox92.Text = "" Then TextBox92.Text = Format(publicA.XysjList(1).Y, "##########0.000")
             If TextBox93.Text = "" Then TextBox93.Text = Format(100, "##########0.000")
-            If TextBox94.Text = "" Then TextBox94.Text = Format(publicA.XysjList(1).StartStation, "##########0.000")
+            If TextBox94.Text = "" Then TextBox94.Text = Format(publicA.XysjList(1).Qd, "##########0.000")
             If TextBox95.Text = "" Then TextBox95.Text = Format(publicA.CurrentX, "##########0.000")
             If TextBox96.Text = "" Then TextBox96.Text = Format(publicA.CurrentY, "##########0.000")
             If TextBox97.Text = "" Then TextBox97.Text = Format(102, "##########0.000")
@@ -1516,19 +1516,11 @@ Partial Public Class StakeoutForm
 
         End If
 
-        X0 = CDbl(TextBox91.Text)
-        Y0 = CDbl(TextBox92.Text)
+        Call Button27_Click(Nothing, Nothing)
         SLJJS = CDbl(TextBox94.Text)
         X2 = CDbl(TextBox95.Text)
         Y2 = CDbl(TextBox96.Text)
-        X1 = CDbl(TextBox95.Text)
-        Y1 = CDbl(TextBox96.Text)
-
-        Call CoordinateMath.RotateWithOffset(X0, Y0, SLJJS, X2, Y2, X1, Y1, A1, B1)
-
-        TextBox98.Text = Format(A1, "##########0.000")
-        TextBox98.ReadOnly = True
-
+        A1 = CDbl(TextBox98.Text)
         SLJSDCL = CDbl(TextBox93.Text)
         SMA = CDbl(TextBox97.Text)
 
@@ -1544,58 +1536,6 @@ Partial Public Class StakeoutForm
         SLJ_D = Y2
 
         SLJ_F = SMA
-
-        ' The middle point defaults to the midpoint of the two ends, and its measured height to
-        ' the mean of the end heights. With 100 and 102 it is 101.
-        If TextBox99.Text = "" Then TextBox99.Text = Format((X0 + X2) / 2, "##########0.000")
-        If TextBox100.Text = "" Then TextBox100.Text = Format((Y0 + Y2) / 2, "##########0.000")
-
-        If TextBox101.Text = "" Then TextBox101.Text = Format((SLJSDCL + SMA) / 2, "##########0.000")
-
-        X1 = CDbl(TextBox99.Text)
-        Y1 = CDbl(TextBox100.Text)
-        SYKC = CDbl(TextBox101.Text)
-
-        Call CoordinateMath.RotateWithOffset(X0, Y0, SLJJS, X2, Y2, X1, Y1, A1, B1)
-        TextBox102.Text = Format(A1, "##########0.000")
-        TextBox102.ReadOnly = True
-
-        TextBox105.Text = Format(B1, "##########0.000")
-        TextBox105.ReadOnly = True
-
-        ' The direction is returned and the horizontal length from start to end is written to SD2.
-        publicA.LeadingStation = GeometryAngles.AngleAndLength(X0, Y0, X2, Y2, SD2)
-
-        CoordinateMath.FormatRadiansDmsSymbols(publicA.LeadingStation, publicA.CurrentF)
-
-        TextBox103.Text = publicA.CurrentF
-
-        TextBox103.ReadOnly = True
-        TextBox104.ReadOnly = True
-        TextBox106.ReadOnly = True
-        ' The design height is interpolated linearly along the pipe. With end heights 100 and 102,
-        ' start chainage 0, length 50 and a point at 25, SY = 100 + 2 × 25 / 50 = 101. A zero
-        ' length would divide by zero, so the start height is used instead.
-        If SD2 <> 0 Then
-            SY = SLJSDCL + (SMA - SLJSDCL) * (A1 - SLJJS) / SD2
-            TextBox106.Text = Format(SY, "##########0.000")
-
-            BLdiff = SLJSDCL + (SMA - SLJSDCL) * (A1 - SLJJS) / SD2 - SYKC
-
-            ' A positive difference (design height above the entered height) shows 上. Zero or
-            ' negative shows 下 with the magnitude, so an exact match reads 下0.000m.
-            If BLdiff > 0 Then
-                TextBox104.Text = "上" + Format(BLdiff, "##########0.000") + "m"
-
-            Else
-
-                TextBox104.Text = "下" + Format(-BLdiff, "##########0.000") + "m"
-            End If
-        Else
-            SY = SLJSDCL
-            TextBox106.Text = Format(SY, "##########0.000")
-            TextBox104.Text = "距离为0"
-        End If
 
         '**********************结果入库****************
 

@@ -35,7 +35,7 @@ Partial Public Class StakeoutForm
         ddzz_zpYES = TryInterpolate(ZpList, LeadingStation, CurrentZpIndex)    '高程计算 
 
         '进行逻辑中心描述的变换
-        Kzh(CurrentZh, CurrentText)    '得到逻辑桩号的表示
+        ChainageConverter.ComputeDesignStake(CurrentZh, CurrentText)    '得到逻辑桩号的表示
 
         i = 0
         i = TabControl5.SelectedIndex

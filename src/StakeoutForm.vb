@@ -16,6 +16,19 @@ Partial Public Class StakeoutForm
     End Sub
 
     ''' <summary>
+    ''' The start: the last project from the registry (obj/ppcpath, none on a first start), the
+    ''' splash banben, then BeginForm fills every screen and shows the form.
+    ''' </summary>
+    Private Sub StakeoutForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            RegistryStore.regreadstr("obj", "ppcpath", LzhRecord.ProjectFilePath)
+        Catch ex As Exception
+        End Try
+        banben.Show()
+        BeginForm()
+    End Sub
+
+    ''' <summary>
     ''' Clean up any resources being used.
     ''' </summary>
     <System.Diagnostics.DebuggerNonUserCode()>

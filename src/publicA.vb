@@ -8,17 +8,17 @@ Module publicA
     ''' same array contents.
     ''' </summary>
     Public Structure XYBulgeAd
-        Public XValues() As Double
-        Public YValues() As Double
-        Public Distances() As Double
+        Public x() As Double
+        Public y() As Double
+        Public d() As Double
         Public Coord() As Double
         Public Center() As Double
         Public MCoord() As Double
         Public MCenter() As Double
         Public Radius As Double
         Public objname As String
-        Public CircleX As Double
-        Public CircleY As Double
+        Public Cir_x As Double
+        Public Cir_y As Double
         Public CircleH As Double
         Public ColseT As Boolean
     End Structure
@@ -27,8 +27,8 @@ Module publicA
         Public down As Double
         Public Left As Double
         Public Right As Double
-        Public MyOffset As Double
-        Public MhOffset As Double
+        Public My As Single
+        Public Mh As Single
     End Structure
     Structure filesjdm
         Public Keyword As String
@@ -38,20 +38,20 @@ Module publicA
     End Structure
     Structure DlSegment
         Public come As Double
-        Public Departure As Double
-        Public SegmentLength As Double
+        Public go As Double
+        Public cd As Double
     End Structure
     Structure file_set
-        Public CoordFile As String
-        Public ZpFile As String
-        Public ClFile As String
-        Public DmFile As String
-        Public FyFile As String
-        Public SdFile As String
+        Public PlanElementFile As String
+        Public ProfileFile As String
+        Public MeasureCoordFile As String
+        Public SectionCoordFile As String
+        Public StakeoutCoordFile As String
+        Public TunnelCoordFile As String
         Public Station As String
         Public Test As String
-        Public CjFile As String
-        Public GxFile As String
+        Public Coord3DFile As String
+        Public PipelineFile As String
         Public sd_txt As String
         Public cl_txt As String
         Public fy_txt As String
@@ -62,15 +62,15 @@ Module publicA
     End Structure
     '定义曲线计算文件结构
     Structure XysjPoint
-        Public StartStation As Double
+        Public Qd As Double
         Public X As Double              '曲线计算文件X
         Public Y As Double              '曲线计算文件Y
-        Public Azimuth As Double        '曲线切线指向
-        Public EndStation As Double
-        Public CurveType As Double
-        Public Radius3 As Double        '曲线半径
-        Public SpiralLength As Double   '曲线缓和段长
-        Public Parameter As Double
+        Public Fw As Double             '曲线切线指向
+        Public Zd As Double
+        Public Tz As Double
+        Public R As Double             '曲线半径
+        Public Ls As Double             '曲线缓和段长
+        Public A As Double
     End Structure
     Structure ZpRecord
         Public Serial As String
@@ -83,6 +83,7 @@ Module publicA
         Public App As String            '相对路径下项目文件夹名
         Public Count As Integer         '路线断链总数
         Public Run_m As Integer         '在计算程序中的运行位置
+        Public ProjectFilePath As String
     End Structure
     ''' <summary>
     ''' Holds the same value as RegistryStore.MY_SQM.
