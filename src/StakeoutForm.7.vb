@@ -562,6 +562,7 @@ Partial Public Class StakeoutForm
         End If
 
         TestTM = Microsoft.VisualBasic.Left(ppcpath, Len(ppcpath) - 4) + "_hdm.cgk"
+        LineJoinData.HdmCjkCount = 0
 
         If File.Exists(TestTM) = True Then
             Dim lssReader As New StreamReader(TestTM)

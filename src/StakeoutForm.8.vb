@@ -318,6 +318,8 @@ Partial Public Class StakeoutForm
             LeadingStation = ApplyBrokenChainage(CurrentZh)
         End If
         ddzz_zpYES = TryInterpolate(ZpList, LeadingStation, CurrentZpIndex)
+        DmsjStorage.LoadDesignSection(ComboBox9.Text, CurrentZh)
+        TextBox69.Text = DmsjStorage.CurrtDM
 
         ' The section is rebuilt on every run from Cir_x/Cir_y or the 1-based x/y arrays, so the
         ' profile height is added once and never accumulates across runs.
