@@ -548,6 +548,7 @@ Partial Public Class StakeoutForm
         Me.TextBox150 = New System.Windows.Forms.TextBox
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.SerialPort1 = New System.IO.Ports.SerialPort(Me.components)
+        Me.Timer1.Interval = 5000
         Me.TabControl1.SuspendLayout()
         Me.TabControl2.SuspendLayout()
         Me.TabControl3.SuspendLayout()
