@@ -213,7 +213,7 @@ Partial Public Class StakeoutForm
             ReDim mRecvByte(mbytelen - 1)
             SerialPort1.Read(mRecvByte, 0, mbytelen)
             '此处会报错，请实时将串口接收数据方法转到Form线程中去，用如下方法：
-            Me.BeginInvoke(New System.EventHandler(AddressOf Me.ONMLoadA), SerialPort1.BytesToRead)
+            Me.BeginInvoke(New System.EventHandler(AddressOf Me.ONMLoadA), SerialPort1.BytesToRead, EventArgs.Empty)
         Catch ex As Exception
         End Try
     End Sub

@@ -1,0 +1,143 @@
+Imports SmartDeviceProject1
+
+''' <summary>
+''' One test a job, through the form as a user works it: type into the boxes, press the button,
+''' read the screen and the records the program writes. Points come from the demo project: its
+''' straight runs from (3456000, 512000) at 45° to chainage 300, the profile rises 2% to 450.
+''' </summary>
+Public Class JobTests
+    Private ReadOnly f As StakeoutForm
+
+    Public Sub New()
+        App.Start()
+        f = App.F
+    End Sub
+
+    Private Sub Type(ByVal box As Control, ByVal text As String)
+        App.Ui(Sub() box.Text = text)
+    End Sub
+
+    Private Function Read(ByVal box As Control) As String
+        Return App.Ui(Function() box.Text)
+    End Function
+
+    <Fact>
+    Public Sub MeasureGivesChainageOffsetDesignHeightAndRecordsOnce()
+        App.Show(f.TabPage14)
+        Type(f.TextBox1, "3456103.945") : Type(f.TextBox2, "512108.187") : Type(f.TextBox3, "106.000")
+        App.Click(f.Button1)
+        Assert.Equal("K0+150.000", Read(f.TextBox4))
+        Assert.Equal("3.000", Read(f.TextBox5))
+        Assert.Equal("3.000", Read(f.TextBox7))
+        Assert.Equal("在直线段上", Read(f.TextBox9))
+        ' The drawing puts the pavement's design height at the offset and the depth below it.
+        App.Ui(Sub() f.PictureBox2.Refresh())
+        Assert.Equal("102.440", Read(f.TextBox6))
+        Assert.Equal("下3.560 m", Read(f.TextBox7))
+        App.Click(f.Button3)
+        App.Click(f.Button1)
+        App.Click(f.Button3)
+        Dim coords As String() = App.Lines(FileSettingsData.MeasureCoordFile)
+        Assert.Equal("K0+150.000,3.000,512108.187,3456103.945,106.000", coords(coords.Length - 1))
+        Dim report As String() = App.Lines(FileSettingsData.cl_txt)
+        Assert.Equal(1, Array.FindAll(report, Function(l) l.StartsWith("坐标X")).Length)
+        Assert.StartsWith("X=3456103.945,Y=512108.187,H=106.000,里程=K0+150.000,距中=右03.000", report(report.Length - 1))
+        ' A point far from the road is out of the plan range.
+        Type(f.TextBox1, "3450000.000")
+        App.Click(f.Button1)
+        Assert.Equal("平面桩号超限！", Read(f.TextBox9))
+    End Sub
+
+    <Fact>
+    Public Sub StakeoutGivesTheTargetStepsAndRecords()
+        App.Show(f.TabPage15)
+        Type(f.TextBox19, "3456000.000") : Type(f.TextBox20, "512000.000")
+        Type(f.TextBox21, "360") : Type(f.TextBox22, "-2")
+        App.Click(f.Button6)
+        Assert.Equal("3456254.651", Read(f.TextBox25))
+        Assert.Equal("512254.663", Read(f.TextBox26))
+        Assert.Equal("在右偏缓和曲线上", Read(f.TextBox29))
+        Assert.Equal("360.140", Read(f.TextBox24))
+        ' The stepper moves to the next 20 m station and computes it.
+        App.Ui(Sub() f.HScrollBar1.Value = 51)
+        Assert.Equal("380.000", Read(f.TextBox21))
+        Assert.Equal(50, App.Ui(Function() f.HScrollBar1.Value))
+        ' Skewed: 5 m along the road from the same station.
+        App.Ui(Sub() f.CheckBox5.Checked = True)
+        Type(f.TextBox21, "150") : Type(f.TextBox22, "0") : Type(f.TextBox148, "0") : Type(f.TextBox147, "5")
+        App.Click(f.Button6)
+        Assert.Equal("3456109.602", Read(f.TextBox25))
+        Assert.Equal("512109.602", Read(f.TextBox26))
+        App.Ui(Sub() f.CheckBox5.Checked = False)
+        App.Click(f.Button4)
+        Dim coords As String() = App.Lines(FileSettingsData.StakeoutCoordFile)
+        Assert.StartsWith("150.000,0.000,", coords(coords.Length - 1))
+        Type(f.TextBox21, "2000")
+        App.Click(f.Button6)
+        Assert.Equal("平面桩号超限！", Read(f.TextBox29))
+    End Sub
+
+    <Fact>
+    Public Sub CrossSectionGivesOffsetsAndRecordsOnce()
+        App.Show(f.TabPage16)
+        ' 1 m ahead of chainage 150 and 3 m right.
+        Type(f.TextBox31, "150") : Type(f.TextBox32, "3456104.652") : Type(f.TextBox33, "512108.894") : Type(f.TextBox34, "102.000")
+        App.Click(f.Button9)
+        Assert.Equal("1.000", Read(f.TextBox35))
+        Assert.Equal("3.000", Read(f.TextBox36))
+        Assert.Equal("103.000", Read(f.TextBox37))
+        Assert.Equal("1.000", Read(f.TextBox38))
+        App.Click(f.Button7)
+        App.Click(f.Button9)
+        App.Click(f.Button7)
+        Dim coords As String() = App.Lines(FileSettingsData.SectionCoordFile)
+        Assert.Equal("150.000,3.000,512108.894,3456104.652,102.000", coords(coords.Length - 1))
+        Dim report As String() = App.Lines(FileSettingsData.dm_txt)
+        Assert.Equal(1, Array.FindAll(report, Function(l) l.StartsWith("坐标X")).Length)
+        Assert.StartsWith("X=3456104.652,Y=512108.894,H=102.000,里程=150.000,偏差=1.000,距中=3.000", report(report.Length - 1))
+        Type(f.TextBox31, "2000")
+        App.Click(f.Button9)
+        Assert.Equal("平面桩号超限！", Read(f.TextBox40))
+    End Sub
+
+    <Fact>
+    Public Sub TunnelMeasuresAgainstTheStageSectionAndRecords()
+        App.Show(f.TabPage17)
+        ' On the centre line at 150, 6.0 m above the circle's centre (design height + 1.5).
+        Type(f.TextBox41, "3456106.066") : Type(f.TextBox42, "512106.066") : Type(f.TextBox43, "110.500") : Type(f.TextBox145, "0")
+        App.Ui(Sub() f.ComboBox9.Text = "开挖")
+        App.Click(f.Button12)
+        Assert.Equal("circle.dm", Read(f.TextBox69))
+        Assert.Equal("超挖0.400 m", Read(f.TextBox70))
+        Assert.Equal("下0.400 m", Read(f.TextBox71))
+        ' The arch of 支护 reaches 8 m above the design height: the point lies inside it.
+        App.Ui(Sub() f.ComboBox9.Text = "支护")
+        App.Click(f.Button12)
+        Assert.Equal("arch.dm", Read(f.TextBox69))
+        Assert.Equal("欠挖0.500 m", Read(f.TextBox70))
+        Assert.Equal("上0.500 m", Read(f.TextBox71))
+        App.Ui(Sub() f.PictureBox1.Refresh())
+        App.Click(f.Button10)
+        Dim report As String() = App.Lines(FileSettingsData.sd_txt)
+        Assert.StartsWith("X=3456106.066,Y=512106.066,H=110.500,里程=K0+150.000,距中=0.000,设计H=103.000,高差=7.500,阶段=支护,径向=欠挖0.500 m", report(report.Length - 1))
+        Assert.Equal("K0+150.000,0.000,512106.066,3456106.066,110.500", App.Lines(FileSettingsData.TunnelCoordFile).Last())
+        Type(f.TextBox41, "3450000.000")
+        App.Click(f.Button12)
+        Assert.Equal("平面超限！", Read(f.TextBox70))
+    End Sub
+
+    <Fact>
+    Public Sub SlopeComputesAndRecords()
+        App.Show(f.TabPage18)
+        Type(f.TextBox77, "3456106.066") : Type(f.TextBox79, "512106.066") : Type(f.TextBox80, "105.000")
+        App.Click(f.Button20)
+        App.Ui(Sub() f.PictureBox5.Refresh())
+        Assert.Equal("K0+150.000", Read(f.TextBox75))
+        App.Click(f.Button19)
+        Dim report As String() = App.Lines(FileSettingsData.bp_txt)
+        Assert.StartsWith("X=3456106.066,Y=512106.066,H=105.000,桩号=K0+150.000,距中=0.000,水平=", report(report.Length - 1))
+        Type(f.TextBox77, "3450000.000")
+        App.Click(f.Button20)
+        Assert.Equal("平面超限！", Read(f.TextBox78))
+    End Sub
+End Class

@@ -1,0 +1,115 @@
+Imports System.Diagnostics
+Imports System.Reflection
+Imports SmartDeviceProject1
+
+''' <summary>
+''' The instrument link against the stand-in total station on a pseudo-terminal. Mono never raises
+''' DataReceived, so the tests raise the program's own SerialPort1_DataReceived handler when the
+''' reply has arrived, as Windows does.
+''' </summary>
+Public Class LinkTests
+    Implements IDisposable
+    Private ReadOnly f As StakeoutForm
+    Private ReadOnly station As Process
+    Private ReadOnly port As String = "/tmp/ttyTS-" & Guid.NewGuid().ToString("N")
+    Private ReadOnly received As New System.Text.StringBuilder
+
+    Public Sub New()
+        App.Start()
+        f = App.F
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TotalStation.exe")
+        station = New Process()
+        station.StartInfo = New ProcessStartInfo("mono", """" & exe & """ 3456103.945 512108.187 106.000 " & port)
+        station.StartInfo.UseShellExecute = False
+        station.StartInfo.RedirectStandardOutput = True
+        AddHandler station.OutputDataReceived, Sub(s, e)
+                                                   SyncLock received
+                                                       received.AppendLine(e.Data)
+                                                   End SyncLock
+                                               End Sub
+        station.Start()
+        station.BeginOutputReadLine()
+        App.Wait(Function() File.Exists(port))
+        App.Show(f.TabPage7)
+        App.Ui(Sub()
+                   f.ComboBox3.Text = port
+                   f.RadioButton5.Checked = True
+               End Sub)
+        Assert.True(App.Ui(Function() f.SerialPort1.IsOpen))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        App.Ui(Sub()
+                   f.RadioButton6.Checked = True
+                   f.Timer1.Enabled = False
+               End Sub)
+        station.Kill()
+        File.Delete(port)
+    End Sub
+
+    Private Function Log() As String
+        SyncLock received
+            Return received.ToString()
+        End SyncLock
+    End Function
+
+    ''' <summary>Waits for the reply on the port, then raises DataReceived as Windows would.</summary>
+    Private Sub Reply()
+        Try
+            App.Wait(Function() f.SerialPort1.BytesToRead > 0)
+        Catch ex As TimeoutException
+            Throw New Exception("no reply; stand-in log: " & Log() & " survey=" & App.Ui(Function() f.OnLine_TPS) & " open=" & App.Ui(Function() f.SerialPort1.IsOpen) & " port=" & App.Ui(Function() f.SerialPort1.PortName))
+        End Try
+        Threading.Thread.Sleep(100)
+        GetType(StakeoutForm).GetMethod("SerialPort1_DataReceived", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f.SerialPort1, Nothing})
+        App.Ui(Sub() Application.DoEvents())
+    End Sub
+
+    <Fact>
+    Public Sub ListAndLinkTestShowTheInstrumentsReplyAndPoint()
+        App.Click(f.Button24)
+        Assert.Contains("徕卡2主被动,COM8, 19200, 0, 8, 1", App.Ui(Function() f.ListBox1.Items.Cast(Of String)().ToArray()))
+        App.Ui(Sub() f.ComboBox1.Text = "徕卡2")
+        App.Click(f.Button23)
+        Reply()
+        Try
+            App.Wait(Function() Log().Contains("received: %R1Q,2116:"))
+        Catch ex As TimeoutException
+            Throw New Exception("log: " & Log() & " list: " & String.Join("|", App.Ui(Function() f.ListBox1.Items.Cast(Of String)().ToArray())))
+        End Try
+        Assert.Contains("received: %R1Q,2008:1<CR><LF>", Log())
+        Reply()
+        Dim items As String() = App.Ui(Function() f.ListBox1.Items.Cast(Of String)().ToArray())
+        Assert.Contains("%R1P,0,0:0,512108.187,3456103.945,106.000" & vbCrLf, items)
+        Assert.Contains("X= 3456103.945,Y= 512108.187,H= 106.000", items)
+        Assert.Contains("联机成功！", items)
+    End Sub
+
+    <Fact>
+    Public Sub MeasureButtonFillsThePointAndComputesIt()
+        App.Ui(Sub() f.ComboBox1.Text = "徕卡2")
+        App.Show(f.TabPage14)
+        App.Click(f.Button2)
+        Assert.False(App.Ui(Function() f.Button2.Enabled))
+        Reply()
+        Reply()
+        Assert.Equal("3456103.945", App.Ui(Function() f.TextBox1.Text))
+        Assert.Equal("512108.187", App.Ui(Function() f.TextBox2.Text))
+        Assert.Equal("106.000", App.Ui(Function() f.TextBox3.Text))
+        Assert.Equal("K0+150.000", App.Ui(Function() f.TextBox4.Text))
+        Assert.Equal("3.000", App.Ui(Function() f.TextBox5.Text))
+        Assert.True(App.Ui(Function() f.Button2.Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub AReplyOfAnotherInstrumentShowsTheFailureAndFreesTheButton()
+        ' 拓普康 chosen, but the instrument on the line answers in GeoCOM.
+        App.Ui(Sub() f.ComboBox1.Text = "拓普康")
+        App.Show(f.TabPage14)
+        App.Click(f.Button2)
+        Reply()
+        Assert.Contains("received: C067" & Chr(3) & "<CR><LF>", Log())
+        Assert.Equal("接收失败！", App.Ui(Function() f.TextBox9.Text))
+        Assert.True(App.Ui(Function() f.Button2.Enabled))
+    End Sub
+End Class
