@@ -129,9 +129,9 @@ Module CoordinateMath
         ' Packs radians into D.MMSS. For example, 30.258333° gives Du = 30, Fen = 15, Miao = 30,
         ' so FwjZ = 30.1530.
         Fwjn = ZFwj * 180 / Math.PI
-        Du = Fix(Fwjn)
-        Fen = Fix((Fwjn - Du) * 60)
-        Miao = (Fwjn - Du - Fen / 60) * 3600
+        Du = Fix(Format(Fwjn, "####0.000000"))
+        Fen = Fix(Format((Fwjn - Du) * 60, "####0.000000"))
+        Miao = Format((Fwjn - Du - Fen / 60) * 3600, "####0.000000")
 
         FwjZ = Du + Fen / 100 + Miao / 10000
     End Sub
