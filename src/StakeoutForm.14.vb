@@ -28,6 +28,7 @@ Partial Public Class StakeoutForm
             offset = 0 : targetAzimuth = 0 : azimuthText = "0" : totalAzimuth = 0 : angleRad = 0
             targetX = 0 : targetY = 0 : targetAzimuthText = "0" : targetDistance = 0
             If CheckBox4.Checked Then '按桩号计算中桩及偏距点坐标
+                Succ = False
                 CurrentZh = CDbl(TextBox133.Text)
                 offset = CDbl(TextBox146.Text)
                 RoadAlignment.ComputeOffsetCoordinates(CurrentZh, 0, centerX, centerY, Succ)

@@ -101,15 +101,17 @@ Public Class LinkTests
         Assert.True(App.Ui(Function() f.Button2.Enabled))
     End Sub
 
-    <Fact>
-    Public Sub AReplyOfAnotherInstrumentShowsTheFailureAndFreesTheButton()
-        ' 拓普康 chosen, but the instrument on the line answers in GeoCOM.
-        App.Ui(Sub() f.ComboBox1.Text = "拓普康")
+    <Theory>
+    <InlineData("拓普康", "C067" & ChrW(3) & "<CR><LF>", "接收失败！")>
+    <InlineData("徕卡", "GET/M/WI21/WI22/WI32/WI81/WI82/WI83<CR><LF>", "输出过少！")>
+    Public Sub AReplyOfAnotherInstrumentShowsTheFailureAndFreesTheButton(ByVal chosen As String, ByVal request As String, ByVal failure As String)
+        ' The instrument on the line answers every request in GeoCOM.
+        App.Ui(Sub() f.ComboBox1.Text = chosen)
         App.Show(f.TabPage14)
         App.Click(f.Button2)
         Reply()
-        Assert.Contains("received: C067" & Chr(3) & "<CR><LF>", Log())
-        Assert.Equal("接收失败！", App.Ui(Function() f.TextBox9.Text))
+        Assert.Contains("received: " & request, Log())
+        Assert.Equal(failure, App.Ui(Function() f.TextBox9.Text))
         Assert.True(App.Ui(Function() f.Button2.Enabled))
     End Sub
 End Class

@@ -39,6 +39,8 @@ Public Class SettingsTests
             OpenProject(App.Demo, App.Demo)
         End Try
         Assert.Equal(Path.Combine(App.Root, "demo"), App.Ui(Function() f.TextBox64.Text).Replace("\", "/"))
+        ' Each load reads the widening and superelevation table afresh.
+        Assert.Equal(6, LineJoinData.HdmCjkCount)
     End Sub
 
     <Fact>
