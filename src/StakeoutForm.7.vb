@@ -460,7 +460,7 @@ Partial Public Class StakeoutForm
                         ReDim Preserve LineJoinData.RightDp.RightHeights(LineJoinData.RightMarkCount)
                         ReDim Preserve LineJoinData.RightDp.RightLengths(LineJoinData.RightMarkCount)
                         ' Right-side distances pass through CSng, so they keep single precision.
-                        ' Left-side distances keep the full Double.
+                        ' The mark arrays of both sides hold Single.
                         LineJoinData.RightDp.RightDistances(LineJoinData.RightMarkCount) = CSng(dis)
                         LineJoinData.RightDp.RightPositions(LineJoinData.RightMarkCount) = tmp5
                         LineJoinData.RightDp.RightHeights(LineJoinData.RightMarkCount) = tmp1

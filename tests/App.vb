@@ -15,6 +15,7 @@ Public Class App
     Public Shared Root As String
     Public Shared Demo As String
     Private Shared started As Boolean
+    Private Shared before As Object
 
     Public Shared Sub Start()
         If started Then Return
@@ -23,8 +24,13 @@ Public Class App
         CopyDir(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "demo"), Path.Combine(Root, "demo"))
         Demo = Path.Combine(Root, "demo", "lzh.obj")
         Directory.SetCurrentDirectory(Root)
-        ' The last project is one that no longer exists: the start falls back to the demo.
-        Registry.CurrentUser.CreateSubKey("software\dmfx\obj").SetValue("ppcpath", Path.Combine(Root, "gone", "lzh.obj"))
+        ' The last project is one that no longer exists: the start falls back to the demo. The
+        ' user's own entry and the copy are put back and removed when the run ends.
+        Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("software\dmfx\obj")
+        before = key.GetValue("ppcpath")
+        key.SetValue("ppcpath", Path.Combine(Root, "gone", "lzh.obj"))
+        AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf Finish
+        AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf Finish
         Dim t As New Thread(Sub()
                                 F = SmartDeviceProject1.My.MyProject.Forms.StakeoutForm
                                 StakeoutForm.Main()
@@ -32,6 +38,13 @@ Public Class App
         t.IsBackground = True
         t.Start()
         Wait(Function() F IsNot Nothing AndAlso F.IsHandleCreated AndAlso Ui(Function() LzhRecord.Run_m = 1 And F.Visible), 60000)
+    End Sub
+
+    Private Shared Sub Finish(ByVal sender As Object, ByVal e As EventArgs)
+        Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("software\dmfx\obj")
+        If before Is Nothing Then key.DeleteValue("ppcpath", False) Else key.SetValue("ppcpath", before)
+        key.Close()
+        If Directory.Exists(Root) Then Directory.Delete(Root, True)
     End Sub
 
     Public Shared Sub CopyDir(ByVal from As String, ByVal dest As String)
