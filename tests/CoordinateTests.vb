@@ -62,5 +62,9 @@ Public Class CoordinateTests
         Assert.Equal("45.000000", App.Ui(Function() f.TextBox59.Text))
         Assert.Equal("45°00′00.00″", App.Ui(Function() f.TextBox58.Text))
         Assert.Equal("计算成功！坐标系点位残差:0.000m", App.Ui(Function() f.Label92.Text))
+        ' Construction chainages 1 m longer than the two points lie apart show as the residual.
+        App.Ui(Sub() f.TextBox73.Text = "251.000")
+        App.Click(f.Button17)
+        Assert.Equal("计算成功！坐标系点位残差:-1.000m", App.Ui(Function() f.Label92.Text))
     End Sub
 End Class

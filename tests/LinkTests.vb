@@ -101,6 +101,21 @@ Public Class LinkTests
         Assert.True(App.Ui(Function() f.Button2.Enabled))
     End Sub
 
+    <Fact>
+    Public Sub TunnelMeasureButtonGivesTheOverUnderBreakOfThePoint()
+        ' 3 m right of chainage 150 and 1.5 m above the circle's centre: 2.246 inside the circle.
+        App.Ui(Sub() f.ComboBox1.Text = "徕卡2")
+        App.Show(f.TabPage17)
+        App.Ui(Sub() f.ComboBox9.Text = "开挖")
+        App.Click(f.Button11)
+        Reply()
+        Reply()
+        Assert.Equal("3456103.945", App.Ui(Function() f.TextBox41.Text))
+        Assert.Equal("3.000", App.Ui(Function() f.TextBox45.Text))
+        Assert.Equal("欠挖2.246 m", App.Ui(Function() f.TextBox70.Text))
+        Assert.True(App.Ui(Function() f.Button11.Enabled))
+    End Sub
+
     <Theory>
     <InlineData("拓普康", "C067" & ChrW(3) & "<CR><LF>", "接收失败！")>
     <InlineData("徕卡", "GET/M/WI21/WI22/WI32/WI81/WI82/WI83<CR><LF>", "输出过少！")>
