@@ -22,7 +22,7 @@ Partial Public Class StakeoutForm
         Dim ms, hw, hh, hc As Single
         Dim g As Graphics
 
-        Dim LX, LY As Single
+        Dim LX, LY As Double
         Dim PurQDZh As Long
 
         Dim h1 As Double
@@ -305,39 +305,39 @@ Partial Public Class StakeoutForm
         ' Drawing walks outward from the centreline. Crossfall is in percent, hence / 100, and
         ' screen y grows downward, so rises are subtracted.
         LX = hw : LY = hc
-        e.Graphics.DrawLine(helpPen, LX, LY + 20, LX, LY + 40)
+        e.Graphics.DrawLine(helpPen, CSng(LX), CSng(LY + 20), CSng(LX), CSng(LY + 40))
         If LeftMarkCount > 0 Then
             For i = 1 To LeftMarkCount
                 ' A raised segment is drawn as a step: a vertical rise (not for the first mark),
                 ' the sloped top, then a drop back to base level.
                 If DpAlt.LeftHeights(i) > 0 Then
                     If i > 1 Then
-                        e.Graphics.DrawLine(Pen_Red, LX, LY, LX, -DpAlt.LeftHeights(i) * hh + LY)
+                        e.Graphics.DrawLine(Pen_Red, CSng(LX), CSng(LY), CSng(LX), CSng(-DpAlt.LeftHeights(i) * hh + LY))
                     End If
-                    e.Graphics.DrawLine(Pen_Red, LX, -DpAlt.LeftHeights(i) * hh + LY, LX - DpAlt.LeftDistances(i) * ms, LY - DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh)
-                    e.Graphics.DrawLine(Pen_Red, LX - DpAlt.LeftDistances(i) * ms, LY - DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh, LX - DpAlt.LeftDistances(i) * ms, LY - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh)
+                    e.Graphics.DrawLine(Pen_Red, CSng(LX), CSng(-DpAlt.LeftHeights(i) * hh + LY), CSng(LX - DpAlt.LeftDistances(i) * ms), CSng(LY - DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh))
+                    e.Graphics.DrawLine(Pen_Red, CSng(LX - DpAlt.LeftDistances(i) * ms), CSng(LY - DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh), CSng(LX - DpAlt.LeftDistances(i) * ms), CSng(LY - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh))
                     ' The magenta outline is the same shape lowered by the layer thickness
                     ' LeftLengths.
                     If DpAlt.LeftLengths(i) > 0 Then
-                        e.Graphics.DrawLine(Pen_Blue, LX, LY, LX, -DpAlt.LeftHeights(i) * hh + DpAlt.LeftLengths(i) * hh + LY)
-                        e.Graphics.DrawLine(Pen_Blue, LX, -DpAlt.LeftHeights(i) * hh + DpAlt.LeftLengths(i) * hh + LY, LX - DpAlt.LeftDistances(i) * ms, -DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + DpAlt.LeftLengths(i) * hh + LY)
-                        e.Graphics.DrawLine(Pen_Blue, LX - DpAlt.LeftDistances(i) * ms, -DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + DpAlt.LeftLengths(i) * hh + LY, LX - DpAlt.LeftDistances(i) * ms, -DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + LY)
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX), CSng(LY), CSng(LX), CSng(-DpAlt.LeftHeights(i) * hh + DpAlt.LeftLengths(i) * hh + LY))
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX), CSng(-DpAlt.LeftHeights(i) * hh + DpAlt.LeftLengths(i) * hh + LY), CSng(LX - DpAlt.LeftDistances(i) * ms), CSng(-DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + DpAlt.LeftLengths(i) * hh + LY))
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX - DpAlt.LeftDistances(i) * ms), CSng(-DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + DpAlt.LeftLengths(i) * hh + LY), CSng(LX - DpAlt.LeftDistances(i) * ms), CSng(-DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + LY))
                     End If
                     ' The cursor advances along the base line without the raised height, so the
                     ' next segment starts at base level.
                     LX = LX - DpAlt.LeftDistances(i) * ms
                     LY = LY - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh
-                    e.Graphics.DrawLine(Pen_Bai, LX, LY + 20, LX, LY + 40)
+                    e.Graphics.DrawLine(Pen_Bai, CSng(LX), CSng(LY + 20), CSng(LX), CSng(LY + 40))
                 Else
-                    e.Graphics.DrawLine(Pen_Red, LX, LY, LX - DpAlt.LeftDistances(i) * ms, LY - DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh)
+                    e.Graphics.DrawLine(Pen_Red, CSng(LX), CSng(LY), CSng(LX - DpAlt.LeftDistances(i) * ms), CSng(LY - DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh))
                     If DpAlt.LeftLengths(i) > 0 Then
-                        e.Graphics.DrawLine(Pen_Blue, LX, LY, LX, -DpAlt.LeftHeights(i) * hh + DpAlt.LeftLengths(i) * hh + LY)
-                        e.Graphics.DrawLine(Pen_Blue, LX, -DpAlt.LeftHeights(i) * hh + DpAlt.LeftLengths(i) * hh + LY, LX - DpAlt.LeftDistances(i) * ms, -DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + DpAlt.LeftLengths(i) * hh + LY)
-                        e.Graphics.DrawLine(Pen_Blue, LX - DpAlt.LeftDistances(i) * ms, -DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + DpAlt.LeftLengths(i) * hh + LY, LX - DpAlt.LeftDistances(i) * ms, -DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + LY)
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX), CSng(LY), CSng(LX), CSng(-DpAlt.LeftHeights(i) * hh + DpAlt.LeftLengths(i) * hh + LY))
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX), CSng(-DpAlt.LeftHeights(i) * hh + DpAlt.LeftLengths(i) * hh + LY), CSng(LX - DpAlt.LeftDistances(i) * ms), CSng(-DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + DpAlt.LeftLengths(i) * hh + LY))
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX - DpAlt.LeftDistances(i) * ms), CSng(-DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + DpAlt.LeftLengths(i) * hh + LY), CSng(LX - DpAlt.LeftDistances(i) * ms), CSng(-DpAlt.LeftHeights(i) * hh - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh + LY))
                     End If
                     LX = LX - DpAlt.LeftDistances(i) * ms
                     LY = LY - DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 * hh
-                    e.Graphics.DrawLine(Pen_Bai, LX, LY + 20, LX, LY + 40)
+                    e.Graphics.DrawLine(Pen_Bai, CSng(LX), CSng(LY + 20), CSng(LX), CSng(LY + 40))
                 End If
             Next
         End If
@@ -347,28 +347,28 @@ Partial Public Class StakeoutForm
             For i = 1 To RightMarkCount
                 If RightDpAlt.RightHeights(i) > 0 Then
                     If i > 1 Then
-                        e.Graphics.DrawLine(Pen_Red, LX, LY, LX, -RightDpAlt.RightHeights(i) * hh + LY)
+                        e.Graphics.DrawLine(Pen_Red, CSng(LX), CSng(LY), CSng(LX), CSng(-RightDpAlt.RightHeights(i) * hh + LY))
                     End If
-                    e.Graphics.DrawLine(Pen_Red, LX, -RightDpAlt.RightHeights(i) * hh + LY, LX + RightDpAlt.RightDistances(i) * ms, LY - RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh)
-                    e.Graphics.DrawLine(Pen_Red, LX + RightDpAlt.RightDistances(i) * ms, LY - RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh, LX + RightDpAlt.RightDistances(i) * ms, LY - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh)
+                    e.Graphics.DrawLine(Pen_Red, CSng(LX), CSng(-RightDpAlt.RightHeights(i) * hh + LY), CSng(LX + RightDpAlt.RightDistances(i) * ms), CSng(LY - RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh))
+                    e.Graphics.DrawLine(Pen_Red, CSng(LX + RightDpAlt.RightDistances(i) * ms), CSng(LY - RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh), CSng(LX + RightDpAlt.RightDistances(i) * ms), CSng(LY - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh))
                     If RightDpAlt.RightLengths(i) > 0 Then
-                        e.Graphics.DrawLine(Pen_Blue, LX, LY, LX, -RightDpAlt.RightHeights(i) * hh + RightDpAlt.RightLengths(i) * hh + LY)
-                        e.Graphics.DrawLine(Pen_Blue, LX, -RightDpAlt.RightHeights(i) * hh + RightDpAlt.RightLengths(i) * hh + LY, LX + RightDpAlt.RightDistances(i) * ms, -RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + RightDpAlt.RightLengths(i) * hh + LY)
-                        e.Graphics.DrawLine(Pen_Blue, LX + RightDpAlt.RightDistances(i) * ms, -RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + RightDpAlt.RightLengths(i) * hh + LY, LX + RightDpAlt.RightDistances(i) * ms, -RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + LY)
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX), CSng(LY), CSng(LX), CSng(-RightDpAlt.RightHeights(i) * hh + RightDpAlt.RightLengths(i) * hh + LY))
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX), CSng(-RightDpAlt.RightHeights(i) * hh + RightDpAlt.RightLengths(i) * hh + LY), CSng(LX + RightDpAlt.RightDistances(i) * ms), CSng(-RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + RightDpAlt.RightLengths(i) * hh + LY))
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX + RightDpAlt.RightDistances(i) * ms), CSng(-RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + RightDpAlt.RightLengths(i) * hh + LY), CSng(LX + RightDpAlt.RightDistances(i) * ms), CSng(-RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + LY))
                     End If
                     LX = LX + RightDpAlt.RightDistances(i) * ms
                     LY = LY - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh
-                    e.Graphics.DrawLine(Pen_Bai, LX, LY + 20, LX, LY + 40)
+                    e.Graphics.DrawLine(Pen_Bai, CSng(LX), CSng(LY + 20), CSng(LX), CSng(LY + 40))
                 Else
-                    e.Graphics.DrawLine(Pen_Red, LX, LY, LX + RightDpAlt.RightDistances(i) * ms, LY - RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh)
+                    e.Graphics.DrawLine(Pen_Red, CSng(LX), CSng(LY), CSng(LX + RightDpAlt.RightDistances(i) * ms), CSng(LY - RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh))
                     If RightDpAlt.RightLengths(i) > 0 Then
-                        e.Graphics.DrawLine(Pen_Blue, LX, LY, LX, -RightDpAlt.RightHeights(i) * hh + RightDpAlt.RightLengths(i) * hh + LY)
-                        e.Graphics.DrawLine(Pen_Blue, LX, -RightDpAlt.RightHeights(i) * hh + RightDpAlt.RightLengths(i) * hh + LY, LX + RightDpAlt.RightDistances(i) * ms, -RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + RightDpAlt.RightLengths(i) * hh + LY)
-                        e.Graphics.DrawLine(Pen_Blue, LX + RightDpAlt.RightDistances(i) * ms, -RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + RightDpAlt.RightLengths(i) * hh + LY, LX + RightDpAlt.RightDistances(i) * ms, -RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + LY)
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX), CSng(LY), CSng(LX), CSng(-RightDpAlt.RightHeights(i) * hh + RightDpAlt.RightLengths(i) * hh + LY))
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX), CSng(-RightDpAlt.RightHeights(i) * hh + RightDpAlt.RightLengths(i) * hh + LY), CSng(LX + RightDpAlt.RightDistances(i) * ms), CSng(-RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + RightDpAlt.RightLengths(i) * hh + LY))
+                        e.Graphics.DrawLine(Pen_Blue, CSng(LX + RightDpAlt.RightDistances(i) * ms), CSng(-RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + RightDpAlt.RightLengths(i) * hh + LY), CSng(LX + RightDpAlt.RightDistances(i) * ms), CSng(-RightDpAlt.RightHeights(i) * hh - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh + LY))
                     End If
                     LX = LX + RightDpAlt.RightDistances(i) * ms
                     LY = LY - RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 * hh
-                    e.Graphics.DrawLine(Pen_Bai, LX, LY + 20, LX, LY + 40)
+                    e.Graphics.DrawLine(Pen_Bai, CSng(LX), CSng(LY + 20), CSng(LX), CSng(LY + 40))
                 End If
             Next
 
