@@ -411,6 +411,12 @@ Partial Public Class StakeoutForm
 
         On Error Resume Next
 
+        ' Mono's SerialPort raises no DataReceived: a waiting reply is handed on here.
+        Dim waiting As Integer = SerialPort1.BytesToRead
+        If waiting > 0 Then
+            SerialPort1_DataReceived(SerialPort1, Nothing)
+            Exit Sub
+        End If
         TickCount += 1
         If TickCount <= 3 Then
             Select Case ConnectStep

@@ -132,6 +132,7 @@ Partial Public Class StakeoutForm
         If request = "" Then Exit Function
         Online_Initialize()
         Try
+            SerialPort1.DiscardInBuffer()
             SerialPort1.Write(request)
             OnLine_Survey = True
             Timer1.Enabled = True

@@ -414,6 +414,7 @@ CON2:
 
                     Case Is < 200
                         TickCount = 0
+                        Timer1.Enabled = False
                         If mg = "%R1P,0,0:3,0,0,0" & vbCrLf Then
                             mgb = "配置未连接！"
                             GoTo CON4

@@ -1,11 +1,9 @@
 Imports System.Diagnostics
-Imports System.Reflection
 Imports SmartDeviceProject1
 
 ''' <summary>
-''' The instrument link against the stand-in total station on a pseudo-terminal. Mono never raises
-''' DataReceived, so the tests raise the program's own SerialPort1_DataReceived handler when the
-''' reply has arrived, as Windows does.
+''' The instrument link against the stand-in total station on a pseudo-terminal. The program reads
+''' the reply itself, on Timer1's tick.
 ''' </summary>
 Public Class LinkTests
     Implements IDisposable
@@ -53,16 +51,13 @@ Public Class LinkTests
         End SyncLock
     End Function
 
-    ''' <summary>Waits for the reply on the port, then raises DataReceived as Windows would.</summary>
-    Private Sub Reply()
+    ''' <summary>Waits until the program has read the reply and shows the result.</summary>
+    Private Sub WaitShown(ByVal shown As Func(Of Boolean))
         Try
-            App.Wait(Function() f.SerialPort1.BytesToRead > 0)
+            App.Wait(shown, 30000)
         Catch ex As TimeoutException
-            Throw New Exception("no reply; stand-in log: " & Log() & " survey=" & App.Ui(Function() f.OnLine_TPS) & " open=" & App.Ui(Function() f.SerialPort1.IsOpen) & " port=" & App.Ui(Function() f.SerialPort1.PortName))
+            Throw New Exception("nothing shown; stand-in log: " & Log())
         End Try
-        Threading.Thread.Sleep(100)
-        GetType(StakeoutForm).GetMethod("SerialPort1_DataReceived", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f.SerialPort1, Nothing})
-        App.Ui(Sub() Application.DoEvents())
     End Sub
 
     <Fact>
@@ -71,14 +66,10 @@ Public Class LinkTests
         Assert.Contains("徕卡2主被动,COM8, 19200, 0, 8, 1", App.Ui(Function() f.ListBox1.Items.Cast(Of String)().ToArray()))
         App.Ui(Sub() f.ComboBox1.Text = "徕卡2")
         App.Click(f.Button23)
-        Reply()
-        Try
-            App.Wait(Function() Log().Contains("received: %R1Q,2116:"))
-        Catch ex As TimeoutException
-            Throw New Exception("log: " & Log() & " list: " & String.Join("|", App.Ui(Function() f.ListBox1.Items.Cast(Of String)().ToArray())))
-        End Try
+        WaitShown(Function() App.Ui(Function() f.ListBox1.Items.Contains("联机成功！")))
         Assert.Contains("received: %R1Q,2008:1<CR><LF>", Log())
-        Reply()
+        Assert.Contains("received: %R1Q,2116:<CR><LF>", Log())
+        Assert.False(App.Ui(Function() f.Timer1.Enabled))
         Dim items As String() = App.Ui(Function() f.ListBox1.Items.Cast(Of String)().ToArray())
         Assert.Contains("%R1P,0,0:0,512108.187,3456103.945,106.000" & vbCrLf, items)
         Assert.Contains("X= 3456103.945,Y= 512108.187,H= 106.000", items)
@@ -91,8 +82,7 @@ Public Class LinkTests
         App.Show(f.TabPage14)
         App.Click(f.Button2)
         Assert.False(App.Ui(Function() f.Button2.Enabled))
-        Reply()
-        Reply()
+        WaitShown(Function() App.Ui(Function() f.Button2.Enabled))
         Assert.Equal("3456103.945", App.Ui(Function() f.TextBox1.Text))
         Assert.Equal("512108.187", App.Ui(Function() f.TextBox2.Text))
         Assert.Equal("106.000", App.Ui(Function() f.TextBox3.Text))
@@ -108,8 +98,7 @@ Public Class LinkTests
         App.Show(f.TabPage17)
         App.Ui(Sub() f.ComboBox9.Text = "开挖")
         App.Click(f.Button11)
-        Reply()
-        Reply()
+        WaitShown(Function() App.Ui(Function() f.Button11.Enabled))
         Assert.Equal("3456103.945", App.Ui(Function() f.TextBox41.Text))
         Assert.Equal("3.000", App.Ui(Function() f.TextBox45.Text))
         Assert.Equal("欠挖2.246 m", App.Ui(Function() f.TextBox70.Text))
@@ -124,7 +113,7 @@ Public Class LinkTests
         App.Ui(Sub() f.ComboBox1.Text = chosen)
         App.Show(f.TabPage14)
         App.Click(f.Button2)
-        Reply()
+        WaitShown(Function() App.Ui(Function() f.Button2.Enabled))
         Assert.Contains("received: " & request, Log())
         Assert.Equal(failure, App.Ui(Function() f.TextBox9.Text))
         Assert.True(App.Ui(Function() f.Button2.Enabled))
