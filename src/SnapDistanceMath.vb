@@ -24,7 +24,7 @@ Module SnapDistanceMath
                     Exit Function
                 Else
                     CzJdY = (XyBulge.Center(0)) - Math.Sqrt(XyBulge.Radius * XyBulge.Radius - ((Spoint1 - XyBulge.Center(1)) * (Spoint1 - XyBulge.Center(1))))
-                    dist = (XyBulge.Center(0)) - Spoint0 - Math.Sqrt(XyBulge.Radius * XyBulge.Radius - ((Spoint1 - XyBulge.Center(1)) * (Spoint1 - XyBulge.Center(1))))
+                    dist = Spoint0 - (XyBulge.Center(0)) + Math.Sqrt(XyBulge.Radius * XyBulge.Radius - ((Spoint1 - XyBulge.Center(1)) * (Spoint1 - XyBulge.Center(1))))
                 End If
             End If
         Else

@@ -558,8 +558,8 @@ Partial Public Class StakeoutForm
 
 
         Dim wtz As Double
-        wtz = CDbl(TextBox7.Text)
-        If wtz >= 0 Then
+        wtz = -LjCoordinate
+        If wtz > 0 Then
             DD = "上" & Format(wtz, "####00.000")
         Else
             DD = "下" & Format(-wtz, "####00.000")
@@ -669,7 +669,7 @@ Partial Public Class StakeoutForm
 
         ' D is written with at least three integer digits, so 0.2 becomes 000.200. The angle B
         ' keeps eight decimals.
-        dac1 = "放样里程=" & LJC_D & "," & "距中=" & JG_D & "," & "交角B=" & Format(fygd2, "####000.00000000").ToString & ",," & "间距D=" & Format(CCHGD, "000.000").ToString & "," & "计算方位角A=" & txtb2.ToString & "," & "距离S=" & Format(CDXHGD, "##########0.000").ToString & "," & "X=" & Format(CurrentX, "##########0.000").ToString & "," & "Y=" & Format(CurrentY, "##########0.000").ToString & "," & "设计H=" & Format(_fyDesignHeight, "##########0.000").ToString & "," & "切线方位角a=" & TextBox8.Text.ToString & "," & "H=" & Format(CurrentH, "##########0.000").ToString & "," & DateString.ToString & "/" & TimeString.ToString
+        dac1 = "放样里程=" & LJC_D & "," & "距中=" & JG_D & "," & "交角B=" & Format(fygd2, "####000.00000000").ToString & ",," & "间距D=" & Format(CCHGD, "000.000").ToString & "," & "计算方位角A=" & txtb2.ToString & "," & "距离S=" & Format(CDXHGD, "##########0.000").ToString & "," & "X=" & Format(CurrentX, "##########0.000").ToString & "," & "Y=" & Format(CurrentY, "##########0.000").ToString & "," & "设计H=" & Format(_fyDesignHeight, "##########0.000").ToString & "," & "切线方位角a=" & TextBox27.Text.ToString & "," & "H=" & Format(CurrentH, "##########0.000").ToString & "," & DateString.ToString & "/" & TimeString.ToString
 
         SR4 = dac1
         Write_Dat(ZBJ_D, SR4)

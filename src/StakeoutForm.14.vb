@@ -210,7 +210,7 @@ Partial Public Class StakeoutForm
             elevDiff = 0
             ' Design elevation at the point's offset minus the measured elevation. A positive
             ' value reads 上.
-            elevDiff = designElevation + (pointOffset - designOffset) * designSlope - measuredElevation
+            elevDiff = designElevation + (pointOffset - designOffset) / designSlope - measuredElevation
             If elevDiff > 0 Then
                 TextBox144.Text = "上" & Format(elevDiff, "##########0.000") & "m"
             Else

@@ -202,7 +202,9 @@ Partial Public Class StakeoutForm
         Else
             TextBox29.Text = "平面桩号超限！"
         End If
-        TextBox30.Text = Format(GetDesignHeight(), "##########0.000")
+        CurrentZh = CurrentFyZh
+        _fyDesignHeight = GetDesignHeight()
+        TextBox30.Text = Format(_fyDesignHeight, "##########0.000")
 
         PictureBox4.Invalidate()
 

@@ -42,6 +42,7 @@ Public Class JobTests
         Dim report As String() = App.Lines(FileSettingsData.cl_txt)
         Assert.Equal(1, Array.FindAll(report, Function(l) l.StartsWith("坐标X")).Length)
         Assert.StartsWith("X=3456103.945,Y=512108.187,H=106.000,里程=K0+150.000,距中=右03.000", report(report.Length - 1))
+        Assert.Contains(",挖填=下03.560,", report(report.Length - 1))
         ' A point far from the road is out of the plan range.
         Type(f.TextBox1, "3450000.000")
         App.Click(f.Button1)
@@ -71,6 +72,14 @@ Public Class JobTests
         App.Ui(Sub() f.CheckBox5.Checked = False)
         App.Click(f.Button4)
         Assert.Contains(App.Lines(FileSettingsData.StakeoutCoordFile), Function(l) l.StartsWith("150.000,0.000,512109.602,3456109.602,"))
+        ' On the arc the crossfall is -4 % and the widening 0.5; the report keeps the design height
+        ' and the arc's tangent azimuth.
+        Type(f.TextBox21, "481") : Type(f.TextBox22, "6.2")
+        App.Click(f.Button6)
+        Assert.Equal("108.236", Read(f.TextBox30))
+        Assert.Equal("73°50′19.62″", Read(f.TextBox27))
+        App.Click(f.Button4)
+        Assert.Contains(",设计H=108.236,切线方位角a=73°50′19.62″,", App.Lines(FileSettingsData.fy_txt).Last())
         Type(f.TextBox21, "2000")
         App.Click(f.Button6)
         Assert.Equal("平面桩号超限！", Read(f.TextBox29))
@@ -109,6 +118,14 @@ Public Class JobTests
         Assert.Equal("circle.dm", Read(f.TextBox69))
         Assert.Equal("超挖0.400 m", Read(f.TextBox70))
         Assert.Equal("下0.400 m", Read(f.TextBox71))
+        ' 3 m left and right, 0.5 above the centre: the circle is 2.578 further out on both sides.
+        Type(f.TextBox41, "3456108.187") : Type(f.TextBox42, "512103.945") : Type(f.TextBox43, "105.000")
+        App.Click(f.Button12)
+        Assert.Equal("外移2.578 m", Read(f.TextBox72))
+        Type(f.TextBox41, "3456103.945") : Type(f.TextBox42, "512108.187")
+        App.Click(f.Button12)
+        Assert.Equal("外移2.578 m", Read(f.TextBox72))
+        Type(f.TextBox41, "3456106.066") : Type(f.TextBox42, "512106.066") : Type(f.TextBox43, "110.500")
         ' The arch of 支护 reaches 8 m above the design height: the point lies inside it.
         App.Ui(Sub() f.ComboBox9.Text = "支护")
         App.Click(f.Button12)

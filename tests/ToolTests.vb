@@ -77,7 +77,8 @@ Public Class ToolTests
         Assert.Equal("0.625", App.Ui(Function() f.TextBox128.Text))
         Assert.Equal("11.250", App.Ui(Function() f.TextBox131.Text))
         Assert.Equal("外0.250m", App.Ui(Function() f.TextBox132.Text))
-        Assert.Equal("下1.375m", App.Ui(Function() f.TextBox144.Text))
+        ' At offset 11 the 1:0.625 slope stands at 103 + 1 / 0.625 = 104.6.
+        Assert.Equal("下0.400m", App.Ui(Function() f.TextBox144.Text))
         App.Click(f.Button35)
         Assert.EndsWith(",,11,150,105", App.Lines(FileSettingsData.Coord3DFile).Last())
         App.Ui(Sub() f.TextBox125.Text = "170")
