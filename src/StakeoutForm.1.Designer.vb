@@ -831,7 +831,7 @@ Partial Public Class StakeoutForm
         Me.TextBox84.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
         Me.TextBox84.Location = New System.Drawing.Point(156, 26)
         Me.TextBox84.Name = "TextBox84"
-        Me.TextBox84.Size = New System.Drawing.Size(68, 19)
+        Me.TextBox84.Size = New System.Drawing.Size(78, 19)
         Me.TextBox84.TabIndex = 4
         '
         'Label38
@@ -861,7 +861,7 @@ Partial Public Class StakeoutForm
         Me.TextBox85.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
         Me.TextBox85.Location = New System.Drawing.Point(156, 48)
         Me.TextBox85.Name = "TextBox85"
-        Me.TextBox85.Size = New System.Drawing.Size(68, 19)
+        Me.TextBox85.Size = New System.Drawing.Size(78, 19)
         Me.TextBox85.TabIndex = 6
         '
         'Label100

@@ -440,7 +440,7 @@ Partial Public Class StakeoutForm
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.Color.AliceBlue
-        Me.ClientSize = New System.Drawing.Size(240, 268)
+        Me.ClientSize = New System.Drawing.Size(250, 289)
         Me.Controls.Add(Me.TabControl1)
         Me.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)

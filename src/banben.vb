@@ -43,4 +43,11 @@ Public Class banben
     End Sub
 
     
+    ' Mono's Refresh paints the form alone: the labels, picture and progress bar are painted here.
+    Public Overrides Sub Refresh()
+        MyBase.Refresh()
+        For Each c As Control In Controls
+            c.Update()
+        Next
+    End Sub
 End Class
