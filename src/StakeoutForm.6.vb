@@ -3603,6 +3603,7 @@ CON3:
                 End If
             Case 1
                 If ier = True Then
+                    CurrentH = OnLine_H
                     TextBox29.Text = mgb
                     Button6_Click(Nothing, Nothing)
                     Button5.Enabled = True

@@ -105,6 +105,22 @@ Public Class LinkTests
         Assert.True(App.Ui(Function() f.Button11.Enabled))
     End Sub
 
+    <Fact>
+    Public Sub StakeoutMeasureButtonShowsTheMeasuredHeightBesideTheTarget()
+        App.Ui(Sub() f.ComboBox1.Text = "徕卡2")
+        App.Show(f.TabPage15)
+        App.Ui(Sub()
+                   publicA.CurrentH = 0
+                   f.TextBox19.Text = "3456000.000" : f.TextBox20.Text = "512000.000"
+                   f.TextBox21.Text = "360" : f.TextBox22.Text = "-2"
+               End Sub)
+        App.Click(f.Button5)
+        WaitShown(Function() App.Ui(Function() f.Button5.Enabled))
+        Assert.Equal("106.000", App.Ui(Function() f.TextBox28.Text))
+        Assert.Equal("3456254.651", App.Ui(Function() f.TextBox25.Text))
+        Assert.Equal("512254.663", App.Ui(Function() f.TextBox26.Text))
+    End Sub
+
     <Theory>
     <InlineData("拓普康", "C067" & ChrW(3) & "<CR><LF>", "接收失败！")>
     <InlineData("徕卡", "GET/M/WI21/WI22/WI32/WI81/WI82/WI83<CR><LF>", "输出过少！")>
