@@ -171,7 +171,7 @@ LeftSpiralForward:
               If Math.Abs(kl) < 0.0001 Then
                 kl = rw * (kk + rw * kl)
                 kk = Drc + kl
-                If kk >= bx - 0.01 And kk <= by + .Ls + 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
+                If kk >= bx - 0.01 And kk <= bx + .Ls + 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
                   kk = ApplyStationOffset(kk)
                   publicA.DesignAzimuth = Fwj + br
                   If publicA.DesignAzimuth < 0 Then publicA.DesignAzimuth = publicA.DesignAzimuth + 2 * Math.PI
@@ -260,9 +260,9 @@ LeftSpiralForward:
             kl = rw * (Kdu + Math.Abs(AZJ - IAJ) * .R)
             kr = lw * (.R - c0)
             kk = Drc + kl
-            If kk <= bx - .Ls + 0.01 And kk >= bx - 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
+            If kk <= bx - .Ls + 0.01 And kk >= by - 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
               kk = ApplyStationOffset(kk)
-              publicA.DesignAzimuth = Fwj + AZJ - Math.PI / 2
+              publicA.DesignAzimuth = Fwj + AZJ + Math.PI / 2
               If publicA.DesignAzimuth < 0 Then publicA.DesignAzimuth = publicA.DesignAzimuth + 2 * Math.PI
               If publicA.DesignAzimuth > 2 * Math.PI Then publicA.DesignAzimuth = publicA.DesignAzimuth - 2 * Math.PI
               publicA.CurveTypeCode = "lyqx"

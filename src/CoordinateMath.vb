@@ -238,8 +238,8 @@ Module CoordinateMath
                 ' Past -π the half-angle is taken from 2π + Jend, which keeps the sine positive.
                 R = LC / (2 * (Math.Sin((Jend + 2 * Math.PI) / 2)))
                 Fwj = GeometryAngles.ComputeAngle(X1, Y1, X2, Y2)
-                Cx = X1 + R * Math.Cos(Math.Abs(Fwj - (Math.PI / 2 - (Jend + 2 * Math.PI) / 2)))
-                CY = Y1 + R * Math.Sin(Math.Abs(Fwj - (Math.PI / 2 - (Jend + 2 * Math.PI) / 2)))
+                Cx = X1 + R * Math.Cos(Fwj - Math.PI / 2 + Math.Abs(Jend / 2))
+                CY = Y1 + R * Math.Sin(Fwj - Math.PI / 2 + Math.Abs(Jend / 2))
                 Jstar = GeometryAngles.ComputeAngle(Cx, CY, X1, Y1) * 180 / Math.PI
                 fwjend = GeometryAngles.ComputeAngle(Cx, CY, X2, Y2) * 180 / Math.PI
                 Jend = 4 * Math.Atan(D) * 180 / Math.PI

@@ -94,7 +94,7 @@ Module EntityDistance
 
         ' 以下即为海龙公式
         p = (L1 + L2 + L3) / 2
-        S = Math.Sqrt(p * (p - L1) * (p - L2) * (p - L3))
+        S = Math.Sqrt(Math.Abs(p * (p - L1) * (p - L2) * (p - L3)))
         E = 2 * S / L3
         E1 = Math.Sqrt(L1 ^ 2 - E ^ 2)
         E2 = Math.Sqrt(L2 ^ 2 - E ^ 2)

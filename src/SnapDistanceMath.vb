@@ -11,7 +11,7 @@ Module SnapDistanceMath
         ' 5 and point (1,3) give crossing 4 and dist 3.
         If XyBulge.objname = "AcDbCircle" Then
             If Spoint0 >= XyBulge.Center(0) Then
-                If Math.Abs(Spoint0 - XyBulge.Center(0)) >= XyBulge.Radius Then
+                If Math.Abs(Spoint1 - XyBulge.Center(1)) >= XyBulge.Radius Then
                     dist = 10000.0#
                     Exit Function
                 Else
@@ -19,7 +19,7 @@ Module SnapDistanceMath
                     dist = Math.Sqrt(XyBulge.Radius * XyBulge.Radius - ((Spoint1 - XyBulge.Center(1)) * (Spoint1 - XyBulge.Center(1)))) - (Spoint0 - XyBulge.Center(0))
                 End If
             Else
-                If Math.Abs(Spoint0 - XyBulge.Center(0)) >= XyBulge.Radius Then
+                If Math.Abs(Spoint1 - XyBulge.Center(1)) >= XyBulge.Radius Then
                     dist = 10000.0#
                     Exit Function
                 Else

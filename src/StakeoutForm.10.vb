@@ -276,8 +276,8 @@ Partial Public Class StakeoutForm
 
                 e.Graphics.DrawLine(pn2, (Cx - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - Cy) * Mface + Mw, (Cx1 - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - Cy1) * Mface + Mw)
             Next
-            ' The dashed line runs level from the design point to x = CzJdY.
-            e.Graphics.DrawLine(pn1, CSng((CurrentJz - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw), CSng((CzJdY - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw))
+            ' The dashed line runs vertically from the design point to height CzJdH.
+            e.Graphics.DrawLine(pn1, CSng((CurrentJz - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw), CSng((CurrentJz - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CzJdH - CurrentZpIndex)) * Mface + Mw))
         Else
             TextBox71.Text = "垂向不交"
         End If
@@ -298,8 +298,8 @@ Partial Public Class StakeoutForm
 
                 e.Graphics.DrawLine(pn2, (Cx - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - Cy) * Mface + Mw, (Cx1 - DmBoundsData.My) * Mface + Mh, (DmBoundsData.Mh - Cy1) * Mface + Mw)
             Next
-            ' The dashed line runs vertically from the design point to height CzJdH.
-            e.Graphics.DrawLine(pn1, CSng((CurrentJz - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw), CSng((CurrentJz - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CzJdH - CurrentZpIndex)) * Mface + Mw))
+            ' The dashed line runs level from the design point to x = CzJdY.
+            e.Graphics.DrawLine(pn1, CSng((CurrentJz - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw), CSng((CzJdY - DmBoundsData.My) * Mface + Mh), CSng((DmBoundsData.Mh - (CurrentH - CurrentZpIndex)) * Mface + Mw))
         Else
             TextBox72.Text = "横向不交"
         End If

@@ -416,7 +416,7 @@ Partial Public Class StakeoutForm
                         x3y3(4) = LX - DpAlt.LeftDistances(i) : x3y3(5) = LY + DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 + DpAlt.LeftHeights(i) - DpAlt.LeftLengths(i)
                         x3y3(6) = LX - DpAlt.LeftDistances(i) : x3y3(7) = LY + DpAlt.LeftDistances(i) * DpAlt.LeftPositions(i) / 100 + DpAlt.LeftHeights(i)
                         If i = LeftMarkCount And DpAlt.LeftLengths(i) >= DpAlt.LeftHeights(i) Then
-
+                            zyfx = zyfx - 1
                         ElseIf i = LeftMarkCount Then
                             ReDim Preserve LeftLjPoints(zyfx + 1)
                             LeftLjPoints(zyfx + 1).Y = LX - DpAlt.LeftDistances(i)
@@ -505,6 +505,7 @@ Partial Public Class StakeoutForm
                         RightLjPoints(zyfx + 1).Height = LY + RightDpAlt.RightDistances(i) * RightDpAlt.RightPositions(i) / 100 + RightDpAlt.RightHeights(i) - RightDpAlt.RightLengths(i)
                         zyfx = zyfx + 1
                         If i = RightMarkCount And RightDpAlt.RightLengths(i) >= RightDpAlt.RightHeights(i) Then
+                            zyfx = zyfx - 1
                         ElseIf i = RightMarkCount Then
                             ReDim Preserve RightLjPoints(zyfx + 1)
                             RightLjPoints(zyfx + 1).Y = LX + RightDpAlt.RightDistances(i)
@@ -636,7 +637,7 @@ Partial Public Class StakeoutForm
         ReDim DpAlt.LeftPositions(0)
         ReDim DpAlt.LeftHeights(0)
         ReDim DpAlt.LeftLengths(0)
-        ReDim DpAlt.LeftDistances(0)
+        ReDim RightDpAlt.RightDistances(0)
         ReDim RightDpAlt.RightPositions(0)
         ReDim RightDpAlt.RightHeights(0)
         ReDim RightDpAlt.RightLengths(0)

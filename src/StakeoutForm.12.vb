@@ -2145,7 +2145,7 @@ Partial Public Class StakeoutForm
         ReDim DpAlt.LeftPositions(0)
         ReDim DpAlt.LeftHeights(0)
         ReDim DpAlt.LeftLengths(0)
-        ReDim DpAlt.LeftDistances(0)
+        ReDim RightDpAlt.RightDistances(0)
         ReDim RightDpAlt.RightPositions(0)
         ReDim RightDpAlt.RightHeights(0)
         ReDim RightDpAlt.RightLengths(0)

@@ -313,6 +313,7 @@ Partial Public Class StakeoutForm
                         ' On the last mark, a closing point back on the template line is added
                         ' only when the step is higher than the layer thickness.
                         If JSI = LeftMarkCount And DpAlt.LeftLengths(JSI) >= DpAlt.LeftHeights(JSI) Then
+                            JsQ = JsQ - 1
                         ElseIf JSI = LeftMarkCount Then
                             ReDim Preserve LeftLjPoints(JsQ + 1)
                             LeftLjPoints(JsQ + 1).Y = Ly - DpAlt.LeftDistances(JSI)
@@ -418,6 +419,7 @@ Partial Public Class StakeoutForm
                         RightLjPoints(JsQ + 1).Height = Lh + RightDpAlt.RightDistances(JSI) * RightDpAlt.RightPositions(JSI) / 100 + RightDpAlt.RightHeights(JSI) - RightDpAlt.RightLengths(JSI)
                         JsQ = JsQ + 1
                         If JSI = RightMarkCount And RightDpAlt.RightLengths(JSI) >= RightDpAlt.RightHeights(JSI) Then
+                            JsQ = JsQ - 1
                         ElseIf JSI = RightMarkCount Then
                             ReDim Preserve RightLjPoints(JsQ + 1)
                             RightLjPoints(JsQ + 1).Y = Ly + RightDpAlt.RightDistances(JSI)
@@ -490,7 +492,7 @@ Partial Public Class StakeoutForm
         ReDim DpAlt.LeftPositions(0)
         ReDim DpAlt.LeftHeights(0)
         ReDim DpAlt.LeftLengths(0)
-        ReDim DpAlt.LeftDistances(0)
+        ReDim RightDpAlt.RightDistances(0)
         ReDim RightDpAlt.RightPositions(0)
         ReDim RightDpAlt.RightHeights(0)
         ReDim RightDpAlt.RightLengths(0)
@@ -667,12 +669,15 @@ Partial Public Class StakeoutForm
 
         CDXHGD = CDbl(TextBox24.Text)
 
+        ' A box that does not convert, or a failed write, keeps the button armed and says so.
+        If Err.Number <> 0 Then MessageBox.Show("记录失败！") : Exit Sub
         ' D is written with at least three integer digits, so 0.2 becomes 000.200. The angle B
         ' keeps eight decimals.
         dac1 = "放样里程=" & LJC_D & "," & "距中=" & JG_D & "," & "交角B=" & Format(fygd2, "####000.00000000").ToString & ",," & "间距D=" & Format(CCHGD, "000.000").ToString & "," & "计算方位角A=" & txtb2.ToString & "," & "距离S=" & Format(CDXHGD, "##########0.000").ToString & "," & "X=" & Format(CurrentX, "##########0.000").ToString & "," & "Y=" & Format(CurrentY, "##########0.000").ToString & "," & "设计H=" & Format(_fyDesignHeight, "##########0.000").ToString & "," & "切线方位角a=" & TextBox27.Text.ToString & "," & "H=" & Format(CurrentH, "##########0.000").ToString & "," & DateString.ToString & "/" & TimeString.ToString
 
         SR4 = dac1
         Write_Dat(ZBJ_D, SR4)
+        If Err.Number <> 0 Then MessageBox.Show("记录失败！") : Exit Sub
 
         ' This is the same one-save guard as Button3.
         Button4.Enabled = False

@@ -8,7 +8,7 @@ Partial Public Class StakeoutForm
     ''' <summary>
     ''' Computes a stakeout target from a chainage and offset or from a typed point, then the
     ''' bearing and distance from the station in TextBox19/20. Any bad number ends the handler
-    ''' silently through the empty Catch.
+    ''' with a message.
     ''' </summary>
     Private Sub Button36_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button36.Click
         Try
@@ -85,6 +85,7 @@ Partial Public Class StakeoutForm
             End If
             TextBox138.Focus()
         Catch ex As Exception
+            MessageBox.Show("数据输入错误！")
         End Try
     End Sub
 
@@ -375,13 +376,13 @@ Partial Public Class StakeoutForm
         record_v = "" : pame_v = "" : zhzh_A = 0 : zhzh_E = 0 : hjjj = 0 : hjdd = 0
         record_A = 0 : record_E = 0 : record_j = 0 : record_d = 0
         Try
-            ' A failed conversion skips the rest of this Try. Later fields then stay 0, and
-            ' record_v may stay "", which skips the backsight record.
+            ' A failed conversion stops the save with a message once a name is given.
             pame_v = ComboBox10.Text : zhzh_A = CDbl(TextBox91.Text) : zhzh_E = CDbl(TextBox92.Text)
             hjjj = CDbl(TextBox93.Text) : hjdd = CDbl(TextBox94.Text)
             record_v = ComboBox11.Text : record_A = CDbl(TextBox98.Text) : record_E = CDbl(TextBox95.Text)
             record_j = CDbl(TextBox96.Text) : record_d = CDbl(TextBox97.Text)
         Catch ex As Exception
+            If pame_v <> "" Then MessageBox.Show("数据输入错误！") : Return
         End Try
         If pame_v = "" Then '点号名为空
             MessageBox.Show("请输入点号名!")
@@ -552,8 +553,8 @@ Partial Public Class StakeoutForm
         End If
 
         Dim omm As Integer = ComboBox10.Items.Count '当前测站总数
-        Dim mmg As Integer = ComboBox11.SelectedIndex '选定的复测点
-        ' With no backsight selected, the first station is selected and then deleted. Setting
+        Dim mmg As Integer = ComboBox10.SelectedIndex '选定的测点
+        ' With no station selected, the first station is selected and then deleted. Setting
         ' SelectedIndex can fire ComboBox10_SelectedIndexChanged, which reloads the boxes.
         If mmg = -1 Then ComboBox10.SelectedIndex = 0 '未选择时
         mmg = ComboBox10.SelectedIndex '选定的测点
@@ -628,6 +629,7 @@ Partial Public Class StakeoutForm
 
             Do While mas.Peek() <> -1
                 srr = mas.ReadLine()
+                szd = 0
                 For mg = 1 To Len(srr)
                     If Mid(srr, mg, 1) = "," Then
                         szd = szd + 1 '当前逗点数量
@@ -685,6 +687,7 @@ Partial Public Class StakeoutForm
 
             Do While mas.Peek() <> -1
                 srr = mas.ReadLine()
+                szd = 0
                 For mg = 1 To Len(srr)
                     If Mid(srr, mg, 1) = "," Then
                         szd = szd + 1 '当前逗点数量

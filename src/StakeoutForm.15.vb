@@ -65,11 +65,11 @@ Partial Public Class StakeoutForm
 
         If LeftText = "" Then
             If DLWZ >= 0 Then
-                ' Snaps to the interval grid. For 123.4 with N = 20, Int(6.17) = 6 gives 120. Int
-                ' floors, so for negatives the +N moves toward zero: -13 gives -20 + 20 = 0.
+                ' Snaps to the interval grid. For 123.4 with N = 20, Int(6.17) = 6 gives 120. For
+                ' negatives Fix moves toward zero: -13 gives 0, and -40 stays -40.
                 DLWZ = Int(DLWZ / N) * N
             Else
-                DLWZ = Int(DLWZ / N) * N + N
+                DLWZ = Fix(DLWZ / N) * N
             End If
         Else
             ' In the "dl+" state a negative chainage is floored instead: -13 gives -20.
@@ -82,7 +82,7 @@ Partial Public Class StakeoutForm
                 ' An off-grid value is already one grid point down. A value on the grid steps a
                 ' whole N. A negative value was rounded up, so it takes N off.
                 If dddd <> DLWZ Then
-                    If DLWZ >= 0 Then
+                    If dddd >= 0 Then
                         dddd = DLWZ
                     Else
                         dddd = DLWZ - N
@@ -112,9 +112,9 @@ Partial Public Class StakeoutForm
                                     ' the target and the current chainage.
                                     If Dl2 < Dl1 And Dl2 > dddd Then dddd = Dl2
                                 End If
-                                ' Snaps back to the element start only when the current chainage
-                                ' is within 0.002 of it.
-                                If dddd < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) < 0.002 Then
+                                ' A step down is clamped to the element start unless the current
+                                ' chainage is already within 0.002 of it.
+                                If dddd < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then
                                     dddd = XysjList(I).Qd
                                 End If
 
@@ -125,7 +125,7 @@ Partial Public Class StakeoutForm
                                     Dl2 = ApplyBrokenChainage(RemoveBrokenChainage(ApplyBrokenChainage(XysjList(I).Qd) - XysjList(I).Ls))
                                     If Dl2 < Dl1 And Dl2 > dddd Then dddd = Dl2
                                 End If
-                                If dddd < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) < 0.002 Then
+                                If dddd < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then
                                     dddd = XysjList(I).Zd
                                 End If
 
@@ -134,11 +134,11 @@ Partial Public Class StakeoutForm
                             End If
                         Else
                             If q = 1 Then
-                                If dddd < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) < 0.002 Then
+                                If dddd < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then
                                     dddd = XysjList(I).Qd
                                 End If
                             Else
-                                If dddd < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) < 0.002 Then
+                                If dddd < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then
                                     dddd = XysjList(I).Zd
                                 End If
                             End If
@@ -161,7 +161,7 @@ Partial Public Class StakeoutForm
                 Call Button6_Click(Nothing, Nothing)
             Case 51
                 If dddd <> DLWZ Then
-                    If DLWZ >= 0 Then
+                    If dddd >= 0 Then
                         dddd = DLWZ + N
                     Else
                         dddd = DLWZ

@@ -94,8 +94,8 @@ Partial Public Class StakeoutForm
             sr = New System.IO.StreamReader(FileSettingsData.Station)
             Do While sr.Peek <> -1
                 alinestr = sr.ReadLine
-                ' Records comma positions in a(1) to a(4). The counter is cleared only after a
-                ' four-comma line.
+                i = 0
+                ' Records comma positions in a(1) to a(4), counted afresh on each line.
                 For len_n As Integer = 1 To Len(alinestr)
                     If Mid(alinestr, len_n, 1) = "," Then
                         i = i + 1 : a(i) = len_n
@@ -151,6 +151,7 @@ Partial Public Class StakeoutForm
             sr = New System.IO.StreamReader(FileSettingsData.Station)
             Do While sr.Peek <> -1
                 alinestr = sr.ReadLine
+                i = 0
                 For len_n As Integer = 1 To Len(alinestr)
                     If Mid(alinestr, len_n, 1) = "," Then
                         i = i + 1 : a(i) = len_n
@@ -198,7 +199,7 @@ Partial Public Class StakeoutForm
         old_old_pt = False
         new_new_pt = False
         aw = ""
-        ' A failed conversion stops the remaining reads. Values already read are kept.
+        ' A failed conversion stops the add with a message once a name is given.
         Try
             name_bs = ComboBox7.Text
             Sx = ComboBox8.Text
@@ -210,6 +211,7 @@ Partial Public Class StakeoutForm
             Syc = TextBox85.Text
             ShC = TextBox86.Text
         Catch ex As Exception
+            If name_bs <> "" Then MessageBox.Show("数据输入错误！") : Exit Sub
         End Try
         If name_bs = "" Then
             MessageBox.Show("请输入点号名!") : Exit Sub
@@ -326,8 +328,7 @@ Partial Public Class StakeoutForm
         Shp = 0
         Sxc = 0 : Syc = 0
         Txzx = 0 : Tyzy = 0 : mmc1 = 0
-        ' Fields convert in order, so the first bad one stops the rest. Later locals stay 0, and
-        ' PanX/PanY keep their previous values.
+        ' Fields convert in order, and the first bad one stops the recompute with a message.
         Try
             PanX = TextBox19.Text
             PanY = TextBox20.Text
@@ -338,6 +339,7 @@ Partial Public Class StakeoutForm
             Syc = TextBox85.Text
             mmc1 = TextBox86.Text
         Catch ex As Exception
+            MessageBox.Show("数据输入错误！") : Exit Sub
         End Try
         ' Horizontal distance in the plan only. For example, from (0, 0) to (3, 4) it is 5.000.
         CurrentDistance = Math.Sqrt((PanX - Sxc) ^ 2 + (PanY - Syc) ^ 2)

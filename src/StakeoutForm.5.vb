@@ -52,7 +52,8 @@ Partial Public Class StakeoutForm
 
                 Select Case mStopBit
                     Case "无"
-                        SerialPort1.StopBits = IO.Ports.StopBits.None
+                        ' A serial port takes no "none" stop bits, so 无 sends one stop bit.
+                        SerialPort1.StopBits = IO.Ports.StopBits.One
                     Case "1"
                         SerialPort1.StopBits = IO.Ports.StopBits.One
                     Case "1.5"
@@ -89,6 +90,7 @@ Partial Public Class StakeoutForm
                 If SerialPort1.IsOpen = False Then SerialPort1.Open()
             Catch ex As Exception
                 Err.Clear()
+                MessageBox.Show("串口打开失败！")
             End Try
         End If
     End Sub

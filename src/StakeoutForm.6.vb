@@ -315,7 +315,9 @@ CON2:
                                 mgb = "接收空记录！"
                                 GoTo CON4
                             End If
-
+                        Else
+                            mgb = "接收失败！"
+                            GoTo CON4
                         End If
 
                         ier = True
@@ -529,6 +531,7 @@ AAA:            Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
+                            Read_D = ""
                             Exit Sub
                         Else
                             mgb = "接收失败！"
@@ -619,6 +622,7 @@ BBB:            Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
+                            Read_D = ""
                             Exit Sub
                         Else
                             mgb = "接收失败！"
@@ -963,6 +967,7 @@ CCC1:           Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
+                            Read_D = ""
                             Exit Sub
                         Else
                             mgb = "接收失败！"
@@ -1490,6 +1495,7 @@ CGE1:           Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
+                            Read_D = ""
                             Exit Sub
                         Else
                             mgb = "接收失败！"
@@ -1679,6 +1685,7 @@ CGF1:           Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
+                            Read_D = ""
                             Exit Sub
                         Else
                             mgb = "接收失败！"
@@ -2044,6 +2051,7 @@ GGGG:           Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
+                            Read_D = ""
                             Exit Sub
                         Else
                             mgb = "接收失败！"
@@ -2274,7 +2282,9 @@ GGGG:           Select Case Len(mg)
                                 mgb = "接收空记录！"
                                 GoTo CON4
                             End If
-
+                        Else
+                            mgb = "接收失败！"
+                            GoTo CON4
                         End If
 
                         ier = True
@@ -2425,7 +2435,9 @@ SAND:           Try
                                 mgb = "接收空记录！"
                                 GoTo CON4
                             End If
-
+                        Else
+                            mgb = "接收失败！"
+                            GoTo CON4
                         End If
 
                         ier = True
@@ -2466,6 +2478,7 @@ GGGD1:          Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
+                            Read_D = ""
                             Exit Sub
                         Else
                             mgb = "接收失败！"
@@ -2904,6 +2917,7 @@ CHH1:           Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
+                            Read_D = ""
                             Exit Sub
                         Else
                             mgb = "接收失败！"
@@ -3332,6 +3346,7 @@ GGRD:           Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
+                            Read_D = ""
                             Exit Sub
                         Else
                             mgb = "接收失败！"

@@ -132,7 +132,7 @@ Partial Public Class StakeoutForm
         ' beside the executable is tried, then the one under the current directory. The registry
         ' is updated only when one of those exists.
         If File.Exists(ppcpath) = False Or Len(ppcpath) < 4 Then
-            ppcpath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase) + "\demo\lzh.obj"
+            ppcpath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) + "\demo\lzh.obj"
             If File.Exists(ppcpath) = False Then ppcpath = Directory.GetCurrentDirectory() + "\demo\lzh.obj"
             If File.Exists(ppcpath) = True Then RegistryStore.regsavestr("obj", "ppcpath", ppcpath)
         End If
@@ -198,6 +198,7 @@ Partial Public Class StakeoutForm
             ddlReader = New StreamReader(txt)
             While ddlReader.Peek <> -1
                 rstr = ddlReader.ReadLine()
+                j = 0
                 ' Each reader below uses the same parser. str_buf(k) holds the 1-based position of
                 ' the k-th comma and j counts the commas. For "12.5,300", str_buf(1)=5, so field 1
                 ' is Mid(1, 4) = "12.5" and field 2 is Mid(6, 8-5) = "300".
@@ -209,8 +210,8 @@ Partial Public Class StakeoutForm
                 Next i
 
                 ' A line is taken only when its comma count matches the record format (one comma
-                ' here). j goes back to 0 only inside that branch. str_buf has slots 0 to 10, so
-                ' at most ten comma positions fit.
+                ' here). j starts again at 0 on each line. str_buf has slots 0 to 10, so at most
+                ' ten comma positions fit.
                 If j = 1 Then
                     publicA.Degrees = publicA.Degrees + 1
                     ReDim Preserve publicA.XdlList(publicA.Degrees)
@@ -255,6 +256,7 @@ Partial Public Class StakeoutForm
             Dim xsjReader As New StreamReader(publicA.FileSettingsData.PlanElementFile)
             While xsjReader.Peek <> -1
                 rstr = xsjReader.ReadLine()
+                j = 0
 
                 For i = 1 To Len(rstr)
 
@@ -332,6 +334,7 @@ Partial Public Class StakeoutForm
 
             While zpReader.Peek <> -1
                 rstr = zpReader.ReadLine()
+                j = 0
 
                 For i = 1 To Len(rstr)
                     If Mid(rstr, i, 1) = "," Then
@@ -424,6 +427,7 @@ Partial Public Class StakeoutForm
 
             While ljReader.Peek <> -1
                 rstr = ljReader.ReadLine()
+                j = 0
 
                 For i = 1 To Len(rstr)
                     If Mid(rstr, i, 1) = "," Then
@@ -568,6 +572,7 @@ Partial Public Class StakeoutForm
             Dim lssReader As New StreamReader(TestTM)
             While lssReader.Peek <> -1
                 rstr = lssReader.ReadLine()
+                j = 0
                 For i = 1 To Len(rstr)
                     If Mid(rstr, i, 1) = "," Then
                         j = j + 1
@@ -614,6 +619,7 @@ Partial Public Class StakeoutForm
 
             While lbpReader.Peek <> -1
                 rstr = lbpReader.ReadLine()
+                j = 0
 
                 For i = 1 To Len(rstr)
                     If Mid(rstr, i, 1) = "," Then
@@ -652,6 +658,7 @@ Partial Public Class StakeoutForm
             Dim rbpReader As New StreamReader(TestTM)
             While rbpReader.Peek <> -1
                 rstr = rbpReader.ReadLine()
+                j = 0
 
                 For i = 1 To Len(rstr)
                     If Mid(rstr, i, 1) = "," Then
@@ -695,6 +702,7 @@ Partial Public Class StakeoutForm
 
             While ltfReader.Peek <> -1
                 rstr = ltfReader.ReadLine()
+                j = 0
 
                 For i = 1 To Len(rstr)
                     If Mid(rstr, i, 1) = "," Then
@@ -733,6 +741,7 @@ Partial Public Class StakeoutForm
 
             While rtfReader.Peek <> -1
                 rstr = rtfReader.ReadLine()
+                j = 0
 
                 For i = 1 To Len(rstr)
                     If Mid(rstr, i, 1) = "," Then
@@ -771,6 +780,7 @@ Partial Public Class StakeoutForm
             While lbgReader.Peek <> -1
 
                 rstr = lbgReader.ReadLine
+                j = 0
 
                 For i = 1 To Len(rstr)
                     If Mid(rstr, i, 1) = "," Then
@@ -807,6 +817,7 @@ Partial Public Class StakeoutForm
             Dim rbgReader As New StreamReader(TestTM)
             While rbgReader.Peek <> -1
                 rstr = rbgReader.ReadLine
+                j = 0
 
                 For i = 1 To Len(rstr)
                     If Mid(rstr, i, 1) = "," Then
@@ -1190,6 +1201,7 @@ Partial Public Class StakeoutForm
             While cllxReader0.Peek <> -1
 
                 rstr = cllxReader0.ReadLine
+                j = 0
 
                 For i = 1 To Len(rstr)
                     If Mid(rstr, i, 1) = "," Then
@@ -1421,6 +1433,7 @@ Partial Public Class StakeoutForm
             While zxyReader0.Peek <> -1
 
                 rstr = zxyReader0.ReadLine
+                j = 0
 
 
                 For i = 1 To Len(rstr)

@@ -49,13 +49,13 @@ Partial Public Class StakeoutForm
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
-            ' A field that fails to convert ends the Try without any message. Fields read before
-            ' it keep their new values, and the rest keep their previous ones.
+            ' A field that fails to convert stops the computation with a message.
             CurrentX = TextBox1.Text
             CurrentY = TextBox2.Text
             CurrentH = TextBox3.Text
+            If CheckBox1.Checked Then TextBox90.Text = Format(CDbl(TextBox90.Text), "##########0.000")
         Catch ex As Exception
-
+            MessageBox.Show("数据输入错误！") : Exit Sub
         End Try
 
         ' LeftText and Succ are tested only after the projection, so they are cleared first. A
@@ -125,12 +125,13 @@ Partial Public Class StakeoutForm
             PanX = TextBox19.Text
             PanY = TextBox20.Text
         Catch ex As Exception
-
+            MessageBox.Show("数据输入错误！") : Exit Sub
         End Try
         Try
             CurrentFyZh = TextBox21.Text
             CurrentJz = TextBox22.Text
         Catch ex As Exception
+            MessageBox.Show("数据输入错误！") : Exit Sub
         End Try
 
         If CheckBox5.Checked Then
@@ -138,6 +139,7 @@ Partial Public Class StakeoutForm
                 CurrentPj = TextBox148.Text
                 CurrentA1 = TextBox147.Text
             Catch ex As Exception
+                MessageBox.Show("数据输入错误！") : Exit Sub
             End Try
         Else
             ' Unchecked means no skew: the formatted zero strings convert to 0 for both values.
@@ -221,10 +223,11 @@ Partial Public Class StakeoutForm
             CurrentX = TextBox32.Text
             CurrentY = TextBox33.Text
             CurrentH = TextBox34.Text
-            ' CurrentJz is cleared last in the Try. If any field fails to convert, the previous
-            ' offset stays and is passed to ComputeOffsetCoordinates below.
+            ' CurrentJz is cleared last in the Try. A field that fails to convert stops the
+            ' computation with a message.
             CurrentJz = 0
         Catch ex As Exception
+            MessageBox.Show("数据输入错误！") : Exit Sub
         End Try
         LeftText = "" : Succ = False
         ComputeOffsetCoordinates(CurrentDmZh, CurrentJz, Dx, Ycjj, Succ)
@@ -305,11 +308,10 @@ Partial Public Class StakeoutForm
             CurrentX = TextBox41.Text
             CurrentY = TextBox42.Text
             CurrentH = TextBox43.Text
-            ' If this field fails to convert, ddzz_lc stays 0 and the height difference below is
-            ' unadjusted.
+            ' A field that fails to convert stops the analysis with a message.
             ddzz_lc = TextBox145.Text
         Catch ex As Exception
-
+            MessageBox.Show("数据输入错误！") : Exit Sub
         End Try
 
         ProjectPointToAlignment(CurrentX, CurrentY, CurrentZh, CurrentJz, Succ)
@@ -401,6 +403,7 @@ Partial Public Class StakeoutForm
             CurrentH = TextBox80.Text
 
         Catch ex As Exception
+            MessageBox.Show("数据输入错误！") : Exit Sub
         End Try
 
         LeftText = "" : Succ = False
