@@ -47,6 +47,14 @@ Public Class JobTests
         Type(f.TextBox1, "3450000.000")
         App.Click(f.Button1)
         Assert.Equal("平面桩号超限！", Read(f.TextBox9))
+        ' A box that is not a number, or a missing 路槽 thickness, stops the computation.
+        Type(f.TextBox1, "3456103.94x")
+        Assert.Equal("数据输入错误！", App.Message(Sub() f.Button1.PerformClick()))
+        Type(f.TextBox1, "3456103.945")
+        App.Ui(Sub() f.CheckBox1.Checked = True)
+        Type(f.TextBox90, "")
+        Assert.Equal("数据输入错误！", App.Message(Sub() f.Button1.PerformClick()))
+        App.Ui(Sub() f.CheckBox1.Checked = False)
     End Sub
 
     <Fact>
@@ -63,6 +71,10 @@ Public Class JobTests
         App.Ui(Sub() f.HScrollBar1.Value = 51)
         Assert.Equal("380.000", Read(f.TextBox21))
         Assert.Equal(50, App.Ui(Function() f.HScrollBar1.Value))
+        ' A step down from inside the straight after the curve stops at its start.
+        Type(f.TextBox21, "575") : Type(f.TextBox22, "0")
+        App.Ui(Sub() f.HScrollBar1.Value = 49)
+        Assert.Equal("569.440", Read(f.TextBox21))
         ' Skewed: 5 m along the road from the same station.
         App.Ui(Sub() f.CheckBox5.Checked = True)
         Type(f.TextBox21, "150") : Type(f.TextBox22, "0") : Type(f.TextBox148, "0") : Type(f.TextBox147, "5")
@@ -83,6 +95,14 @@ Public Class JobTests
         Type(f.TextBox21, "2000")
         App.Click(f.Button6)
         Assert.Equal("平面桩号超限！", Read(f.TextBox29))
+        ' A box that is not a number stops the computation; the record says it failed, writes
+        ' nothing and stays armed.
+        Type(f.TextBox22, "6.2m")
+        Assert.Equal("数据输入错误！", App.Message(Sub() f.Button6.PerformClick()))
+        Dim lines As Integer = App.Lines(FileSettingsData.fy_txt).Length
+        Assert.Equal("记录失败！", App.Message(Sub() f.Button4.PerformClick()))
+        Assert.Equal(lines, App.Lines(FileSettingsData.fy_txt).Length)
+        Assert.True(App.Ui(Function() f.Button4.Enabled))
     End Sub
 
     <Fact>
@@ -106,6 +126,8 @@ Public Class JobTests
         Type(f.TextBox31, "2000")
         App.Click(f.Button9)
         Assert.Equal("平面桩号超限！", Read(f.TextBox40))
+        Type(f.TextBox32, "3456104.65x")
+        Assert.Equal("数据输入错误！", App.Message(Sub() f.Button9.PerformClick()))
     End Sub
 
     <Fact>
@@ -118,6 +140,13 @@ Public Class JobTests
         Assert.Equal("circle.dm", Read(f.TextBox69))
         Assert.Equal("超挖0.400 m", Read(f.TextBox70))
         Assert.Equal("下0.400 m", Read(f.TextBox71))
+        ' Level with the circle's centre and 0.6 outside it: the level line meets the circle 0.6 in.
+        Type(f.TextBox41, "3456101.682") : Type(f.TextBox42, "512110.450") : Type(f.TextBox43, "104.500")
+        App.Click(f.Button12)
+        Assert.Equal("内移0.600 m", Read(f.TextBox72))
+        Type(f.TextBox145, "0.2m")
+        Assert.Equal("数据输入错误！", App.Message(Sub() f.Button12.PerformClick()))
+        Type(f.TextBox145, "0")
         ' 3 m left and right, 0.5 above the centre: the circle is 2.578 further out on both sides.
         Type(f.TextBox41, "3456108.187") : Type(f.TextBox42, "512103.945") : Type(f.TextBox43, "105.000")
         App.Click(f.Button12)
@@ -155,5 +184,7 @@ Public Class JobTests
         Type(f.TextBox77, "3450000.000")
         App.Click(f.Button20)
         Assert.Equal("平面超限！", Read(f.TextBox78))
+        Type(f.TextBox77, "3456106.06x")
+        Assert.Equal("数据输入错误！", App.Message(Sub() f.Button20.PerformClick()))
     End Sub
 End Class

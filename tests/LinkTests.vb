@@ -77,6 +77,24 @@ Public Class LinkTests
     End Sub
 
     <Fact>
+    Public Sub APortThatWillNotOpenIsReportedAndNoStopBitsOpensWithOne()
+        App.Show(f.TabPage7)
+        App.Ui(Sub()
+                   f.RadioButton6.Checked = True
+                   f.ComboBox3.Text = port & "-gone"
+               End Sub)
+        Assert.Equal("串口打开失败！", App.Message(Sub() f.RadioButton5.Checked = True))
+        App.Ui(Sub()
+                   f.RadioButton6.Checked = True
+                   f.ComboBox3.Text = port : f.ComboBox6.Text = "无"
+               End Sub)
+        Assert.Null(App.Message(Sub() f.RadioButton5.Checked = True))
+        Assert.True(App.Ui(Function() f.SerialPort1.IsOpen))
+        Assert.Equal(port, App.Ui(Function() f.SerialPort1.PortName))
+        App.Ui(Sub() f.ComboBox6.Text = "1")
+    End Sub
+
+    <Fact>
     Public Sub MeasureButtonFillsThePointAndComputesIt()
         App.Ui(Sub() f.ComboBox1.Text = "徕卡2")
         App.Show(f.TabPage14)

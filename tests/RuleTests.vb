@@ -59,6 +59,69 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub ALeftCurveMirrorsTheRightOne()
+        ' The demo mirrored about its first straight (x and y offsets swapped) turns left. A point on
+        ' the arc of the curve's descending half maps back to its chainage, the offset on the other
+        ' side and the mirrored tangent azimuth.
+        Dim saved As XysjPoint() = XysjList
+        Dim czh, cjz, az As Double
+        Dim ok As Boolean
+        App.Ui(Sub()
+                   AlignmentProjector.ProjectPointToAlignment(3456312.24, 512381.052, czh, cjz, ok)
+                   az = DesignAzimuth
+               End Sub)
+        Try
+            App.Ui(Sub()
+                       Dim m As XysjPoint() = CType(saved.Clone(), XysjPoint())
+                       For i As Integer = 1 To XsjMode
+                           m(i).X = 3456000 + (saved(i).Y - 512000) : m(i).Y = 512000 + (saved(i).X - 3456000)
+                           m(i).Fw = 90 - saved(i).Fw : m(i).Tz = -saved(i).Tz
+                       Next
+                       XysjList = m
+                       AlignmentProjector.ProjectPointToAlignment(3456381.052, 512312.24, czh, cjz, ok)
+                   End Sub)
+            Assert.True(ok)
+            Assert.Equal(500.0, czh, 3)
+            Assert.Equal(-1.5, cjz, 3)
+            Assert.Equal((Math.PI / 2 - az + 2 * Math.PI) Mod (2 * Math.PI), App.Ui(Function() DesignAzimuth), 6)
+        Finally
+            App.Ui(Sub() XysjList = saved)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AClockwiseArcOfMoreThanHalfATurnHasItsCentreAtTheRadius()
+        ' Bulge -2 sweeps about 254 degrees clockwise from (0, 0) to (0, 10).
+        Dim cx, cy, r, js, je As Double
+        CoordinateMath.SolveArc(0, 0, 0, 10, -2, cx, cy, r, js, je)
+        Assert.Equal(r, Math.Sqrt(cx ^ 2 + cy ^ 2), 6)
+        Assert.Equal(r, Math.Sqrt(cx ^ 2 + (cy - 10) ^ 2), 6)
+    End Sub
+
+    <Theory>
+    <InlineData("-40", 49, "-60.000")>
+    <InlineData("-13", 49, "-20.000")>
+    <InlineData("-13", 51, "0.000")>
+    Public Sub StakeoutStepsOnTheIntervalGridBelowZero(ByVal zh As String, ByVal bar As Integer, ByVal stepped As String)
+        ' The road begins at -100 and has no chain break: a step from a negative chainage goes to
+        ' the next 20 m station.
+        Dim saved As Double = XysjList(1).Qd, breaks As Integer = Degrees
+        App.Show(f.TabPage15)
+        Try
+            App.Ui(Sub()
+                       XysjList(1).Qd = -100 : Degrees = 0
+                       f.TextBox21.Text = zh : f.TextBox22.Text = "0"
+                       f.HScrollBar1.Value = bar
+                   End Sub)
+            Assert.Equal(stepped, App.Ui(Function() f.TextBox21.Text))
+        Finally
+            App.Ui(Sub()
+                       XysjList(1).Qd = saved : Degrees = breaks
+                   End Sub)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ProfileInterpolatesGradesAndTheVerticalCurve()
         Dim h As Double
         Assert.True(App.Ui(Function() CurveInterpolator.TryInterpolate(ZpList, 150.0, h)))
@@ -82,6 +145,33 @@ Public Class RuleTests
                End Sub)
         Assert.Equal("K0+400.000", App.Ui(Function() f.TextBox4.Text))
         Assert.Equal("107.555", App.Ui(Function() f.TextBox6.Text))
+    End Sub
+
+    <Fact>
+    Public Sub APointBeyondARaisedOuterMarkIsMeasuredAgainstTheOuterEdge()
+        ' The left side's outermost mark raised 0.2 under a 0.2 layer. 8 m left of chainage 150 lies
+        ' beyond the 6 m side, whose edge stands at 103 - 0.135.
+        Dim n As Integer = LeftMarkCount
+        Dim h As Single = Dp.LeftHeights(n), l As Single = Dp.LeftLengths(n)
+        App.Show(f.TabPage14)
+        Try
+            App.Ui(Sub()
+                       Dp.LeftHeights(n) = 0.2 : Dp.LeftLengths(n) = 0.2
+                       f.TextBox1.Text = "3456108.187" : f.TextBox2.Text = "512103.945" : f.TextBox3.Text = "106.000"
+                       f.Button1.PerformClick()
+                       f.PictureBox2.Refresh()
+                       f.TextBox1.Text = "3456111.723" : f.TextBox2.Text = "512100.409" : f.TextBox3.Text = "104.000"
+                       f.Button1.PerformClick()
+                       f.PictureBox2.Refresh()
+                   End Sub)
+            Assert.Equal("-8.000", App.Ui(Function() f.TextBox5.Text))
+            Assert.Equal("102.865", App.Ui(Function() f.TextBox6.Text))
+            Assert.Equal("下1.135 m", App.Ui(Function() f.TextBox7.Text))
+        Finally
+            App.Ui(Sub()
+                       Dp.LeftHeights(n) = h : Dp.LeftLengths(n) = l
+                   End Sub)
+        End Try
     End Sub
 
     <Fact>

@@ -26,6 +26,15 @@ Public Class ToolTests
         Assert.Equal("上2.000m", App.Ui(Function() f.TextBox104.Text))
         Assert.Equal("45°00′00.00″", App.Ui(Function() f.TextBox103.Text))
         Dim rows As String() = App.Lines(FileSettingsData.PipelineFile)
+        ' A box that is not a number stops the save.
+        App.Ui(Sub()
+                   f.ComboBox10.Text = "P3" : f.TextBox93.Text = "100.00x"
+               End Sub)
+        Assert.Equal("数据输入错误！", App.Message(Sub() f.Button29.PerformClick()))
+        Assert.Equal(rows.Length, App.Lines(FileSettingsData.PipelineFile).Length)
+        App.Ui(Sub()
+                   f.ComboBox10.Text = "P1" : f.TextBox93.Text = "100.000"
+               End Sub)
         Assert.Contains("P1,0.000,512000.000,3456000.000,100.000", rows)
         Assert.Contains("P2,150.000,512106.066,3456106.066,103.000", rows)
         ' Another measured point, computed with Button27 and recorded with Button28.
@@ -39,6 +48,21 @@ Public Class ToolTests
         rows = App.Lines(FileSettingsData.PipelineFile)
         Assert.DoesNotContain("P1,0.000,512000.000,3456000.000,100.000", rows)
         Assert.Contains("P2,150.000,512106.066,3456106.066,103.000", rows)
+        ' With only the other end chosen and a new name typed, the first end is deleted and the
+        ' rest of the file is kept.
+        App.Ui(Sub()
+                   f.ComboBox10.Text = "P1" : f.ComboBox11.Text = "" : f.TextBox91.Text = "3456000.000" : f.TextBox92.Text = "512000.000"
+                   f.TextBox93.Text = "100.000" : f.TextBox94.Text = "0.000"
+               End Sub)
+        App.Click(f.Button29)
+        App.Ui(Sub()
+                   f.ComboBox11.SelectedItem = "P1"
+                   f.ComboBox10.SelectedIndex = -1 : f.ComboBox10.Text = "P9"
+               End Sub)
+        App.Click(f.Button38)
+        rows = App.Lines(FileSettingsData.PipelineFile)
+        Assert.Equal(New String() {"P1,0.000,512000.000,3456000.000,100.000"}, rows)
+        Assert.Equal(New String() {"P1"}, App.Ui(Function() f.ComboBox10.Items.Cast(Of String)().ToArray()))
     End Sub
 
     <Fact>
