@@ -752,7 +752,9 @@ Partial Public Class StakeoutForm
             ' x is Width/2 × Width/230. A 230 px box puts the text at 115 px and a 320 px box at
             ' about 222.6 px. y is 0, so the text sits at the top edge.
             e.Graphics.DrawString(Format(ProgressRatio, "##0") & "%", tFont, ruB, x * width_xs, 0 * hight) '在指定位置画画刷制定的文本
+            tFont.Dispose() : ruB.Dispose()
         End If
+        uTil.Dispose() : framePen.Dispose()
     End Sub
 
     Private Sub PictureBox10_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox10.Paint
@@ -782,7 +784,9 @@ Partial Public Class StakeoutForm
                 ruB = New SolidBrush(Color.SpringGreen) '数字画刷
             End If
             e.Graphics.DrawString(Format(ProgressRatioA, "##0") & "%", tFont, ruB, x * width_xs, 0 * hight) '在指定位置画画刷制定的文本
+            tFont.Dispose() : ruB.Dispose()
         End If
+        uTil.Dispose() : framePen.Dispose()
     End Sub
 
 #End Region

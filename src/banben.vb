@@ -28,7 +28,9 @@ Public Class banben
                 mysb222 = New SolidBrush(Color.SpringGreen)
             End If
             e.Graphics.DrawString(Format(ProgressRatioK, "##0") & "%", font, mysb222, X * kx, 0 * ky)
+            font.Dispose() : mysb222.Dispose()
         End If
+        mySB.Dispose() : myPen.Dispose()
     End Sub
 
 
