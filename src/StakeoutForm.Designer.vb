@@ -1,1200 +1,1609 @@
 Partial Public Class StakeoutForm
     Inherits System.Windows.Forms.Form
 
-    <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart2()
-        '
-        'TextBox12
-        '
-        Me.TextBox12.Name = "TextBox12"
-        Me.TextBox12.Size = New System.Drawing.Size(96, 21)
-        Me.TextBox12.TabIndex = 12
-        '
-        'RadioButton2
-        '
-        Me.RadioButton2.Location = New System.Drawing.Point(116, 49)
-        Me.RadioButton2.Name = "RadioButton2"
-        Me.RadioButton2.Size = New System.Drawing.Size(88, 24)
-        Me.RadioButton2.TabIndex = 11
-        Me.RadioButton2.Text = "坐标正算"
-        '
-        'RadioButton1
-        '
-        Me.RadioButton1.Location = New System.Drawing.Point(26, 50)
-        Me.RadioButton1.Name = "RadioButton1"
-        Me.RadioButton1.Size = New System.Drawing.Size(85, 24)
-        Me.RadioButton1.TabIndex = 10
-        Me.RadioButton1.Text = "坐标反算"
-        '
-        'TextBox11
-        '
-        Me.TextBox11.Location = New System.Drawing.Point(107, 26)
-        Me.TextBox11.Name = "TextBox11"
-        Me.TextBox11.Size = New System.Drawing.Size(96, 21)
-        Me.TextBox11.TabIndex = 7
-        '
-        'Label42
-        '
-        Me.Label42.Location = New System.Drawing.Point(26, 26)
-        Me.Label42.Name = "Label42"
-        Me.Label42.Size = New System.Drawing.Size(75, 21)
-        Me.Label42.Text = "测站Y坐标="
-        '
-        'TextBox10
-        '
-        Me.TextBox10.Location = New System.Drawing.Point(107, 4)
-        Me.TextBox10.Name = "TextBox10"
-        Me.TextBox10.Size = New System.Drawing.Size(96, 21)
-        Me.TextBox10.TabIndex = 6
-        '
-        'Label41
-        '
-        Me.Label41.Location = New System.Drawing.Point(26, 4)
-        Me.Label41.Name = "Label41"
-        Me.Label41.Size = New System.Drawing.Size(75, 21)
-        Me.Label41.Text = "测站X坐标="
-        '
-        'TabPage9
-        '
-        Me.TabPage9.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage9.Controls.Add(Me.TextBox55)
-        Me.TabPage9.Controls.Add(Me.Label55)
-        Me.TabPage9.Controls.Add(Me.Label48)
-        Me.TabPage9.Controls.Add(Me.Button14)
-        Me.TabPage9.Controls.Add(Me.TextBox17)
-        Me.TabPage9.Controls.Add(Me.TextBox18)
-        Me.TabPage9.Controls.Add(Me.TextBox50)
-        Me.TabPage9.Controls.Add(Me.Label49)
-        Me.TabPage9.Controls.Add(Me.Label50)
-        Me.TabPage9.Controls.Add(Me.Label51)
-        Me.TabPage9.Controls.Add(Me.Label52)
-        Me.TabPage9.Controls.Add(Me.TextBox51)
-        Me.TabPage9.Controls.Add(Me.TextBox52)
-        Me.TabPage9.Controls.Add(Me.RadioButton4)
-        Me.TabPage9.Controls.Add(Me.RadioButton3)
-        Me.TabPage9.Controls.Add(Me.TextBox53)
-        Me.TabPage9.Controls.Add(Me.Label53)
-        Me.TabPage9.Controls.Add(Me.TextBox54)
-        Me.TabPage9.Controls.Add(Me.Label54)
-        Me.TabPage9.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage9.Name = "TabPage9"
-        Me.TabPage9.Size = New System.Drawing.Size(240, 218)
-        Me.TabPage9.Text = "坐标转化"
-        '
-        'TextBox55
-        '
-        Me.TextBox55.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox55.Location = New System.Drawing.Point(118, 43)
-        Me.TextBox55.Name = "TextBox55"
-        Me.TextBox55.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox55.TabIndex = 46
-        '
-        'Label55
-        '
-        Me.Label55.Location = New System.Drawing.Point(20, 48)
-        Me.Label55.Name = "Label55"
-        Me.Label55.Size = New System.Drawing.Size(98, 20)
-        Me.Label55.Text = "起算原点桩号="
-        '
-        'Label48
-        '
-        Me.Label48.Location = New System.Drawing.Point(40, 135)
-        Me.Label48.Name = "Label48"
-        Me.Label48.Size = New System.Drawing.Size(77, 19)
-        Me.Label48.Text = "大地Y坐标="
-        '
-        'Button14
-        '
-        Me.Button14.Location = New System.Drawing.Point(138, 199)
-        Me.Button14.Name = "Button14"
-        Me.Button14.Size = New System.Drawing.Size(66, 20)
-        Me.Button14.TabIndex = 38
-        Me.Button14.Text = "计算"
-        '
-        'TextBox17
-        '
-        Me.TextBox17.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox17.Location = New System.Drawing.Point(118, 133)
-        Me.TextBox17.Name = "TextBox17"
-        Me.TextBox17.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox17.TabIndex = 37
-        '
-        'TextBox18
-        '
-        Me.TextBox18.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox18.Location = New System.Drawing.Point(118, 177)
-        Me.TextBox18.Name = "TextBox18"
-        Me.TextBox18.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox18.TabIndex = 36
-        '
-        'TextBox50
-        '
-        Me.TextBox50.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox50.Location = New System.Drawing.Point(118, 155)
-        Me.TextBox50.Name = "TextBox50"
-        Me.TextBox50.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox50.TabIndex = 35
-        '
-        'Label49
-        '
-        Me.Label49.Location = New System.Drawing.Point(40, 177)
-        Me.Label49.Name = "Label49"
-        Me.Label49.Size = New System.Drawing.Size(77, 19)
-        Me.Label49.Text = "施工坐标b="
-        '
-        'Label50
-        '
-        Me.Label50.Location = New System.Drawing.Point(40, 158)
-        Me.Label50.Name = "Label50"
-        Me.Label50.Size = New System.Drawing.Size(77, 19)
-        Me.Label50.Text = "施工坐标a="
-        '
-        'Label51
-        '
-        Me.Label51.Location = New System.Drawing.Point(40, 114)
-        Me.Label51.Name = "Label51"
-        Me.Label51.Size = New System.Drawing.Size(77, 19)
-        Me.Label51.Text = "大地X坐标="
-        '
-        'Label52
-        '
-        Me.Label52.Location = New System.Drawing.Point(20, 68)
-        Me.Label52.Name = "Label52"
-        Me.Label52.Size = New System.Drawing.Size(94, 16)
-        Me.Label52.Text = "起算方位角A="
-        '
-        'TextBox51
-        '
-        Me.TextBox51.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox51.Location = New System.Drawing.Point(118, 111)
-        Me.TextBox51.Name = "TextBox51"
-        Me.TextBox51.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox51.TabIndex = 34
-        '
-        'TextBox52
-        '
-        Me.TextBox52.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox52.Location = New System.Drawing.Point(118, 63)
-        Me.TextBox52.Name = "TextBox52"
-        Me.TextBox52.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox52.TabIndex = 33
-        '
-        'RadioButton4
-        '
-        Me.RadioButton4.Location = New System.Drawing.Point(118, 90)
-        Me.RadioButton4.Name = "RadioButton4"
-        Me.RadioButton4.Size = New System.Drawing.Size(107, 19)
-        Me.RadioButton4.TabIndex = 32
-        Me.RadioButton4.Text = "施工转化大地"
-        '
-        'RadioButton3
-        '
-        Me.RadioButton3.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.RadioButton3.Location = New System.Drawing.Point(16, 87)
-        Me.RadioButton3.Name = "RadioButton3"
-        Me.RadioButton3.Size = New System.Drawing.Size(101, 22)
-        Me.RadioButton3.TabIndex = 31
-        Me.RadioButton3.Text = "大地转化施工"
-        '
-        'TextBox53
-        '
-        Me.TextBox53.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox53.Location = New System.Drawing.Point(118, 23)
-        Me.TextBox53.Name = "TextBox53"
-        Me.TextBox53.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox53.TabIndex = 30
-        '
-        'Label53
-        '
-        Me.Label53.Location = New System.Drawing.Point(16, 26)
-        Me.Label53.Name = "Label53"
-        Me.Label53.Size = New System.Drawing.Size(104, 14)
-        Me.Label53.Text = "起算原点Y坐标="
-        '
-        'TextBox54
-        '
-        Me.TextBox54.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox54.Location = New System.Drawing.Point(118, 3)
-        Me.TextBox54.Name = "TextBox54"
-        Me.TextBox54.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox54.TabIndex = 29
-        '
-        'Label54
-        '
-        Me.Label54.Location = New System.Drawing.Point(16, 5)
-        Me.Label54.Name = "Label54"
-        Me.Label54.Size = New System.Drawing.Size(104, 17)
-        Me.Label54.Text = "起算原点X坐标="
-        '
-        'TabPage10
-        '
-        Me.TabPage10.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage10.Controls.Add(Me.Label92)
-        Me.TabPage10.Controls.Add(Me.TextBox74)
-        Me.TabPage10.Controls.Add(Me.TextBox73)
-        Me.TabPage10.Controls.Add(Me.Label91)
-        Me.TabPage10.Controls.Add(Me.Label90)
-        Me.TabPage10.Controls.Add(Me.TextBox49)
-        Me.TabPage10.Controls.Add(Me.TextBox48)
-        Me.TabPage10.Controls.Add(Me.Label89)
-        Me.TabPage10.Controls.Add(Me.Label88)
-        Me.TabPage10.Controls.Add(Me.TextBox56)
-        Me.TabPage10.Controls.Add(Me.Label56)
-        Me.TabPage10.Controls.Add(Me.Label57)
-        Me.TabPage10.Controls.Add(Me.Button17)
-        Me.TabPage10.Controls.Add(Me.TextBox57)
-        Me.TabPage10.Controls.Add(Me.TextBox58)
-        Me.TabPage10.Controls.Add(Me.TextBox59)
-        Me.TabPage10.Controls.Add(Me.Label58)
-        Me.TabPage10.Controls.Add(Me.Label59)
-        Me.TabPage10.Controls.Add(Me.Label60)
-        Me.TabPage10.Controls.Add(Me.Label61)
-        Me.TabPage10.Controls.Add(Me.TextBox60)
-        Me.TabPage10.Controls.Add(Me.TextBox61)
-        Me.TabPage10.Controls.Add(Me.TextBox62)
-        Me.TabPage10.Controls.Add(Me.Label62)
-        Me.TabPage10.Controls.Add(Me.TextBox63)
-        Me.TabPage10.Controls.Add(Me.Label63)
-        Me.TabPage10.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage10.Name = "TabPage10"
-        Me.TabPage10.Size = New System.Drawing.Size(240, 218)
-        Me.TabPage10.Text = "坐标系计算"
-        '
-        'Label92
-        '
-        Me.Label92.Location = New System.Drawing.Point(7, 89)
-        Me.Label92.Name = "Label92"
-        Me.Label92.Size = New System.Drawing.Size(226, 23)
-        '
-        'TextBox74
-        '
-        Me.TextBox74.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox74.Location = New System.Drawing.Point(172, 62)
-        Me.TextBox74.Name = "TextBox74"
-        Me.TextBox74.Size = New System.Drawing.Size(64, 19)
-        Me.TextBox74.TabIndex = 124
-        '
-        'TextBox73
-        '
-        Me.TextBox73.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox73.Location = New System.Drawing.Point(172, 42)
-        Me.TextBox73.Name = "TextBox73"
-        Me.TextBox73.Size = New System.Drawing.Size(64, 19)
-        Me.TextBox73.TabIndex = 123
-        '
-        'Label91
-        '
-        Me.Label91.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label91.Location = New System.Drawing.Point(132, 64)
-        Me.Label91.Name = "Label91"
-        Me.Label91.Size = New System.Drawing.Size(47, 18)
-        Me.Label91.Text = "施工b2"
-        '
-        'Label90
-        '
-        Me.Label90.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label90.Location = New System.Drawing.Point(132, 44)
-        Me.Label90.Name = "Label90"
-        Me.Label90.Size = New System.Drawing.Size(47, 18)
-        Me.Label90.Text = "施工a2"
-        '
-        'TextBox49
-        '
-        Me.TextBox49.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox49.Location = New System.Drawing.Point(54, 62)
-        Me.TextBox49.Name = "TextBox49"
-        Me.TextBox49.Size = New System.Drawing.Size(77, 19)
-        Me.TextBox49.TabIndex = 122
-        '
-        'TextBox48
-        '
-        Me.TextBox48.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox48.Location = New System.Drawing.Point(54, 42)
-        Me.TextBox48.Name = "TextBox48"
-        Me.TextBox48.Size = New System.Drawing.Size(77, 19)
-        Me.TextBox48.TabIndex = 121
-        '
-        'Label89
-        '
-        Me.Label89.Location = New System.Drawing.Point(1, 66)
-        Me.Label89.Name = "Label89"
-        Me.Label89.Size = New System.Drawing.Size(60, 19)
-        Me.Label89.Text = "大地Y2="
-        '
-        'Label88
-        '
-        Me.Label88.Location = New System.Drawing.Point(1, 45)
-        Me.Label88.Name = "Label88"
-        Me.Label88.Size = New System.Drawing.Size(60, 19)
-        Me.Label88.Text = "大地X2="
-        '
-        'TextBox56
-        '
-        Me.TextBox56.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox56.Location = New System.Drawing.Point(172, 2)
-        Me.TextBox56.Name = "TextBox56"
-        Me.TextBox56.Size = New System.Drawing.Size(64, 19)
-        Me.TextBox56.TabIndex = 120
-        '
-        'Label56
-        '
-        Me.Label56.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label56.Location = New System.Drawing.Point(132, 4)
-        Me.Label56.Name = "Label56"
-        Me.Label56.Size = New System.Drawing.Size(47, 18)
-        Me.Label56.Text = "施工a1"
-        '
-        'Label57
-        '
-        Me.Label57.Location = New System.Drawing.Point(15, 136)
-        Me.Label57.Name = "Label57"
-        Me.Label57.Size = New System.Drawing.Size(103, 17)
-        Me.Label57.Text = "起算原点Y坐标="
-        '
-        'Button17
-        '
-        Me.Button17.Location = New System.Drawing.Point(130, 200)
-        Me.Button17.Name = "Button17"
-        Me.Button17.Size = New System.Drawing.Size(66, 19)
-        Me.Button17.TabIndex = 119
-        Me.Button17.Text = "计算"
-        '
-        'TextBox57
-        '
-        Me.TextBox57.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox57.Location = New System.Drawing.Point(118, 136)
-        Me.TextBox57.Name = "TextBox57"
-        Me.TextBox57.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox57.TabIndex = 118
-        '
-        'TextBox58
-        '
-        Me.TextBox58.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox58.Location = New System.Drawing.Point(118, 178)
-        Me.TextBox58.Name = "TextBox58"
-        Me.TextBox58.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox58.TabIndex = 117
-        '
-        'TextBox59
-        '
-        Me.TextBox59.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox59.Location = New System.Drawing.Point(118, 157)
-        Me.TextBox59.Name = "TextBox59"
-        Me.TextBox59.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox59.TabIndex = 116
-        '
-        'Label58
-        '
-        Me.Label58.Location = New System.Drawing.Point(33, 180)
-        Me.Label58.Name = "Label58"
-        Me.Label58.Size = New System.Drawing.Size(91, 17)
-        Me.Label58.Text = "方位角显示="
-        '
-        'Label59
-        '
-        Me.Label59.Location = New System.Drawing.Point(27, 157)
-        Me.Label59.Name = "Label59"
-        Me.Label59.Size = New System.Drawing.Size(91, 18)
-        Me.Label59.Text = "起算方位角A="
-        '
-        'Label60
-        '
-        Me.Label60.Location = New System.Drawing.Point(15, 115)
-        Me.Label60.Name = "Label60"
-        Me.Label60.Size = New System.Drawing.Size(103, 19)
-        Me.Label60.Text = "起算原点X坐标="
-        '
-        'Label61
-        '
-        Me.Label61.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label61.Location = New System.Drawing.Point(132, 23)
-        Me.Label61.Name = "Label61"
-        Me.Label61.Size = New System.Drawing.Size(40, 18)
-        Me.Label61.Text = "施工b1"
-        '
-        'TextBox60
-        '
-        Me.TextBox60.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox60.Location = New System.Drawing.Point(118, 115)
-        Me.TextBox60.Name = "TextBox60"
-        Me.TextBox60.Size = New System.Drawing.Size(96, 19)
-        Me.TextBox60.TabIndex = 115
-        '
-        'TextBox61
-        '
-        Me.TextBox61.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox61.Location = New System.Drawing.Point(172, 22)
-        Me.TextBox61.Name = "TextBox61"
-        Me.TextBox61.Size = New System.Drawing.Size(64, 19)
-        Me.TextBox61.TabIndex = 114
-        '
-        'TextBox62
-        '
-        Me.TextBox62.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox62.Location = New System.Drawing.Point(54, 22)
-        Me.TextBox62.Name = "TextBox62"
-        Me.TextBox62.Size = New System.Drawing.Size(77, 19)
-        Me.TextBox62.TabIndex = 113
-        '
-        'Label62
-        '
-        Me.Label62.Location = New System.Drawing.Point(1, 24)
-        Me.Label62.Name = "Label62"
-        Me.Label62.Size = New System.Drawing.Size(62, 19)
-        Me.Label62.Text = "大地Y1="
-        '
-        'TextBox63
-        '
-        Me.TextBox63.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox63.Location = New System.Drawing.Point(54, 2)
-        Me.TextBox63.Name = "TextBox63"
-        Me.TextBox63.Size = New System.Drawing.Size(77, 19)
-        Me.TextBox63.TabIndex = 112
-        '
-        'Label63
-        '
-        Me.Label63.Location = New System.Drawing.Point(1, 3)
-        Me.Label63.Name = "Label63"
-        Me.Label63.Size = New System.Drawing.Size(63, 19)
-        Me.Label63.Text = "大地X1="
-        '
-        'TabPage3
-        '
-        Me.TabPage3.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage3.Controls.Add(Me.TabControl4)
-        Me.TabPage3.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage3.Name = "TabPage3"
-        Me.TabPage3.Size = New System.Drawing.Size(248, 242)
-        Me.TabPage3.Text = "参数"
-        '
-        'TabControl4
-        '
-        Me.TabControl4.Anchor = CType(((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-                    Or System.Windows.Forms.AnchorStyles.Left) _
-                    Or System.Windows.Forms.AnchorStyles.Right)), System.Windows.Forms.AnchorStyles)
-        Me.TabControl4.Controls.Add(Me.TabPage11)
-        Me.TabControl4.Controls.Add(Me.TabPage12)
-        Me.TabControl4.Controls.Add(Me.TabPage19)
-        Me.TabControl4.Controls.Add(Me.TabPage13)
-        Me.TabControl4.Dock = System.Windows.Forms.DockStyle.None
-        Me.TabControl4.Location = New System.Drawing.Point(0, 0)
-        Me.TabControl4.Name = "TabControl4"
-        Me.TabControl4.SelectedIndex = 0
-        Me.TabControl4.Size = New System.Drawing.Size(248, 244)
-        Me.TabControl4.TabIndex = 0
-        '
-        'TabPage11
-        '
-        Me.TabPage11.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage11.Controls.Add(Me.Label29)
-        Me.TabPage11.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage11.Name = "TabPage11"
-        Me.TabPage11.Size = New System.Drawing.Size(248, 221)
-        Me.TabPage11.Text = "平面线元"
-        '
-        'Label29
-        '
-        Me.Label29.Location = New System.Drawing.Point(17, 30)
-        Me.Label29.Name = "Label29"
-        Me.Label29.Size = New System.Drawing.Size(206, 115)
-        Me.Label29.Text = "    请首先安装道路分析内业版软件《道路断面CAD分析》，在平面纵坡线路-交点录入里使" & _
-            "用交点法录入，如果线性复杂含有匝道等复杂曲线，请使用线元匝道-线元数据编辑录入，录入完毕，" & _
-            "保存后退出，拷贝项目文件夹到掌上电脑运行程序目录下。"
-        '
-        'TabPage12
-        '
-        Me.TabPage12.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage12.Controls.Add(Me.Label85)
-        Me.TabPage12.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage12.Name = "TabPage12"
-        Me.TabPage12.Size = New System.Drawing.Size(240, 218)
-        Me.TabPage12.Text = "纵坡"
-        '
-        'Label85
-        '
-        Me.Label85.Location = New System.Drawing.Point(19, 25)
-        Me.Label85.Name = "Label85"
-        Me.Label85.Size = New System.Drawing.Size(200, 97)
-        Me.Label85.Text = " 请首先安装道路分析内业版软件《道路断面CAD分析》，在平面纵坡线路---纵坡录入里录入" & _
-            "纵坡参数，录入完毕，保存后退出，拷贝项目文件夹到掌上电脑运行程序目录下。"
-        '
-        'TabPage19
-        '
-        Me.TabPage19.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage19.Controls.Add(Me.Label86)
-        Me.TabPage19.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage19.Name = "TabPage19"
-        Me.TabPage19.Size = New System.Drawing.Size(240, 218)
-        Me.TabPage19.Text = "断链"
-        '
-        'Label86
-        '
-        Me.Label86.Location = New System.Drawing.Point(18, 27)
-        Me.Label86.Name = "Label86"
-        Me.Label86.Size = New System.Drawing.Size(195, 108)
-        Me.Label86.Text = "请首先安装道路分析内业版软件《道路断面CAD分析》，在项目管理---断链文件编辑里录" & _
-            "入断链参数，断链数量不限，录入完毕，保存后退出，拷贝项目文件夹到掌上电脑运行程序目录下。"
-        '
-        'TabPage13
-        '
-        Me.TabPage13.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage13.Controls.Add(Me.Label87)
-        Me.TabPage13.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage13.Name = "TabPage13"
-        Me.TabPage13.Size = New System.Drawing.Size(240, 218)
-        Me.TabPage13.Text = "隧道参数"
-        '
-        'Label87
-        '
-        Me.Label87.Location = New System.Drawing.Point(17, 24)
-        Me.Label87.Name = "Label87"
-        Me.Label87.Size = New System.Drawing.Size(206, 175)
-        Me.Label87.Text = " 请首先安装道路分析内业版软件《道路断面CAD分析》，在隧道批量成图---设计断面录入" & _
-            "里录入设计开挖断面参数，录入方式为图形录入，点击保存，软件会自动分析CAD图形文件，保存分析数据结" & _
-            "果到项目文件下面，保存后退出，拷贝项目文件夹到掌上电脑运行程序目录下,就完成设计断面编辑。"
-        '
-        'TabPage4
-        '
-        Me.TabPage4.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage4.Controls.Add(Me.TabControl5)
-        Me.TabPage4.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage4.Name = "TabPage4"
-        Me.TabPage4.Size = New System.Drawing.Size(256, 245)
-        Me.TabPage4.Text = "分析计算"
-        '
-        'TabControl5
-        '
-        Me.TabControl5.Anchor = CType(((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-                    Or System.Windows.Forms.AnchorStyles.Left) _
-                    Or System.Windows.Forms.AnchorStyles.Right)), System.Windows.Forms.AnchorStyles)
-        Me.TabControl5.Controls.Add(Me.TabPage14)
-        Me.TabControl5.Controls.Add(Me.TabPage15)
-        Me.TabControl5.Controls.Add(Me.TabPage16)
-        Me.TabControl5.Controls.Add(Me.TabPage17)
-        Me.TabControl5.Controls.Add(Me.TabPage18)
-        Me.TabControl5.Dock = System.Windows.Forms.DockStyle.None
-        Me.TabControl5.Location = New System.Drawing.Point(0, 0)
-        Me.TabControl5.Name = "TabControl5"
-        Me.TabControl5.SelectedIndex = 0
-        Me.TabControl5.Size = New System.Drawing.Size(256, 247)
-        Me.TabControl5.TabIndex = 0
-        '
-        'TabPage14
-        '
-        Me.TabPage14.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage14.Controls.Add(Me.TextBox150)
-        Me.TabPage14.Controls.Add(Me.Label160)
-        Me.TabPage14.Controls.Add(Me.TextBox90)
-        Me.TabPage14.Controls.Add(Me.CheckBox1)
-        Me.TabPage14.Controls.Add(Me.PictureBox2)
-        Me.TabPage14.Controls.Add(Me.TextBox9)
-        Me.TabPage14.Controls.Add(Me.TextBox8)
-        Me.TabPage14.Controls.Add(Me.TextBox7)
-        Me.TabPage14.Controls.Add(Me.TextBox6)
-        Me.TabPage14.Controls.Add(Me.TextBox3)
-        Me.TabPage14.Controls.Add(Me.TextBox5)
-        Me.TabPage14.Controls.Add(Me.TextBox4)
-        Me.TabPage14.Controls.Add(Me.TextBox2)
-        Me.TabPage14.Controls.Add(Me.TextBox1)
-        Me.TabPage14.Controls.Add(Me.Label9)
-        Me.TabPage14.Controls.Add(Me.Label8)
-        Me.TabPage14.Controls.Add(Me.Label7)
-        Me.TabPage14.Controls.Add(Me.Label6)
-        Me.TabPage14.Controls.Add(Me.Label5)
-        Me.TabPage14.Controls.Add(Me.Button3)
-        Me.TabPage14.Controls.Add(Me.Button2)
-        Me.TabPage14.Controls.Add(Me.Label4)
-        Me.TabPage14.Controls.Add(Me.Label3)
-        Me.TabPage14.Controls.Add(Me.Button1)
-        Me.TabPage14.Controls.Add(Me.Label2)
-        Me.TabPage14.Controls.Add(Me.Label1)
-        Me.TabPage14.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage14.Name = "TabPage14"
-        Me.TabPage14.Size = New System.Drawing.Size(256, 224)
-        Me.TabPage14.Text = "测量"
-        '
-        'TextBox150
-        '
-        Me.TextBox150.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox150.Location = New System.Drawing.Point(131, 22)
-        Me.TextBox150.Name = "TextBox150"
-        Me.TextBox150.Size = New System.Drawing.Size(40, 19)
-        Me.TextBox150.TabIndex = 73
-        '
-        'Label160
-        '
-        Me.Label160.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label160.Location = New System.Drawing.Point(116, 24)
-        Me.Label160.Name = "Label160"
-        Me.Label160.Size = New System.Drawing.Size(19, 13)
-        Me.Label160.Text = "中"
-        '
-        'TextBox90
-        '
-        Me.TextBox90.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox90.Location = New System.Drawing.Point(187, 62)
-        Me.TextBox90.Name = "TextBox90"
-        Me.TextBox90.Size = New System.Drawing.Size(50, 19)
-        Me.TextBox90.TabIndex = 46
-        '
-        'CheckBox1
-        '
-        Me.CheckBox1.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.CheckBox1.ForeColor = System.Drawing.Color.Red
-        Me.CheckBox1.Location = New System.Drawing.Point(124, 62)
-        Me.CheckBox1.Name = "CheckBox1"
-        Me.CheckBox1.Size = New System.Drawing.Size(65, 19)
-        Me.CheckBox1.TabIndex = 45
-        Me.CheckBox1.Text = "结构层"
-        '
-        'PictureBox2
-        '
-        Me.PictureBox2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-                    Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.PictureBox2.Location = New System.Drawing.Point(40, 102)
-        Me.PictureBox2.Name = "PictureBox2"
-        Me.PictureBox2.Size = New System.Drawing.Size(197, 122)
-        '
-        'TextBox9
-        '
-        Me.TextBox9.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox9.Location = New System.Drawing.Point(27, 82)
-        Me.TextBox9.Name = "TextBox9"
-        Me.TextBox9.Size = New System.Drawing.Size(95, 19)
-        Me.TextBox9.TabIndex = 25
-        Me.TextBox9.TabStop = False
-        '
-        'TextBox8
-        '
-        Me.TextBox8.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox8.Location = New System.Drawing.Point(42, 62)
-        Me.TextBox8.Name = "TextBox8"
-        Me.TextBox8.Size = New System.Drawing.Size(80, 19)
-        Me.TextBox8.TabIndex = 26
-        Me.TextBox8.TabStop = False
-        '
-        'TextBox7
-        '
-        Me.TextBox7.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox7.Location = New System.Drawing.Point(156, 82)
-        Me.TextBox7.Name = "TextBox7"
-        Me.TextBox7.Size = New System.Drawing.Size(81, 19)
-        Me.TextBox7.TabIndex = 27
-        Me.TextBox7.TabStop = False
-        '
-        'TextBox6
-        '
-        Me.TextBox6.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox6.Location = New System.Drawing.Point(154, 42)
-        Me.TextBox6.Name = "TextBox6"
-        Me.TextBox6.Size = New System.Drawing.Size(83, 19)
-        Me.TextBox6.TabIndex = 28
-        Me.TextBox6.TabStop = False
-        '
-        'TextBox3
-        '
-        Me.TextBox3.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox3.Location = New System.Drawing.Point(27, 42)
-        Me.TextBox3.Name = "TextBox3"
-        Me.TextBox3.Size = New System.Drawing.Size(89, 19)
-        Me.TextBox3.TabIndex = 29
-        '
-        'TextBox5
-        '
-        Me.TextBox5.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox5.Location = New System.Drawing.Point(197, 22)
-        Me.TextBox5.Name = "TextBox5"
-        Me.TextBox5.Size = New System.Drawing.Size(40, 19)
-        Me.TextBox5.TabIndex = 32
-        Me.TextBox5.TabStop = False
-        '
-        'TextBox4
-        '
-        Me.TextBox4.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox4.Location = New System.Drawing.Point(144, 2)
-        Me.TextBox4.Name = "TextBox4"
-        Me.TextBox4.Size = New System.Drawing.Size(93, 19)
-        Me.TextBox4.TabIndex = 33
-        Me.TextBox4.TabStop = False
-        '
-        'TextBox2
-        '
-        Me.TextBox2.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox2.Location = New System.Drawing.Point(27, 22)
-        Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(89, 19)
-        Me.TextBox2.TabIndex = 34
-        '
-        'TextBox1
-        '
-        Me.TextBox1.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox1.Location = New System.Drawing.Point(27, 2)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(89, 19)
-        Me.TextBox1.TabIndex = 35
-        '
-        'Label9
-        '
-        Me.Label9.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label9.Location = New System.Drawing.Point(1, 86)
-        Me.Label9.Name = "Label9"
-        Me.Label9.Size = New System.Drawing.Size(34, 19)
-        Me.Label9.Text = "特征"
-        '
-        'Label8
-        '
-        Me.Label8.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label8.Location = New System.Drawing.Point(2, 64)
-        Me.Label8.Name = "Label8"
-        Me.Label8.Size = New System.Drawing.Size(56, 19)
-        Me.Label8.Text = "切向角"
-        '
-        'Label7
-        '
-        Me.Label7.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label7.ForeColor = System.Drawing.Color.Red
-        Me.Label7.Location = New System.Drawing.Point(122, 86)
-        Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(36, 19)
-        Me.Label7.Text = "垂直h"
-        '
-        'Label6
-        '
-        Me.Label6.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label6.Location = New System.Drawing.Point(115, 44)
-        Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(40, 15)
-        Me.Label6.Text = "设计高"
-        '
-        'Label5
-        '
-        Me.Label5.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label5.Location = New System.Drawing.Point(8, 46)
-        Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(29, 19)
-        Me.Label5.Text = "H="
-        '
-        'Button3
-        '
-        Me.Button3.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Button3.Location = New System.Drawing.Point(1, 183)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(38, 22)
-        Me.Button3.TabIndex = 30
-        Me.Button3.Text = "记录"
-        '
-        'Button2
-        '
-        Me.Button2.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Button2.Location = New System.Drawing.Point(1, 121)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(38, 22)
-        Me.Button2.TabIndex = 31
-        Me.Button2.Text = "测量"
-        '
-        'Label4
-        '
-        Me.Label4.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label4.Location = New System.Drawing.Point(171, 24)
-        Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(36, 19)
-        Me.Label4.Text = "距中"
-        '
-        'Label3
-        '
-        Me.Label3.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label3.Location = New System.Drawing.Point(117, 7)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(53, 19)
-        Me.Label3.Text = "里程"
-        '
-        'Button1
-        '
-        Me.Button1.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Button1.Location = New System.Drawing.Point(1, 152)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(38, 22)
-        Me.Button1.TabIndex = 38
-        Me.Button1.Text = "计算"
-        '
-        'Label2
-        '
-        Me.Label2.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label2.Location = New System.Drawing.Point(9, 26)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(29, 14)
-        Me.Label2.Text = "Y="
-        '
-        'Label1
-        '
-        Me.Label1.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label1.Location = New System.Drawing.Point(9, 7)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(29, 19)
-        Me.Label1.Text = "X="
-        '
-        'TabPage15
-        '
-        Me.TabPage15.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage15.Controls.Add(Me.TextBox147)
-        Me.TabPage15.Controls.Add(Me.Label156)
-        Me.TabPage15.Controls.Add(Me.TextBox148)
-        Me.TabPage15.Controls.Add(Me.CheckBox5)
-        Me.TabPage15.Controls.Add(Me.ComboBox13)
-        Me.TabPage15.Controls.Add(Me.HScrollBar1)
-        Me.TabPage15.Controls.Add(Me.Label155)
-        Me.TabPage15.Controls.Add(Me.PictureBox4)
-        Me.TabPage15.Controls.Add(Me.TextBox28)
-        Me.TabPage15.Controls.Add(Me.TextBox29)
-        Me.TabPage15.Controls.Add(Me.TextBox27)
-        Me.TabPage15.Controls.Add(Me.TextBox26)
-        Me.TabPage15.Controls.Add(Me.TextBox30)
-        Me.TabPage15.Controls.Add(Me.TextBox25)
-        Me.TabPage15.Controls.Add(Me.TextBox22)
-        Me.TabPage15.Controls.Add(Me.TextBox21)
-        Me.TabPage15.Controls.Add(Me.TextBox24)
-        Me.TabPage15.Controls.Add(Me.TextBox23)
-        Me.TabPage15.Controls.Add(Me.Label39)
-        Me.TabPage15.Controls.Add(Me.Label10)
-        Me.TabPage15.Controls.Add(Me.Label11)
-        Me.TabPage15.Controls.Add(Me.Label12)
-        Me.TabPage15.Controls.Add(Me.Label13)
-        Me.TabPage15.Controls.Add(Me.Label14)
-        Me.TabPage15.Controls.Add(Me.Button4)
-        Me.TabPage15.Controls.Add(Me.Button5)
-        Me.TabPage15.Controls.Add(Me.Label15)
-        Me.TabPage15.Controls.Add(Me.Label16)
-        Me.TabPage15.Controls.Add(Me.Button6)
-        Me.TabPage15.Controls.Add(Me.Label17)
-        Me.TabPage15.Controls.Add(Me.Label18)
-        Me.TabPage15.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage15.Name = "TabPage15"
-        Me.TabPage15.Size = New System.Drawing.Size(248, 221)
-        Me.TabPage15.Text = "放样"
-        '
-        'TextBox147
-        '
-        Me.TextBox147.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox147.Location = New System.Drawing.Point(125, 23)
-        Me.TextBox147.Name = "TextBox147"
-        Me.TextBox147.Size = New System.Drawing.Size(44, 19)
-        Me.TextBox147.TabIndex = 76
-        '
-        'Label156
-        '
-        Me.Label156.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label156.Location = New System.Drawing.Point(112, 25)
-        Me.Label156.Name = "Label156"
-        Me.Label156.Size = New System.Drawing.Size(23, 13)
-        Me.Label156.Text = "x="
-        '
-        'TextBox148
-        '
-        Me.TextBox148.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox148.Location = New System.Drawing.Point(49, 23)
-        Me.TextBox148.Name = "TextBox148"
-        Me.TextBox148.Size = New System.Drawing.Size(63, 19)
-        Me.TextBox148.TabIndex = 73
-        '
-        'CheckBox5
-        '
-        Me.CheckBox5.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.CheckBox5.Location = New System.Drawing.Point(1, 25)
-        Me.CheckBox5.Name = "CheckBox5"
-        Me.CheckBox5.Size = New System.Drawing.Size(56, 17)
-        Me.CheckBox5.TabIndex = 72
-        Me.CheckBox5.Text = "斜交"
-        '
-        'ComboBox13
-        '
-        Me.ComboBox13.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.ComboBox13.Location = New System.Drawing.Point(132, 2)
-        Me.ComboBox13.Name = "ComboBox13"
-        Me.ComboBox13.Size = New System.Drawing.Size(57, 20)
-        Me.ComboBox13.TabIndex = 70
-        '
-        'HScrollBar1
-        '
-        Me.HScrollBar1.Location = New System.Drawing.Point(192, 2)
-        Me.HScrollBar1.Name = "HScrollBar1"
-        Me.HScrollBar1.Size = New System.Drawing.Size(47, 20)
-        Me.HScrollBar1.TabIndex = 69
-        '
-        'Label155
-        '
-        Me.Label155.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label155.Location = New System.Drawing.Point(105, 5)
-        Me.Label155.Name = "Label155"
-        Me.Label155.Size = New System.Drawing.Size(31, 13)
-        Me.Label155.Text = "间距"
-        '
-        'PictureBox4
-        '
-        Me.PictureBox4.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-                    Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.PictureBox4.Location = New System.Drawing.Point(41, 125)
-        Me.PictureBox4.Name = "PictureBox4"
-        Me.PictureBox4.Size = New System.Drawing.Size(196, 94)
-        '
-        'TextBox28
-        '
-        Me.TextBox28.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox28.Location = New System.Drawing.Point(27, 103)
-        Me.TextBox28.Name = "TextBox28"
-        Me.TextBox28.Size = New System.Drawing.Size(78, 19)
-        Me.TextBox28.TabIndex = 34
-        Me.TextBox28.TabStop = False
-        '
-        'TextBox29
-        '
-        Me.TextBox29.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox29.Location = New System.Drawing.Point(134, 103)
-        Me.TextBox29.Name = "TextBox29"
-        Me.TextBox29.Size = New System.Drawing.Size(105, 19)
-        Me.TextBox29.TabIndex = 37
-        Me.TextBox29.TabStop = False
-        '
-        'TextBox27
-        '
-        Me.TextBox27.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox27.Location = New System.Drawing.Point(147, 83)
-        Me.TextBox27.Name = "TextBox27"
-        Me.TextBox27.Size = New System.Drawing.Size(92, 19)
-        Me.TextBox27.TabIndex = 38
-        Me.TextBox27.TabStop = False
-        '
-        'TextBox26
-        '
-        Me.TextBox26.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox26.Location = New System.Drawing.Point(27, 83)
-        Me.TextBox26.Name = "TextBox26"
-        Me.TextBox26.Size = New System.Drawing.Size(78, 19)
-        Me.TextBox26.TabIndex = 39
-        Me.TextBox26.TabStop = False
-        '
-        'TextBox30
-        '
-        Me.TextBox30.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox30.Location = New System.Drawing.Point(147, 63)
-        Me.TextBox30.Name = "TextBox30"
-        Me.TextBox30.Size = New System.Drawing.Size(92, 19)
-        Me.TextBox30.TabIndex = 40
-        Me.TextBox30.TabStop = False
-        '
-        'TextBox25
-        '
-        Me.TextBox25.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox25.Location = New System.Drawing.Point(27, 63)
-        Me.TextBox25.Name = "TextBox25"
-        Me.TextBox25.Size = New System.Drawing.Size(78, 19)
-        Me.TextBox25.TabIndex = 41
-        Me.TextBox25.TabStop = False
-        '
-        'TextBox22
-        '
-        Me.TextBox22.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox22.Location = New System.Drawing.Point(194, 23)
-        Me.TextBox22.Name = "TextBox22"
-        Me.TextBox22.Size = New System.Drawing.Size(45, 19)
-        Me.TextBox22.TabIndex = 44
-        '
-        'TextBox21
-        '
-        Me.TextBox21.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox21.Location = New System.Drawing.Point(30, 2)
-        Me.TextBox21.Name = "TextBox21"
-        Me.TextBox21.Size = New System.Drawing.Size(75, 19)
-        Me.TextBox21.TabIndex = 45
-        '
-        'TextBox24
-        '
-        Me.TextBox24.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox24.Location = New System.Drawing.Point(159, 43)
-        Me.TextBox24.Name = "TextBox24"
-        Me.TextBox24.Size = New System.Drawing.Size(80, 19)
-        Me.TextBox24.TabIndex = 46
-        Me.TextBox24.TabStop = False
-        '
-        'TextBox23
-        '
-        Me.TextBox23.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox23.Location = New System.Drawing.Point(40, 43)
-        Me.TextBox23.Name = "TextBox23"
-        Me.TextBox23.Size = New System.Drawing.Size(79, 19)
-        Me.TextBox23.TabIndex = 47
-        Me.TextBox23.TabStop = False
-        '
-        'Label39
-        '
-        Me.Label39.Location = New System.Drawing.Point(9, 107)
-        Me.Label39.Name = "Label39"
-        Me.Label39.Size = New System.Drawing.Size(24, 15)
-        Me.Label39.Text = "H="
-        '
-        'Label10
-        '
-        Me.Label10.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label10.Location = New System.Drawing.Point(106, 107)
-        Me.Label10.Name = "Label10"
-        Me.Label10.Size = New System.Drawing.Size(29, 16)
-        Me.Label10.Text = "特征"
-        '
-        'Label11
-        '
-        Me.Label11.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label11.Location = New System.Drawing.Point(108, 87)
-        Me.Label11.Name = "Label11"
-        Me.Label11.Size = New System.Drawing.Size(47, 15)
-        Me.Label11.Text = "切向角"
-        '
-        'Label12
-        '
-        Me.Label12.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label12.Location = New System.Drawing.Point(9, 87)
-        Me.Label12.Name = "Label12"
-        Me.Label12.Size = New System.Drawing.Size(24, 15)
-        Me.Label12.Text = "Y="
-        '
-        'Label13
-        '
-        Me.Label13.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label13.Location = New System.Drawing.Point(108, 65)
-        Me.Label13.Name = "Label13"
-        Me.Label13.Size = New System.Drawing.Size(45, 19)
-        Me.Label13.Text = "设计高"
-        '
-        'Label14
-        '
-        Me.Label14.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label14.Location = New System.Drawing.Point(9, 67)
-        Me.Label14.Name = "Label14"
-        Me.Label14.Size = New System.Drawing.Size(24, 15)
-        Me.Label14.Text = "X="
-        '
-        'Button4
-        '
-        Me.Button4.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Button4.Location = New System.Drawing.Point(2, 191)
-        Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(38, 22)
-        Me.Button4.TabIndex = 42
-        Me.Button4.Text = "记录"
-        '
-        'Button5
-        '
-        Me.Button5.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Button5.Location = New System.Drawing.Point(2, 131)
-        Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(38, 22)
-        Me.Button5.TabIndex = 43
-        Me.Button5.Text = "测量"
-        '
-        'Label15
-        '
-        Me.Label15.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label15.Location = New System.Drawing.Point(169, 25)
-        Me.Label15.Name = "Label15"
-        Me.Label15.Size = New System.Drawing.Size(33, 15)
-        Me.Label15.Text = "距中"
-        '
-        'Label16
-        '
-        Me.Label16.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label16.Location = New System.Drawing.Point(2, 4)
-        Me.Label16.Name = "Label16"
-        Me.Label16.Size = New System.Drawing.Size(44, 14)
-        Me.Label16.Text = "里程"
-        '
-        'Button6
-        '
-        Me.Button6.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Button6.Location = New System.Drawing.Point(2, 161)
-        Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(38, 22)
-        Me.Button6.TabIndex = 50
-        Me.Button6.Text = "计算"
-        '
-        'Label17
-        '
-        Me.Label17.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label17.ForeColor = System.Drawing.Color.Red
-        Me.Label17.Location = New System.Drawing.Point(125, 47)
-        Me.Label17.Name = "Label17"
-        Me.Label17.Size = New System.Drawing.Size(38, 14)
-        Me.Label17.Text = "距离="
-        '
-        'Label18
-        '
-        Me.Label18.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Label18.ForeColor = System.Drawing.Color.Red
-        Me.Label18.Location = New System.Drawing.Point(3, 47)
-        Me.Label18.Name = "Label18"
-        Me.Label18.Size = New System.Drawing.Size(45, 19)
-        Me.Label18.Text = "方位角"
-        '
-        'TabPage16
-        '
-        Me.TabPage16.BackColor = System.Drawing.Color.AliceBlue
-        Me.TabPage16.Controls.Add(Me.PictureBox3)
-        Me.TabPage16.Controls.Add(Me.TextBox35)
-        Me.TabPage16.Controls.Add(Me.TextBox40)
-        Me.TabPage16.Controls.Add(Me.TextBox39)
-        Me.TabPage16.Controls.Add(Me.TextBox38)
-        Me.TabPage16.Controls.Add(Me.TextBox37)
-        Me.TabPage16.Controls.Add(Me.TextBox34)
-        Me.TabPage16.Controls.Add(Me.TextBox36)
-        Me.TabPage16.Controls.Add(Me.TextBox31)
-        Me.TabPage16.Controls.Add(Me.TextBox33)
-        Me.TabPage16.Controls.Add(Me.TextBox32)
-        Me.TabPage16.Controls.Add(Me.Label40)
-        Me.TabPage16.Controls.Add(Me.Label19)
-        Me.TabPage16.Controls.Add(Me.Label20)
-        Me.TabPage16.Controls.Add(Me.Label21)
-        Me.TabPage16.Controls.Add(Me.Label22)
-        Me.TabPage16.Controls.Add(Me.Label23)
-        Me.TabPage16.Controls.Add(Me.Button7)
-        Me.TabPage16.Controls.Add(Me.Button8)
-        Me.TabPage16.Controls.Add(Me.Label24)
-        Me.TabPage16.Controls.Add(Me.Label25)
-        Me.TabPage16.Controls.Add(Me.Button9)
-        Me.TabPage16.Controls.Add(Me.Label26)
-        Me.TabPage16.Controls.Add(Me.Label27)
-        Me.TabPage16.Location = New System.Drawing.Point(0, 0)
-        Me.TabPage16.Name = "TabPage16"
-        Me.TabPage16.Size = New System.Drawing.Size(256, 224)
-        Me.TabPage16.Text = "断面"
-        '
-        'PictureBox3
-        '
-        Me.PictureBox3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-                    Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.PictureBox3.Location = New System.Drawing.Point(42, 125)
-        Me.PictureBox3.Name = "PictureBox3"
-        Me.PictureBox3.Size = New System.Drawing.Size(195, 99)
-        '
-        'TextBox35
-        '
-        Me.TextBox35.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox35.Location = New System.Drawing.Point(163, 23)
-        Me.TextBox35.Name = "TextBox35"
-        Me.TextBox35.Size = New System.Drawing.Size(74, 19)
-        Me.TextBox35.TabIndex = 28
-        Me.TextBox35.TabStop = False
-        '
-        'TextBox40
-        '
-        Me.TextBox40.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox40.Location = New System.Drawing.Point(153, 83)
-        Me.TextBox40.Name = "TextBox40"
-        Me.TextBox40.Size = New System.Drawing.Size(84, 19)
-        Me.TextBox40.TabIndex = 29
-        Me.TextBox40.TabStop = False
-        '
-        'TextBox39
-        '
-        Me.TextBox39.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.TextBox39.Location = New System.Drawing.Point(42, 103)
-        Me.TextBox39.Name = "TextBox39"
-    End Sub
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents Button12 As System.Windows.Forms.Button
+    Friend WithEvents Button26 As System.Windows.Forms.Button
+    Friend WithEvents Button27 As System.Windows.Forms.Button
+    Friend WithEvents Button28 As System.Windows.Forms.Button
+    Friend WithEvents Button30 As System.Windows.Forms.Button
+    Friend WithEvents Button31 As System.Windows.Forms.Button
+    Friend WithEvents Button32 As System.Windows.Forms.Button
+    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label109 As System.Windows.Forms.Label
+    Friend WithEvents Label110 As System.Windows.Forms.Label
+    Friend WithEvents Label111 As System.Windows.Forms.Label
+    Friend WithEvents Label112 As System.Windows.Forms.Label
+    Friend WithEvents Label113 As System.Windows.Forms.Label
+    Friend WithEvents Label114 As System.Windows.Forms.Label
+    Friend WithEvents Label115 As System.Windows.Forms.Label
+    Friend WithEvents Label116 As System.Windows.Forms.Label
+    Friend WithEvents Label118 As System.Windows.Forms.Label
+    Friend WithEvents Label119 As System.Windows.Forms.Label
+    Friend WithEvents Label120 As System.Windows.Forms.Label
+    Friend WithEvents Label121 As System.Windows.Forms.Label
+    Friend WithEvents Label122 As System.Windows.Forms.Label
+    Friend WithEvents Label123 As System.Windows.Forms.Label
+    Friend WithEvents Label124 As System.Windows.Forms.Label
+    Friend WithEvents Label125 As System.Windows.Forms.Label
+    Friend WithEvents Label126 As System.Windows.Forms.Label
+    Friend WithEvents Label127 As System.Windows.Forms.Label
+    Friend WithEvents Label128 As System.Windows.Forms.Label
+    Friend WithEvents Label129 As System.Windows.Forms.Label
+    Friend WithEvents Label133 As System.Windows.Forms.Label
+    Friend WithEvents Label134 As System.Windows.Forms.Label
+    Friend WithEvents Label135 As System.Windows.Forms.Label
+    Friend WithEvents Label136 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox7 As System.Windows.Forms.PictureBox
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabControl2 As System.Windows.Forms.TabControl
+    Friend WithEvents TabControl3 As System.Windows.Forms.TabControl
+    Friend WithEvents TabControl4 As System.Windows.Forms.TabControl
+    Friend WithEvents TabControl5 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage7 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage8 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage9 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage10 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage11 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage12 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage13 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage14 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage15 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage16 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage17 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage18 As System.Windows.Forms.TabPage
+    Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox91 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox92 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox93 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox103 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox104 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox105 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox106 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox107 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox108 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox109 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox110 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox111 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox112 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox113 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox114 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox115 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox116 As System.Windows.Forms.TextBox
+    Private mainMenu1 As System.Windows.Forms.MainMenu
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox14 As System.Windows.Forms.TextBox
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents TextBox16 As System.Windows.Forms.TextBox
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents Button13 As System.Windows.Forms.Button
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents Button14 As System.Windows.Forms.Button
+    Friend WithEvents TextBox17 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox18 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox50 As System.Windows.Forms.TextBox
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents TextBox51 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox52 As System.Windows.Forms.TextBox
+    Friend WithEvents RadioButton4 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton3 As System.Windows.Forms.RadioButton
+    Friend WithEvents TextBox53 As System.Windows.Forms.TextBox
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents TextBox54 As System.Windows.Forms.TextBox
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents TextBox55 As System.Windows.Forms.TextBox
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents TextBox69 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox68 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox67 As System.Windows.Forms.TextBox
+    Friend WithEvents Label69 As System.Windows.Forms.Label
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents TextBox66 As System.Windows.Forms.TextBox
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents TextBox65 As System.Windows.Forms.TextBox
+    Friend WithEvents Label64 As System.Windows.Forms.Label
+    Friend WithEvents TextBox64 As System.Windows.Forms.TextBox
+    Friend WithEvents Button15 As System.Windows.Forms.Button
+    Friend WithEvents TabPage19 As System.Windows.Forms.TabPage
+    Friend WithEvents ComboBox6 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents Button16 As System.Windows.Forms.Button
+    Friend WithEvents Label70 As System.Windows.Forms.Label
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents TextBox70 As System.Windows.Forms.TextBox
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents TextBox71 As System.Windows.Forms.TextBox
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents TextBox72 As System.Windows.Forms.TextBox
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label87 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+    Friend WithEvents Label86 As System.Windows.Forms.Label
+    Friend WithEvents Label92 As System.Windows.Forms.Label
+    Friend WithEvents TextBox74 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox73 As System.Windows.Forms.TextBox
+    Friend WithEvents Label91 As System.Windows.Forms.Label
+    Friend WithEvents Label90 As System.Windows.Forms.Label
+    Friend WithEvents TextBox49 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox48 As System.Windows.Forms.TextBox
+    Friend WithEvents Label89 As System.Windows.Forms.Label
+    Friend WithEvents Label88 As System.Windows.Forms.Label
+    Friend WithEvents TextBox56 As System.Windows.Forms.TextBox
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents Button17 As System.Windows.Forms.Button
+    Friend WithEvents TextBox57 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox58 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox59 As System.Windows.Forms.TextBox
+    Friend WithEvents Label58 As System.Windows.Forms.Label
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents Label60 As System.Windows.Forms.Label
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents TextBox60 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox61 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox62 As System.Windows.Forms.TextBox
+    Friend WithEvents Label62 As System.Windows.Forms.Label
+    Friend WithEvents TextBox63 As System.Windows.Forms.TextBox
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents TextBox75 As System.Windows.Forms.TextBox
+    Friend WithEvents Label93 As System.Windows.Forms.Label
+    Friend WithEvents Label96 As System.Windows.Forms.Label
+    Friend WithEvents TextBox78 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox77 As System.Windows.Forms.TextBox
+    Friend WithEvents Label95 As System.Windows.Forms.Label
+    Friend WithEvents TextBox76 As System.Windows.Forms.TextBox
+    Friend WithEvents Label94 As System.Windows.Forms.Label
+    Friend WithEvents Button19 As System.Windows.Forms.Button
+    Friend WithEvents Button18 As System.Windows.Forms.Button
+    Friend WithEvents TextBox80 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox79 As System.Windows.Forms.TextBox
+    Friend WithEvents Label98 As System.Windows.Forms.Label
+    Friend WithEvents Label97 As System.Windows.Forms.Label
+    Friend WithEvents Button20 As System.Windows.Forms.Button
+    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents RadioButton6 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton5 As System.Windows.Forms.RadioButton
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents TabPage20 As System.Windows.Forms.TabPage
+    Friend WithEvents TextBox20 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox19 As System.Windows.Forms.TextBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label100 As System.Windows.Forms.Label
+    Friend WithEvents Label101 As System.Windows.Forms.Label
+    Friend WithEvents TextBox82 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox81 As System.Windows.Forms.TextBox
+    Friend WithEvents Button21 As System.Windows.Forms.Button
+    Friend WithEvents TextBox83 As System.Windows.Forms.TextBox
+    Friend WithEvents Label102 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox7 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label103 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox8 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label104 As System.Windows.Forms.Label
+    Friend WithEvents TextBox86 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox85 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox84 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox87 As System.Windows.Forms.TextBox
+    Friend WithEvents Label106 As System.Windows.Forms.Label
+    Friend WithEvents Button22 As System.Windows.Forms.Button
+    Friend WithEvents TextBox88 As System.Windows.Forms.TextBox
+    Friend WithEvents Label105 As System.Windows.Forms.Label
+    Friend WithEvents Label107 As System.Windows.Forms.Label
+    Friend WithEvents TextBox89 As System.Windows.Forms.TextBox
+    Friend WithEvents Button24 As System.Windows.Forms.Button
+    Friend WithEvents Button23 As System.Windows.Forms.Button
+    Friend WithEvents Button25 As System.Windows.Forms.Button
+    Friend WithEvents ComboBox9 As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox90 As System.Windows.Forms.TextBox
+    Friend WithEvents TabPage21 As System.Windows.Forms.TabPage
+    Friend WithEvents TabControl6 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage22 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage23 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage24 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage25 As System.Windows.Forms.TabPage
+    Friend WithEvents TextBox102 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox101 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox100 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox99 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox98 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox97 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox96 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox95 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox94 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox139 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox138 As System.Windows.Forms.TextBox
+    Friend WithEvents Label149 As System.Windows.Forms.Label
+    Friend WithEvents Label148 As System.Windows.Forms.Label
+    Friend WithEvents Label147 As System.Windows.Forms.Label
+    Friend WithEvents Label146 As System.Windows.Forms.Label
+    Friend WithEvents Label151 As System.Windows.Forms.Label
+    Friend WithEvents TextBox143 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox142 As System.Windows.Forms.TextBox
+    Friend WithEvents Label150 As System.Windows.Forms.Label
+    Friend WithEvents Button37 As System.Windows.Forms.Button
+    Friend WithEvents Button36 As System.Windows.Forms.Button
+    Friend WithEvents PictureBox8 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label117 As System.Windows.Forms.Label
+    Friend WithEvents TextBox144 As System.Windows.Forms.TextBox
+    Friend WithEvents Label152 As System.Windows.Forms.Label
+    Friend WithEvents TextBox132 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox131 As System.Windows.Forms.TextBox
+    Friend WithEvents Label140 As System.Windows.Forms.Label
+    Friend WithEvents Label139 As System.Windows.Forms.Label
+    Friend WithEvents Button38 As System.Windows.Forms.Button
+    Friend WithEvents ComboBox11 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox10 As System.Windows.Forms.ComboBox
+    Friend WithEvents Button29 As System.Windows.Forms.Button
+    Friend WithEvents Label108 As System.Windows.Forms.Label
+    Friend WithEvents Label99 As System.Windows.Forms.Label
+    Friend WithEvents TextBox145 As System.Windows.Forms.TextBox
+    Friend WithEvents Label153 As System.Windows.Forms.Label
+    Friend WithEvents TextBox146 As System.Windows.Forms.TextBox
+    Friend WithEvents Label154 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox10 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox9 As System.Windows.Forms.PictureBox
+    Friend WithEvents ComboBox12 As System.Windows.Forms.ComboBox
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents ComboBox13 As System.Windows.Forms.ComboBox
+    Friend WithEvents HScrollBar1 As System.Windows.Forms.HScrollBar
+    Friend WithEvents Label155 As System.Windows.Forms.Label
+    Friend WithEvents TextBox148 As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBox5 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox147 As System.Windows.Forms.TextBox
+    Friend WithEvents Label156 As System.Windows.Forms.Label
+    Friend WithEvents Label157 As System.Windows.Forms.Label
+    Friend WithEvents Label158 As System.Windows.Forms.Label
+    Friend WithEvents TextBox149 As System.Windows.Forms.TextBox
+    Friend WithEvents Label159 As System.Windows.Forms.Label
+    Friend WithEvents TextBox150 As System.Windows.Forms.TextBox
+    Friend WithEvents Label160 As System.Windows.Forms.Label
+    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents Button39 As System.Windows.Forms.Button
+    ''' <summary>
+    ''' The designer regenerates this region, so hand edits here may be overwritten. WithEvents
+    ''' lets Handles clauses bind to these fields; assigning another control to a field moves
+    ''' its handlers to that control, and setting it to Nothing detaches them.
+    ''' </summary>
+    Friend WithEvents Label132 As System.Windows.Forms.Label
+    Friend WithEvents Label131 As System.Windows.Forms.Label
+    Friend WithEvents Label130 As System.Windows.Forms.Label
+    ''' <summary>
+    ''' Friend makes these controls reachable anywhere in the assembly, so renaming or removing
+    ''' one must be matched in every Handles clause and reference naming it.
+    ''' </summary>
+    Friend WithEvents TextBox128 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox127 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox126 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox125 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox124 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox123 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox122 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox121 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox120 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox119 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox118 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox117 As System.Windows.Forms.TextBox
+    Friend WithEvents Label138 As System.Windows.Forms.Label
+    Friend WithEvents Label137 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox3 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox130 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox129 As System.Windows.Forms.TextBox
+    Friend WithEvents Button33 As System.Windows.Forms.Button
+    Friend WithEvents Button35 As System.Windows.Forms.Button
+    Friend WithEvents Button34 As System.Windows.Forms.Button
+    Friend WithEvents CheckBox4 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox133 As System.Windows.Forms.TextBox
+    Friend WithEvents Label141 As System.Windows.Forms.Label
+    Friend WithEvents Label145 As System.Windows.Forms.Label
+    Friend WithEvents Label144 As System.Windows.Forms.Label
+    Friend WithEvents Label143 As System.Windows.Forms.Label
+    Friend WithEvents Label142 As System.Windows.Forms.Label
+    Friend WithEvents TextBox137 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox136 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox135 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox134 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox141 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox140 As System.Windows.Forms.TextBox
 
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Me.mainMenu1 = New System.Windows.Forms.MainMenu
+        Me.TabControl1 = New System.Windows.Forms.TabControl
+        Me.TabControl2 = New System.Windows.Forms.TabControl
+        Me.TabControl3 = New System.Windows.Forms.TabControl
+        Me.TabControl4 = New System.Windows.Forms.TabControl
+        Me.TabControl5 = New System.Windows.Forms.TabControl
+        Me.TabControl6 = New System.Windows.Forms.TabControl
+        Me.TabPage1 = New System.Windows.Forms.TabPage
+        Me.TabPage2 = New System.Windows.Forms.TabPage
+        Me.TabPage3 = New System.Windows.Forms.TabPage
+        Me.TabPage4 = New System.Windows.Forms.TabPage
+        Me.TabPage5 = New System.Windows.Forms.TabPage
+        Me.TabPage6 = New System.Windows.Forms.TabPage
+        Me.TabPage7 = New System.Windows.Forms.TabPage
+        Me.TabPage8 = New System.Windows.Forms.TabPage
+        Me.TabPage9 = New System.Windows.Forms.TabPage
+        Me.TabPage10 = New System.Windows.Forms.TabPage
+        Me.TabPage11 = New System.Windows.Forms.TabPage
+        Me.TabPage12 = New System.Windows.Forms.TabPage
+        Me.TabPage13 = New System.Windows.Forms.TabPage
+        Me.TabPage14 = New System.Windows.Forms.TabPage
+        Me.TabPage15 = New System.Windows.Forms.TabPage
+        Me.TabPage16 = New System.Windows.Forms.TabPage
+        Me.TabPage17 = New System.Windows.Forms.TabPage
+        Me.TabPage18 = New System.Windows.Forms.TabPage
+        Me.TabPage19 = New System.Windows.Forms.TabPage
+        Me.TabPage20 = New System.Windows.Forms.TabPage
+        Me.TabPage21 = New System.Windows.Forms.TabPage
+        Me.TabPage22 = New System.Windows.Forms.TabPage
+        Me.TabPage23 = New System.Windows.Forms.TabPage
+        Me.TabPage24 = New System.Windows.Forms.TabPage
+        Me.TabPage25 = New System.Windows.Forms.TabPage
+        Me.Button1 = New System.Windows.Forms.Button
+        Me.Button2 = New System.Windows.Forms.Button
+        Me.Button3 = New System.Windows.Forms.Button
+        Me.Button4 = New System.Windows.Forms.Button
+        Me.Button5 = New System.Windows.Forms.Button
+        Me.Button6 = New System.Windows.Forms.Button
+        Me.Button7 = New System.Windows.Forms.Button
+        Me.Button8 = New System.Windows.Forms.Button
+        Me.Button9 = New System.Windows.Forms.Button
+        Me.Button10 = New System.Windows.Forms.Button
+        Me.Button11 = New System.Windows.Forms.Button
+        Me.Button12 = New System.Windows.Forms.Button
+        Me.Button13 = New System.Windows.Forms.Button
+        Me.Button14 = New System.Windows.Forms.Button
+        Me.Button15 = New System.Windows.Forms.Button
+        Me.Button16 = New System.Windows.Forms.Button
+        Me.Button17 = New System.Windows.Forms.Button
+        Me.Button18 = New System.Windows.Forms.Button
+        Me.Button19 = New System.Windows.Forms.Button
+        Me.Button20 = New System.Windows.Forms.Button
+        Me.Button21 = New System.Windows.Forms.Button
+        Me.Button22 = New System.Windows.Forms.Button
+        Me.Button23 = New System.Windows.Forms.Button
+        Me.Button24 = New System.Windows.Forms.Button
+        Me.Button25 = New System.Windows.Forms.Button
+        Me.Button26 = New System.Windows.Forms.Button
+        Me.Button27 = New System.Windows.Forms.Button
+        Me.Button28 = New System.Windows.Forms.Button
+        Me.Button29 = New System.Windows.Forms.Button
+        Me.Button30 = New System.Windows.Forms.Button
+        Me.Button31 = New System.Windows.Forms.Button
+        Me.Button32 = New System.Windows.Forms.Button
+        Me.Button33 = New System.Windows.Forms.Button
+        Me.Button34 = New System.Windows.Forms.Button
+        Me.Button35 = New System.Windows.Forms.Button
+        Me.Button36 = New System.Windows.Forms.Button
+        Me.Button37 = New System.Windows.Forms.Button
+        Me.Button38 = New System.Windows.Forms.Button
+        Me.Button39 = New System.Windows.Forms.Button
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox
+        Me.CheckBox2 = New System.Windows.Forms.CheckBox
+        Me.CheckBox3 = New System.Windows.Forms.CheckBox
+        Me.CheckBox4 = New System.Windows.Forms.CheckBox
+        Me.CheckBox5 = New System.Windows.Forms.CheckBox
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox
+        Me.ComboBox2 = New System.Windows.Forms.ComboBox
+        Me.ComboBox3 = New System.Windows.Forms.ComboBox
+        Me.ComboBox4 = New System.Windows.Forms.ComboBox
+        Me.ComboBox5 = New System.Windows.Forms.ComboBox
+        Me.ComboBox6 = New System.Windows.Forms.ComboBox
+        Me.ComboBox7 = New System.Windows.Forms.ComboBox
+        Me.ComboBox8 = New System.Windows.Forms.ComboBox
+        Me.ComboBox9 = New System.Windows.Forms.ComboBox
+        Me.ComboBox10 = New System.Windows.Forms.ComboBox
+        Me.ComboBox11 = New System.Windows.Forms.ComboBox
+        Me.ComboBox12 = New System.Windows.Forms.ComboBox
+        Me.ComboBox13 = New System.Windows.Forms.ComboBox
+        Me.HScrollBar1 = New System.Windows.Forms.HScrollBar
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.Label9 = New System.Windows.Forms.Label
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.Label11 = New System.Windows.Forms.Label
+        Me.Label12 = New System.Windows.Forms.Label
+        Me.Label13 = New System.Windows.Forms.Label
+        Me.Label14 = New System.Windows.Forms.Label
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.Label16 = New System.Windows.Forms.Label
+        Me.Label17 = New System.Windows.Forms.Label
+        Me.Label18 = New System.Windows.Forms.Label
+        Me.Label19 = New System.Windows.Forms.Label
+        Me.Label20 = New System.Windows.Forms.Label
+        Me.Label21 = New System.Windows.Forms.Label
+        Me.Label22 = New System.Windows.Forms.Label
+        Me.Label23 = New System.Windows.Forms.Label
+        Me.Label24 = New System.Windows.Forms.Label
+        Me.Label25 = New System.Windows.Forms.Label
+        Me.Label26 = New System.Windows.Forms.Label
+        Me.Label27 = New System.Windows.Forms.Label
+        Me.Label28 = New System.Windows.Forms.Label
+        Me.Label29 = New System.Windows.Forms.Label
+        Me.Label30 = New System.Windows.Forms.Label
+        Me.Label31 = New System.Windows.Forms.Label
+        Me.Label32 = New System.Windows.Forms.Label
+        Me.Label33 = New System.Windows.Forms.Label
+        Me.Label34 = New System.Windows.Forms.Label
+        Me.Label35 = New System.Windows.Forms.Label
+        Me.Label36 = New System.Windows.Forms.Label
+        Me.Label37 = New System.Windows.Forms.Label
+        Me.Label38 = New System.Windows.Forms.Label
+        Me.Label39 = New System.Windows.Forms.Label
+        Me.Label40 = New System.Windows.Forms.Label
+        Me.Label41 = New System.Windows.Forms.Label
+        Me.Label42 = New System.Windows.Forms.Label
+        Me.Label43 = New System.Windows.Forms.Label
+        Me.Label44 = New System.Windows.Forms.Label
+        Me.Label45 = New System.Windows.Forms.Label
+        Me.Label46 = New System.Windows.Forms.Label
+        Me.Label47 = New System.Windows.Forms.Label
+        Me.Label48 = New System.Windows.Forms.Label
+        Me.Label49 = New System.Windows.Forms.Label
+        Me.Label50 = New System.Windows.Forms.Label
+        Me.Label51 = New System.Windows.Forms.Label
+        Me.Label52 = New System.Windows.Forms.Label
+        Me.Label53 = New System.Windows.Forms.Label
+        Me.Label54 = New System.Windows.Forms.Label
+        Me.Label55 = New System.Windows.Forms.Label
+        Me.Label56 = New System.Windows.Forms.Label
+        Me.Label57 = New System.Windows.Forms.Label
+        Me.Label58 = New System.Windows.Forms.Label
+        Me.Label59 = New System.Windows.Forms.Label
+        Me.Label60 = New System.Windows.Forms.Label
+        Me.Label61 = New System.Windows.Forms.Label
+        Me.Label62 = New System.Windows.Forms.Label
+        Me.Label63 = New System.Windows.Forms.Label
+        Me.Label64 = New System.Windows.Forms.Label
+        Me.Label65 = New System.Windows.Forms.Label
+        Me.Label66 = New System.Windows.Forms.Label
+        Me.Label67 = New System.Windows.Forms.Label
+        Me.Label68 = New System.Windows.Forms.Label
+        Me.Label69 = New System.Windows.Forms.Label
+        Me.Label70 = New System.Windows.Forms.Label
+        Me.Label71 = New System.Windows.Forms.Label
+        Me.Label72 = New System.Windows.Forms.Label
+        Me.Label73 = New System.Windows.Forms.Label
+        Me.Label74 = New System.Windows.Forms.Label
+        Me.Label75 = New System.Windows.Forms.Label
+        Me.Label76 = New System.Windows.Forms.Label
+        Me.Label77 = New System.Windows.Forms.Label
+        Me.Label78 = New System.Windows.Forms.Label
+        Me.Label79 = New System.Windows.Forms.Label
+        Me.Label80 = New System.Windows.Forms.Label
+        Me.Label81 = New System.Windows.Forms.Label
+        Me.Label82 = New System.Windows.Forms.Label
+        Me.Label83 = New System.Windows.Forms.Label
+        Me.Label84 = New System.Windows.Forms.Label
+        Me.Label85 = New System.Windows.Forms.Label
+        Me.Label86 = New System.Windows.Forms.Label
+        Me.Label87 = New System.Windows.Forms.Label
+        Me.Label88 = New System.Windows.Forms.Label
+        Me.Label89 = New System.Windows.Forms.Label
+        Me.Label90 = New System.Windows.Forms.Label
+        Me.Label91 = New System.Windows.Forms.Label
+        Me.Label92 = New System.Windows.Forms.Label
+        Me.Label93 = New System.Windows.Forms.Label
+        Me.Label94 = New System.Windows.Forms.Label
+        Me.Label95 = New System.Windows.Forms.Label
+        Me.Label96 = New System.Windows.Forms.Label
+        Me.Label97 = New System.Windows.Forms.Label
+        Me.Label98 = New System.Windows.Forms.Label
+        Me.Label99 = New System.Windows.Forms.Label
+        Me.Label100 = New System.Windows.Forms.Label
+        Me.Label101 = New System.Windows.Forms.Label
+        Me.Label102 = New System.Windows.Forms.Label
+        Me.Label103 = New System.Windows.Forms.Label
+        Me.Label104 = New System.Windows.Forms.Label
+        Me.Label105 = New System.Windows.Forms.Label
+        Me.Label106 = New System.Windows.Forms.Label
+        Me.Label107 = New System.Windows.Forms.Label
+        Me.Label108 = New System.Windows.Forms.Label
+        Me.Label109 = New System.Windows.Forms.Label
+        Me.Label110 = New System.Windows.Forms.Label
+        Me.Label111 = New System.Windows.Forms.Label
+        Me.Label112 = New System.Windows.Forms.Label
+        Me.Label113 = New System.Windows.Forms.Label
+        Me.Label114 = New System.Windows.Forms.Label
+        Me.Label115 = New System.Windows.Forms.Label
+        Me.Label116 = New System.Windows.Forms.Label
+        Me.Label117 = New System.Windows.Forms.Label
+        Me.Label118 = New System.Windows.Forms.Label
+        Me.Label119 = New System.Windows.Forms.Label
+        Me.Label120 = New System.Windows.Forms.Label
+        Me.Label121 = New System.Windows.Forms.Label
+        Me.Label122 = New System.Windows.Forms.Label
+        Me.Label123 = New System.Windows.Forms.Label
+        Me.Label124 = New System.Windows.Forms.Label
+        Me.Label125 = New System.Windows.Forms.Label
+        Me.Label126 = New System.Windows.Forms.Label
+        Me.Label127 = New System.Windows.Forms.Label
+        Me.Label128 = New System.Windows.Forms.Label
+        Me.Label129 = New System.Windows.Forms.Label
+        Me.Label130 = New System.Windows.Forms.Label
+        Me.Label131 = New System.Windows.Forms.Label
+        Me.Label132 = New System.Windows.Forms.Label
+        Me.Label133 = New System.Windows.Forms.Label
+        Me.Label134 = New System.Windows.Forms.Label
+        Me.Label135 = New System.Windows.Forms.Label
+        Me.Label136 = New System.Windows.Forms.Label
+        Me.Label137 = New System.Windows.Forms.Label
+        Me.Label138 = New System.Windows.Forms.Label
+        Me.Label139 = New System.Windows.Forms.Label
+        Me.Label140 = New System.Windows.Forms.Label
+        Me.Label141 = New System.Windows.Forms.Label
+        Me.Label142 = New System.Windows.Forms.Label
+        Me.Label143 = New System.Windows.Forms.Label
+        Me.Label144 = New System.Windows.Forms.Label
+        Me.Label145 = New System.Windows.Forms.Label
+        Me.Label146 = New System.Windows.Forms.Label
+        Me.Label147 = New System.Windows.Forms.Label
+        Me.Label148 = New System.Windows.Forms.Label
+        Me.Label149 = New System.Windows.Forms.Label
+        Me.Label150 = New System.Windows.Forms.Label
+        Me.Label151 = New System.Windows.Forms.Label
+        Me.Label152 = New System.Windows.Forms.Label
+        Me.Label153 = New System.Windows.Forms.Label
+        Me.Label154 = New System.Windows.Forms.Label
+        Me.Label155 = New System.Windows.Forms.Label
+        Me.Label156 = New System.Windows.Forms.Label
+        Me.Label157 = New System.Windows.Forms.Label
+        Me.Label158 = New System.Windows.Forms.Label
+        Me.Label159 = New System.Windows.Forms.Label
+        Me.Label160 = New System.Windows.Forms.Label
+        Me.ListBox1 = New System.Windows.Forms.ListBox
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox
+        Me.PictureBox2 = New System.Windows.Forms.PictureBox
+        Me.PictureBox3 = New System.Windows.Forms.PictureBox
+        Me.PictureBox4 = New System.Windows.Forms.PictureBox
+        Me.PictureBox5 = New System.Windows.Forms.PictureBox
+        Me.PictureBox6 = New System.Windows.Forms.PictureBox
+        Me.PictureBox7 = New System.Windows.Forms.PictureBox
+        Me.PictureBox8 = New System.Windows.Forms.PictureBox
+        Me.PictureBox9 = New System.Windows.Forms.PictureBox
+        Me.PictureBox10 = New System.Windows.Forms.PictureBox
+        Me.RadioButton1 = New System.Windows.Forms.RadioButton
+        Me.RadioButton2 = New System.Windows.Forms.RadioButton
+        Me.RadioButton3 = New System.Windows.Forms.RadioButton
+        Me.RadioButton4 = New System.Windows.Forms.RadioButton
+        Me.RadioButton5 = New System.Windows.Forms.RadioButton
+        Me.RadioButton6 = New System.Windows.Forms.RadioButton
+        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.TextBox2 = New System.Windows.Forms.TextBox
+        Me.TextBox3 = New System.Windows.Forms.TextBox
+        Me.TextBox4 = New System.Windows.Forms.TextBox
+        Me.TextBox5 = New System.Windows.Forms.TextBox
+        Me.TextBox6 = New System.Windows.Forms.TextBox
+        Me.TextBox7 = New System.Windows.Forms.TextBox
+        Me.TextBox8 = New System.Windows.Forms.TextBox
+        Me.TextBox9 = New System.Windows.Forms.TextBox
+        Me.TextBox10 = New System.Windows.Forms.TextBox
+        Me.TextBox11 = New System.Windows.Forms.TextBox
+        Me.TextBox12 = New System.Windows.Forms.TextBox
+        Me.TextBox13 = New System.Windows.Forms.TextBox
+        Me.TextBox14 = New System.Windows.Forms.TextBox
+        Me.TextBox15 = New System.Windows.Forms.TextBox
+        Me.TextBox16 = New System.Windows.Forms.TextBox
+        Me.TextBox17 = New System.Windows.Forms.TextBox
+        Me.TextBox18 = New System.Windows.Forms.TextBox
+        Me.TextBox19 = New System.Windows.Forms.TextBox
+        Me.TextBox20 = New System.Windows.Forms.TextBox
+        Me.TextBox21 = New System.Windows.Forms.TextBox
+        Me.TextBox22 = New System.Windows.Forms.TextBox
+        Me.TextBox23 = New System.Windows.Forms.TextBox
+        Me.TextBox24 = New System.Windows.Forms.TextBox
+        Me.TextBox25 = New System.Windows.Forms.TextBox
+        Me.TextBox26 = New System.Windows.Forms.TextBox
+        Me.TextBox27 = New System.Windows.Forms.TextBox
+        Me.TextBox28 = New System.Windows.Forms.TextBox
+        Me.TextBox29 = New System.Windows.Forms.TextBox
+        Me.TextBox30 = New System.Windows.Forms.TextBox
+        Me.TextBox31 = New System.Windows.Forms.TextBox
+        Me.TextBox32 = New System.Windows.Forms.TextBox
+        Me.TextBox33 = New System.Windows.Forms.TextBox
+        Me.TextBox34 = New System.Windows.Forms.TextBox
+        Me.TextBox35 = New System.Windows.Forms.TextBox
+        Me.TextBox36 = New System.Windows.Forms.TextBox
+        Me.TextBox37 = New System.Windows.Forms.TextBox
+        Me.TextBox38 = New System.Windows.Forms.TextBox
+        Me.TextBox39 = New System.Windows.Forms.TextBox
+        Me.TextBox40 = New System.Windows.Forms.TextBox
+        Me.TextBox41 = New System.Windows.Forms.TextBox
+        Me.TextBox42 = New System.Windows.Forms.TextBox
+        Me.TextBox43 = New System.Windows.Forms.TextBox
+        Me.TextBox44 = New System.Windows.Forms.TextBox
+        Me.TextBox45 = New System.Windows.Forms.TextBox
+        Me.TextBox46 = New System.Windows.Forms.TextBox
+        Me.TextBox47 = New System.Windows.Forms.TextBox
+        Me.TextBox48 = New System.Windows.Forms.TextBox
+        Me.TextBox49 = New System.Windows.Forms.TextBox
+        Me.TextBox50 = New System.Windows.Forms.TextBox
+        Me.TextBox51 = New System.Windows.Forms.TextBox
+        Me.TextBox52 = New System.Windows.Forms.TextBox
+        Me.TextBox53 = New System.Windows.Forms.TextBox
+        Me.TextBox54 = New System.Windows.Forms.TextBox
+        Me.TextBox55 = New System.Windows.Forms.TextBox
+        Me.TextBox56 = New System.Windows.Forms.TextBox
+        Me.TextBox57 = New System.Windows.Forms.TextBox
+        Me.TextBox58 = New System.Windows.Forms.TextBox
+        Me.TextBox59 = New System.Windows.Forms.TextBox
+        Me.TextBox60 = New System.Windows.Forms.TextBox
+        Me.TextBox61 = New System.Windows.Forms.TextBox
+        Me.TextBox62 = New System.Windows.Forms.TextBox
+        Me.TextBox63 = New System.Windows.Forms.TextBox
+        Me.TextBox64 = New System.Windows.Forms.TextBox
+        Me.TextBox65 = New System.Windows.Forms.TextBox
+        Me.TextBox66 = New System.Windows.Forms.TextBox
+        Me.TextBox67 = New System.Windows.Forms.TextBox
+        Me.TextBox68 = New System.Windows.Forms.TextBox
+        Me.TextBox69 = New System.Windows.Forms.TextBox
+        Me.TextBox70 = New System.Windows.Forms.TextBox
+        Me.TextBox71 = New System.Windows.Forms.TextBox
+        Me.TextBox72 = New System.Windows.Forms.TextBox
+        Me.TextBox73 = New System.Windows.Forms.TextBox
+        Me.TextBox74 = New System.Windows.Forms.TextBox
+        Me.TextBox75 = New System.Windows.Forms.TextBox
+        Me.TextBox76 = New System.Windows.Forms.TextBox
+        Me.TextBox77 = New System.Windows.Forms.TextBox
+        Me.TextBox78 = New System.Windows.Forms.TextBox
+        Me.TextBox79 = New System.Windows.Forms.TextBox
+        Me.TextBox80 = New System.Windows.Forms.TextBox
+        Me.TextBox81 = New System.Windows.Forms.TextBox
+        Me.TextBox82 = New System.Windows.Forms.TextBox
+        Me.TextBox83 = New System.Windows.Forms.TextBox
+        Me.TextBox84 = New System.Windows.Forms.TextBox
+        Me.TextBox85 = New System.Windows.Forms.TextBox
+        Me.TextBox86 = New System.Windows.Forms.TextBox
+        Me.TextBox87 = New System.Windows.Forms.TextBox
+        Me.TextBox88 = New System.Windows.Forms.TextBox
+        Me.TextBox89 = New System.Windows.Forms.TextBox
+        Me.TextBox90 = New System.Windows.Forms.TextBox
+        Me.TextBox91 = New System.Windows.Forms.TextBox
+        Me.TextBox92 = New System.Windows.Forms.TextBox
+        Me.TextBox93 = New System.Windows.Forms.TextBox
+        Me.TextBox94 = New System.Windows.Forms.TextBox
+        Me.TextBox95 = New System.Windows.Forms.TextBox
+        Me.TextBox96 = New System.Windows.Forms.TextBox
+        Me.TextBox97 = New System.Windows.Forms.TextBox
+        Me.TextBox98 = New System.Windows.Forms.TextBox
+        Me.TextBox99 = New System.Windows.Forms.TextBox
+        Me.TextBox100 = New System.Windows.Forms.TextBox
+        Me.TextBox101 = New System.Windows.Forms.TextBox
+        Me.TextBox102 = New System.Windows.Forms.TextBox
+        Me.TextBox103 = New System.Windows.Forms.TextBox
+        Me.TextBox104 = New System.Windows.Forms.TextBox
+        Me.TextBox105 = New System.Windows.Forms.TextBox
+        Me.TextBox106 = New System.Windows.Forms.TextBox
+        Me.TextBox107 = New System.Windows.Forms.TextBox
+        Me.TextBox108 = New System.Windows.Forms.TextBox
+        Me.TextBox109 = New System.Windows.Forms.TextBox
+        Me.TextBox110 = New System.Windows.Forms.TextBox
+        Me.TextBox111 = New System.Windows.Forms.TextBox
+        Me.TextBox112 = New System.Windows.Forms.TextBox
+        Me.TextBox113 = New System.Windows.Forms.TextBox
+        Me.TextBox114 = New System.Windows.Forms.TextBox
+        Me.TextBox115 = New System.Windows.Forms.TextBox
+        Me.TextBox116 = New System.Windows.Forms.TextBox
+        Me.TextBox117 = New System.Windows.Forms.TextBox
+        Me.TextBox118 = New System.Windows.Forms.TextBox
+        Me.TextBox119 = New System.Windows.Forms.TextBox
+        Me.TextBox120 = New System.Windows.Forms.TextBox
+        Me.TextBox121 = New System.Windows.Forms.TextBox
+        Me.TextBox122 = New System.Windows.Forms.TextBox
+        Me.TextBox123 = New System.Windows.Forms.TextBox
+        Me.TextBox124 = New System.Windows.Forms.TextBox
+        Me.TextBox125 = New System.Windows.Forms.TextBox
+        Me.TextBox126 = New System.Windows.Forms.TextBox
+        Me.TextBox127 = New System.Windows.Forms.TextBox
+        Me.TextBox128 = New System.Windows.Forms.TextBox
+        Me.TextBox129 = New System.Windows.Forms.TextBox
+        Me.TextBox130 = New System.Windows.Forms.TextBox
+        Me.TextBox131 = New System.Windows.Forms.TextBox
+        Me.TextBox132 = New System.Windows.Forms.TextBox
+        Me.TextBox133 = New System.Windows.Forms.TextBox
+        Me.TextBox134 = New System.Windows.Forms.TextBox
+        Me.TextBox135 = New System.Windows.Forms.TextBox
+        Me.TextBox136 = New System.Windows.Forms.TextBox
+        Me.TextBox137 = New System.Windows.Forms.TextBox
+        Me.TextBox138 = New System.Windows.Forms.TextBox
+        Me.TextBox139 = New System.Windows.Forms.TextBox
+        Me.TextBox140 = New System.Windows.Forms.TextBox
+        Me.TextBox141 = New System.Windows.Forms.TextBox
+        Me.TextBox142 = New System.Windows.Forms.TextBox
+        Me.TextBox143 = New System.Windows.Forms.TextBox
+        Me.TextBox144 = New System.Windows.Forms.TextBox
+        Me.TextBox145 = New System.Windows.Forms.TextBox
+        Me.TextBox146 = New System.Windows.Forms.TextBox
+        Me.TextBox147 = New System.Windows.Forms.TextBox
+        Me.TextBox148 = New System.Windows.Forms.TextBox
+        Me.TextBox149 = New System.Windows.Forms.TextBox
+        Me.TextBox150 = New System.Windows.Forms.TextBox
+        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.SerialPort1 = New System.IO.Ports.SerialPort(Me.components)
+        Me.Timer1.Interval = 5000
+        Me.TabControl1.SuspendLayout()
+        Me.TabControl2.SuspendLayout()
+        Me.TabControl3.SuspendLayout()
+        Me.TabControl4.SuspendLayout()
+        Me.TabControl5.SuspendLayout()
+        Me.TabControl6.SuspendLayout()
+        Me.TabPage1.SuspendLayout()
+        Me.TabPage2.SuspendLayout()
+        Me.TabPage3.SuspendLayout()
+        Me.TabPage4.SuspendLayout()
+        Me.TabPage5.SuspendLayout()
+        Me.TabPage6.SuspendLayout()
+        Me.TabPage7.SuspendLayout()
+        Me.TabPage8.SuspendLayout()
+        Me.TabPage9.SuspendLayout()
+        Me.TabPage10.SuspendLayout()
+        Me.TabPage11.SuspendLayout()
+        Me.TabPage12.SuspendLayout()
+        Me.TabPage13.SuspendLayout()
+        Me.TabPage14.SuspendLayout()
+        Me.TabPage15.SuspendLayout()
+        Me.TabPage16.SuspendLayout()
+        Me.TabPage17.SuspendLayout()
+        Me.TabPage18.SuspendLayout()
+        Me.TabPage19.SuspendLayout()
+        Me.TabPage20.SuspendLayout()
+        Me.TabPage21.SuspendLayout()
+        Me.TabPage22.SuspendLayout()
+        Me.TabPage23.SuspendLayout()
+        Me.TabPage24.SuspendLayout()
+        Me.TabPage25.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'TabControl1
+        '
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Controls.Add(Me.TabPage2)
+        Me.TabControl1.Controls.Add(Me.TabPage3)
+        Me.TabControl1.Controls.Add(Me.TabPage4)
+        Me.TabControl1.Controls.Add(Me.TabPage21)
+        Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl1.Location = New System.Drawing.Point(0, 0)
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(240, 268)
+        Me.TabControl1.TabIndex = 0
+        '
+        'TabPage1
+        '
+        Me.TabPage1.BackColor = System.Drawing.Color.AliceBlue
+        Me.TabPage1.Controls.Add(Me.TabControl2)
+        Me.TabPage1.Location = New System.Drawing.Point(0, 0)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Size = New System.Drawing.Size(232, 216)
+        Me.TabPage1.Text = "设置"
+        '
+        'TabControl2
+        '
+        Me.TabControl2.Controls.Add(Me.TabPage5)
+        Me.TabControl2.Controls.Add(Me.TabPage20)
+        Me.TabControl2.Controls.Add(Me.TabPage7)
+        Me.TabControl2.Controls.Add(Me.TabPage6)
+        Me.TabControl2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl2.Location = New System.Drawing.Point(0, 0)
+        Me.TabControl2.Name = "TabControl2"
+        Me.TabControl2.SelectedIndex = 0
+        Me.TabControl2.Size = New System.Drawing.Size(240, 268)
+        Me.TabControl2.TabIndex = 0
+        '
+        'TabPage5
+        '
+        Me.TabPage5.BackColor = System.Drawing.Color.AliceBlue
+        Me.TabPage5.Controls.Add(Me.Label64)
+        Me.TabPage5.Controls.Add(Me.TextBox64)
+        Me.TabPage5.Controls.Add(Me.Label65)
+        Me.TabPage5.Controls.Add(Me.TextBox65)
+        Me.TabPage5.Controls.Add(Me.Label66)
+        Me.TabPage5.Controls.Add(Me.TextBox66)
+        Me.TabPage5.Controls.Add(Me.Label67)
+        Me.TabPage5.Controls.Add(Me.TextBox67)
+        Me.TabPage5.Controls.Add(Me.Label68)
+        Me.TabPage5.Controls.Add(Me.TextBox68)
+        Me.TabPage5.Controls.Add(Me.Label69)
+        Me.TabPage5.Controls.Add(Me.TextBox69)
+        Me.TabPage5.Controls.Add(Me.Button16)
+        Me.TabPage5.Location = New System.Drawing.Point(0, 0)
+        Me.TabPage5.Name = "TabPage5"
+        Me.TabPage5.Size = New System.Drawing.Size(232, 216)
+        Me.TabPage5.Text = "项目"
+        '
+        'Label64
+        '
+        Me.Label64.Location = New System.Drawing.Point(2, 10)
+        Me.Label64.Name = "Label64"
+        Me.Label64.Size = New System.Drawing.Size(58, 16)
+        Me.Label64.Text = "项目目录"
+        '
+        'TextBox64
+        '
+        Me.TextBox64.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox64.Location = New System.Drawing.Point(60, 8)
+        Me.TextBox64.Name = "TextBox64"
+        Me.TextBox64.Size = New System.Drawing.Size(162, 19)
+        Me.TextBox64.TabIndex = 1
+        '
+        'Label65
+        '
+        Me.Label65.Location = New System.Drawing.Point(2, 34)
+        Me.Label65.Name = "Label65"
+        Me.Label65.Size = New System.Drawing.Size(58, 16)
+        Me.Label65.Text = "项目文件"
+        '
+        'TextBox65
+        '
+        Me.TextBox65.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox65.Location = New System.Drawing.Point(60, 32)
+        Me.TextBox65.Name = "TextBox65"
+        Me.TextBox65.Size = New System.Drawing.Size(162, 19)
+        Me.TextBox65.TabIndex = 2
+        '
+        'Label66
+        '
+        Me.Label66.Location = New System.Drawing.Point(2, 58)
+        Me.Label66.Name = "Label66"
+        Me.Label66.Size = New System.Drawing.Size(58, 16)
+        Me.Label66.Text = "平面线元"
+        '
+        'TextBox66
+        '
+        Me.TextBox66.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox66.Location = New System.Drawing.Point(60, 56)
+        Me.TextBox66.Name = "TextBox66"
+        Me.TextBox66.Size = New System.Drawing.Size(162, 19)
+        Me.TextBox66.TabIndex = 3
+        '
+        'Label67
+        '
+        Me.Label67.Location = New System.Drawing.Point(2, 82)
+        Me.Label67.Name = "Label67"
+        Me.Label67.Size = New System.Drawing.Size(58, 16)
+        Me.Label67.Text = "纵坡文件"
+        '
+        'TextBox67
+        '
+        Me.TextBox67.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox67.Location = New System.Drawing.Point(60, 80)
+        Me.TextBox67.Name = "TextBox67"
+        Me.TextBox67.Size = New System.Drawing.Size(162, 19)
+        Me.TextBox67.TabIndex = 4
+        '
+        'Label68
+        '
+        Me.Label68.Location = New System.Drawing.Point(2, 106)
+        Me.Label68.Name = "Label68"
+        Me.Label68.Size = New System.Drawing.Size(58, 16)
+        Me.Label68.Text = "断链文件"
+        '
+        'TextBox68
+        '
+        Me.TextBox68.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox68.Location = New System.Drawing.Point(60, 104)
+        Me.TextBox68.Name = "TextBox68"
+        Me.TextBox68.Size = New System.Drawing.Size(162, 19)
+        Me.TextBox68.TabIndex = 5
+        '
+        'Label69
+        '
+        Me.Label69.Location = New System.Drawing.Point(2, 130)
+        Me.Label69.Name = "Label69"
+        Me.Label69.Size = New System.Drawing.Size(58, 16)
+        Me.Label69.Text = "隧道断面"
+        '
+        'TextBox69
+        '
+        Me.TextBox69.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox69.Location = New System.Drawing.Point(60, 128)
+        Me.TextBox69.Name = "TextBox69"
+        Me.TextBox69.Size = New System.Drawing.Size(162, 19)
+        Me.TextBox69.TabIndex = 6
+        '
+        'Button16
+        '
+        Me.Button16.Location = New System.Drawing.Point(142, 156)
+        Me.Button16.Name = "Button16"
+        Me.Button16.Size = New System.Drawing.Size(80, 20)
+        Me.Button16.TabIndex = 7
+        Me.Button16.Text = "打开项目"
+        '
+        'TabPage20
+        '
+        Me.TabPage20.BackColor = System.Drawing.Color.AliceBlue
+        Me.TabPage20.Controls.Add(Me.Label103)
+        Me.TabPage20.Controls.Add(Me.ComboBox7)
+        Me.TabPage20.Controls.Add(Me.Label104)
+        Me.TabPage20.Controls.Add(Me.ComboBox8)
+        Me.TabPage20.Controls.Add(Me.Label37)
+        Me.TabPage20.Controls.Add(Me.TextBox19)
+        Me.TabPage20.Controls.Add(Me.Label105)
+        Me.TabPage20.Controls.Add(Me.TextBox84)
+        Me.TabPage20.Controls.Add(Me.Label38)
+        Me.TabPage20.Controls.Add(Me.TextBox20)
+        Me.TabPage20.Controls.Add(Me.Label106)
+        Me.TabPage20.Controls.Add(Me.TextBox85)
+        Me.TabPage20.Controls.Add(Me.Label100)
+        Me.TabPage20.Controls.Add(Me.TextBox81)
+        Me.TabPage20.Controls.Add(Me.Label107)
+        Me.TabPage20.Controls.Add(Me.TextBox86)
+        Me.TabPage20.Controls.Add(Me.Label101)
+        Me.TabPage20.Controls.Add(Me.TextBox82)
+        Me.TabPage20.Controls.Add(Me.Label102)
+        Me.TabPage20.Controls.Add(Me.TextBox83)
+        Me.TabPage20.Controls.Add(Me.Label73)
+        Me.TabPage20.Controls.Add(Me.TextBox87)
+        Me.TabPage20.Controls.Add(Me.Label157)
+        Me.TabPage20.Controls.Add(Me.TextBox88)
+        Me.TabPage20.Controls.Add(Me.Label158)
+        Me.TabPage20.Controls.Add(Me.TextBox89)
+        Me.TabPage20.Controls.Add(Me.Button21)
+        Me.TabPage20.Controls.Add(Me.Button22)
+        Me.TabPage20.Controls.Add(Me.Button25)
+        Me.TabPage20.Location = New System.Drawing.Point(0, 0)
+        Me.TabPage20.Name = "TabPage20"
+        Me.TabPage20.Size = New System.Drawing.Size(232, 216)
+        Me.TabPage20.Text = "测站"
+        '
+        'Label103
+        '
+        Me.Label103.Location = New System.Drawing.Point(2, 6)
+        Me.Label103.Name = "Label103"
+        Me.Label103.Size = New System.Drawing.Size(40, 16)
+        Me.Label103.Text = "测站点"
+        '
+        'ComboBox7
+        '
+        Me.ComboBox7.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.ComboBox7.Location = New System.Drawing.Point(42, 4)
+        Me.ComboBox7.Name = "ComboBox7"
+        Me.ComboBox7.Size = New System.Drawing.Size(68, 20)
+        Me.ComboBox7.TabIndex = 1
+        '
+        'Label104
+        '
+        Me.Label104.Location = New System.Drawing.Point(114, 6)
+        Me.Label104.Name = "Label104"
+        Me.Label104.Size = New System.Drawing.Size(42, 16)
+        Me.Label104.Text = "后视点"
+        '
+        'ComboBox8
+        '
+        Me.ComboBox8.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.ComboBox8.Location = New System.Drawing.Point(156, 4)
+        Me.ComboBox8.Name = "ComboBox8"
+        Me.ComboBox8.Size = New System.Drawing.Size(68, 20)
+        Me.ComboBox8.TabIndex = 2
+        '
+        'Label37
+        '
+        Me.Label37.Location = New System.Drawing.Point(2, 28)
+        Me.Label37.Name = "Label37"
+        Me.Label37.Size = New System.Drawing.Size(40, 16)
+        Me.Label37.Text = "测站X"
+        '
+        'TextBox19
+        '
+        Me.TextBox19.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox19.Location = New System.Drawing.Point(42, 26)
+        Me.TextBox19.Name = "TextBox19"
+        Me.TextBox19.Size = New System.Drawing.Size(68, 19)
+        Me.TextBox19.TabIndex = 3
+        '
+        'Label105
+        '
+        Me.Label105.Location = New System.Drawing.Point(114, 28)
+        Me.Label105.Name = "Label105"
+        Me.Label105.Size = New System.Drawing.Size(42, 16)
+        Me.Label105.Text = "后视X"
+        '
+        'TextBox84
+        '
+        Me.TextBox84.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox84.Location = New System.Drawing.Point(156, 26)
+        Me.TextBox84.Name = "TextBox84"
+        Me.TextBox84.Size = New System.Drawing.Size(78, 19)
+        Me.TextBox84.TabIndex = 4
+        '
+        'Label38
+        '
+        Me.Label38.Location = New System.Drawing.Point(2, 50)
+        Me.Label38.Name = "Label38"
+        Me.Label38.Size = New System.Drawing.Size(40, 16)
+        Me.Label38.Text = "测站Y"
+        '
+        'TextBox20
+        '
+        Me.TextBox20.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox20.Location = New System.Drawing.Point(42, 48)
+        Me.TextBox20.Name = "TextBox20"
+        Me.TextBox20.Size = New System.Drawing.Size(68, 19)
+        Me.TextBox20.TabIndex = 5
+        '
+        'Label106
+        '
+        Me.Label106.Location = New System.Drawing.Point(114, 50)
+        Me.Label106.Name = "Label106"
+        Me.Label106.Size = New System.Drawing.Size(42, 16)
+        Me.Label106.Text = "后视Y"
+        '
+        'TextBox85
+        '
+        Me.TextBox85.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox85.Location = New System.Drawing.Point(156, 48)
+        Me.TextBox85.Name = "TextBox85"
+        Me.TextBox85.Size = New System.Drawing.Size(78, 19)
+        Me.TextBox85.TabIndex = 6
+        '
+        'Label100
+        '
+        Me.Label100.Location = New System.Drawing.Point(2, 72)
+        Me.Label100.Name = "Label100"
+        Me.Label100.Size = New System.Drawing.Size(40, 16)
+        Me.Label100.Text = "测站H"
+        '
+        'TextBox81
+        '
+        Me.TextBox81.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox81.Location = New System.Drawing.Point(42, 70)
+        Me.TextBox81.Name = "TextBox81"
+        Me.TextBox81.Size = New System.Drawing.Size(68, 19)
+        Me.TextBox81.TabIndex = 7
+        '
+        'Label107
+        '
+        Me.Label107.Location = New System.Drawing.Point(114, 72)
+        Me.Label107.Name = "Label107"
+        Me.Label107.Size = New System.Drawing.Size(42, 16)
+        Me.Label107.Text = "后视H"
+        '
+        'TextBox86
+        '
+        Me.TextBox86.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox86.Location = New System.Drawing.Point(156, 70)
+        Me.TextBox86.Name = "TextBox86"
+        Me.TextBox86.Size = New System.Drawing.Size(68, 19)
+        Me.TextBox86.TabIndex = 8
+        '
+        'Label101
+        '
+        Me.Label101.Location = New System.Drawing.Point(2, 94)
+        Me.Label101.Name = "Label101"
+        Me.Label101.Size = New System.Drawing.Size(40, 16)
+        Me.Label101.Text = "仪器高"
+        '
+        'TextBox82
+        '
+        Me.TextBox82.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox82.Location = New System.Drawing.Point(42, 92)
+        Me.TextBox82.Name = "TextBox82"
+        Me.TextBox82.Size = New System.Drawing.Size(68, 19)
+        Me.TextBox82.TabIndex = 9
+        '
+        'Label102
+        '
+        Me.Label102.Location = New System.Drawing.Point(114, 94)
+        Me.Label102.Name = "Label102"
+        Me.Label102.Size = New System.Drawing.Size(42, 16)
+        Me.Label102.Text = "棱镜高"
+        '
+        'TextBox83
+        '
+        Me.TextBox83.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox83.Location = New System.Drawing.Point(156, 92)
+        Me.TextBox83.Name = "TextBox83"
+        Me.TextBox83.Size = New System.Drawing.Size(68, 19)
+        Me.TextBox83.TabIndex = 10
+        '
+        'Label73
+        '
+        Me.Label73.Location = New System.Drawing.Point(2, 120)
+        Me.Label73.Name = "Label73"
+        Me.Label73.Size = New System.Drawing.Size(40, 16)
+        Me.Label73.Text = "方位角"
+        '
+        'TextBox87
+        '
+        Me.TextBox87.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox87.Location = New System.Drawing.Point(42, 118)
+        Me.TextBox87.Name = "TextBox87"
+        Me.TextBox87.Size = New System.Drawing.Size(110, 19)
+        Me.TextBox87.TabIndex = 11
+        '
+        'Label157
+        '
+        Me.Label157.Location = New System.Drawing.Point(2, 142)
+        Me.Label157.Name = "Label157"
+        Me.Label157.Size = New System.Drawing.Size(40, 16)
+        Me.Label157.Text = "平距"
+        '
+        'TextBox88
+        '
+        Me.TextBox88.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox88.Location = New System.Drawing.Point(42, 140)
+        Me.TextBox88.Name = "TextBox88"
+        Me.TextBox88.Size = New System.Drawing.Size(110, 19)
+        Me.TextBox88.TabIndex = 12
+        '
+        'Label158
+        '
+        Me.Label158.Location = New System.Drawing.Point(2, 164)
+        Me.Label158.Name = "Label158"
+        Me.Label158.Size = New System.Drawing.Size(40, 16)
+        Me.Label158.Text = "天顶距"
+        '
+        'TextBox89
+        '
+        Me.TextBox89.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.TextBox89.Location = New System.Drawing.Point(42, 162)
+        Me.TextBox89.Name = "TextBox89"
+        Me.TextBox89.Size = New System.Drawing.Size(110, 19)
+        Me.TextBox89.TabIndex = 13
+        '
+        'Button21
+        '
+        Me.Button21.Location = New System.Drawing.Point(156, 118)
+        Me.Button21.Name = "Button21"
+        Me.Button21.Size = New System.Drawing.Size(68, 20)
+        Me.Button21.TabIndex = 14
+        Me.Button21.Text = "添加测站"
+        '
+        'Button22
+        '
+        Me.Button22.Location = New System.Drawing.Point(156, 140)
+        Me.Button22.Name = "Button22"
+        Me.Button22.Size = New System.Drawing.Size(68, 20)
+        Me.Button22.TabIndex = 15
+        Me.Button22.Text = "计算"
+        '
+        'Button25
+        '
+        Me.Button25.Location = New System.Drawing.Point(156, 162)
+        Me.Button25.Name = "Button25"
+        Me.Button25.Size = New System.Drawing.Size(68, 20)
+        Me.Button25.TabIndex = 16
+        Me.Button25.Text = "删除测站"
+        '
+        'TabPage7
+        '
+        Me.TabPage7.BackColor = System.Drawing.Color.AliceBlue
+        Me.TabPage7.Controls.Add(Me.Label76)
+        Me.TabPage7.Controls.Add(Me.ComboBox1)
+        Me.TabPage7.Controls.Add(Me.RadioButton5)
+        Me.TabPage7.Controls.Add(Me.RadioButton6)
+        Me.TabPage7.Controls.Add(Me.Label78)
+        Me.TabPage7.Controls.Add(Me.ComboBox3)
+        Me.TabPage7.Controls.Add(Me.Label80)
+        Me.TabPage7.Controls.Add(Me.ComboBox5)
+        Me.TabPage7.Controls.Add(Me.Label77)
+        Me.TabPage7.Controls.Add(Me.ComboBox2)
+        Me.TabPage7.Controls.Add(Me.Label79)
+        Me.TabPage7.Controls.Add(Me.ComboBox4)
+        Me.TabPage7.Controls.Add(Me.Label81)
+        Me.TabPage7.Controls.Add(Me.ComboBox6)
+        Me.TabPage7.Controls.Add(Me.Button24)
+        Me.TabPage7.Controls.Add(Me.Button23)
+        Me.TabPage7.Controls.Add(Me.Label74)
+        Me.TabPage7.Controls.Add(Me.PictureBox9)
+        Me.TabPage7.Controls.Add(Me.PictureBox10)
+        Me.TabPage7.Controls.Add(Me.ListBox1)
+        Me.TabPage7.Location = New System.Drawing.Point(0, 0)
+        Me.TabPage7.Name = "TabPage7"
+        Me.TabPage7.Size = New System.Drawing.Size(232, 216)
+        Me.TabPage7.Text = "仪器"
+        '
+        'Label76
+        '
+        Me.Label76.Location = New System.Drawing.Point(2, 6)
+        Me.Label76.Name = "Label76"
+        Me.Label76.Size = New System.Drawing.Size(36, 16)
+        Me.Label76.Text = "仪器"
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.ComboBox1.Items.AddRange(New Object() {"徕卡", "徕卡2", "拓普康", "拓普康2", "拓普康3", "索佳", "宾得", "宾得2", "南方", "南方2", "尼康", "中纬", "三鼎", "科维", "蔡司", "天宝", "苏一光", "博飞", "博飞2", "瑞得", "科力达", "欧波"})
+        Me.ComboBox1.SelectedIndex = 1
+        Me.ComboBox1.Location = New System.Drawing.Point(40, 4)
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(86, 20)
+        Me.ComboBox1.TabIndex = 1
+        '
+        'RadioButton5
+        '
+        Me.RadioButton5.Location = New System.Drawing.Point(130, 4)
+        Me.RadioButton5.Name = "RadioButton5"
+        Me.RadioButton5.Size = New System.Drawing.Size(46, 20)
+        Me.RadioButton5.TabIndex = 2
+        Me.RadioButton5.Text = "联机"
+        '
+        'RadioButton6
+        '
+        Me.RadioButton6.Checked = True
+        Me.RadioButton6.Location = New System.Drawing.Point(178, 4)
+        Me.RadioButton6.Name = "RadioButton6"
+        Me.RadioButton6.Size = New System.Drawing.Size(46, 20)
+        Me.RadioButton6.TabIndex = 3
+        Me.RadioButton6.Text = "脱机"
+        '
+        'Label78
+        '
+        Me.Label78.Location = New System.Drawing.Point(2, 30)
+        Me.Label78.Name = "Label78"
+        Me.Label78.Size = New System.Drawing.Size(36, 16)
+        Me.Label78.Text = "端口"
+        '
+        'ComboBox3
+        '
+        Me.ComboBox3.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.ComboBox3.Items.AddRange(New Object() {"COM1", "COM2", "COM3", "COM4", "COM5", "COM6", "COM7", "COM8"})
+        Me.ComboBox3.SelectedIndex = 0
+        Me.ComboBox3.Location = New System.Drawing.Point(40, 28)
+        Me.ComboBox3.Name = "ComboBox3"
+        Me.ComboBox3.Size = New System.Drawing.Size(86, 20)
+        Me.ComboBox3.TabIndex = 4
+        '
+        'Label80
+        '
+        Me.Label80.Location = New System.Drawing.Point(130, 30)
+        Me.Label80.Name = "Label80"
+        Me.Label80.Size = New System.Drawing.Size(44, 16)
+        Me.Label80.Text = "波特率"
+        '
+        'ComboBox5
+        '
+        Me.ComboBox5.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.ComboBox5.Items.AddRange(New Object() {"1200", "2400", "4800", "9600", "19200", "38400", "115200"})
+        Me.ComboBox5.SelectedIndex = 3
+        Me.ComboBox5.Location = New System.Drawing.Point(174, 28)
+        Me.ComboBox5.Name = "ComboBox5"
+        Me.ComboBox5.Size = New System.Drawing.Size(50, 20)
+        Me.ComboBox5.TabIndex = 5
+        '
+        'Label77
+        '
+        Me.Label77.Location = New System.Drawing.Point(2, 54)
+        Me.Label77.Name = "Label77"
+        Me.Label77.Size = New System.Drawing.Size(36, 16)
+        Me.Label77.Text = "校验"
+        '
+        'ComboBox2
+        '
+        Me.ComboBox2.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.ComboBox2.Items.AddRange(New Object() {"NONE(无）", "ODD(偶）", "EVEN(奇）", "SPACE(0）", "MARK(1)"})
+        Me.ComboBox2.SelectedIndex = 0
+        Me.ComboBox2.Location = New System.Drawing.Point(40, 52)
+        Me.ComboBox2.Name = "ComboBox2"
+        Me.ComboBox2.Size = New System.Drawing.Size(86, 20)
+        Me.ComboBox2.TabIndex = 6
+        '
+        'Label79
+        '
+        Me.Label79.Location = New System.Drawing.Point(130, 54)
+        Me.Label79.Name = "Label79"
+        Me.Label79.Size = New System.Drawing.Size(44, 16)
+        Me.Label79.Text = "数据位"
+        '
+        'ComboBox4
+        '
+        Me.ComboBox4.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.ComboBox4.Items.AddRange(New Object() {"7", "8"})
+        Me.ComboBox4.SelectedIndex = 1
+        Me.ComboBox4.Location = New System.Drawing.Point(174, 52)
+        Me.ComboBox4.Name = "ComboBox4"
+        Me.ComboBox4.Size = New System.Drawing.Size(50, 20)
+        Me.ComboBox4.TabIndex = 7
+        '
+        'Label81
+        '
+        Me.Label81.Location = New System.Drawing.Point(2, 78)
+        Me.Label81.Name = "Label81"
+        Me.Label81.Size = New System.Drawing.Size(44, 16)
+        Me.Label81.Text = "停止位"
+        '
+        'ComboBox6
+        '
+        Me.ComboBox6.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.ComboBox6.Items.AddRange(New Object() {"无", "1", "1.5", "2"})
+        Me.ComboBox6.SelectedIndex = 1
+        Me.ComboBox6.Location = New System.Drawing.Point(46, 76)
+        Me.ComboBox6.Name = "ComboBox6"
+        Me.ComboBox6.Size = New System.Drawing.Size(50, 20)
+        Me.ComboBox6.TabIndex = 8
+        '
+        'Button24
+        '
+        Me.Button24.Location = New System.Drawing.Point(96, 76)
+        Me.Button24.Name = "Button24"
+        Me.Button24.Size = New System.Drawing.Size(62, 20)
+        Me.Button24.TabIndex = 9
+        Me.Button24.Text = "仪器列表"
+        '
+        'Button23
+        '
+        Me.Button23.Location = New System.Drawing.Point(160, 76)
+        Me.Button23.Name = "Button23"
+        Me.Button23.Size = New System.Drawing.Size(64, 20)
+        Me.Button23.TabIndex = 10
+        Me.Button23.Text = "联机测试"
+        '
+        'Label74
+        '
+        Me.Label74.Location = New System.Drawing.Point(2, 100)
+        Me.Label74.Name = "Label74"
+        Me.Label74.Size = New System.Drawing.Size(36, 16)
+        Me.Label74.Text = "进度"
+        '
+        'PictureBox9
+        '
+        Me.PictureBox9.Location = New System.Drawing.Point(40, 100)
+        Me.PictureBox9.Name = "PictureBox9"
+        Me.PictureBox9.Size = New System.Drawing.Size(184, 8)
+        '
+        'PictureBox10
+        '
+        Me.PictureBox10.Location = New System.Drawing.Point(40, 110)
+        Me.PictureBox10.Name = "PictureBox10"
+        Me.PictureBox10.Size = New System.Drawing.Size(184, 8)
+        '
+        'ListBox1
+        '
+        Me.ListBox1.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.ListBox1.Location = New System.Drawing.Point(2, 122)
+        Me.ListBox1.Name = "ListBox1"
+        Me.ListBox1.Size = New System.Drawing.Size(222, 90)
+        Me.ListBox1.TabIndex = 11
+        '
+        'TabPage6
+        '
+        Me.TabPage6.BackColor = System.Drawing.Color.AliceBlue
+        Me.TabPage6.Controls.Add(Me.Label71)
+        Me.TabPage6.Controls.Add(Me.Label70)
+        Me.TabPage6.Controls.Add(Me.Label72)
+        Me.TabPage6.Controls.Add(Me.Label75)
+        Me.TabPage6.Location = New System.Drawing.Point(0, 0)
+        Me.TabPage6.Name = "TabPage6"
+        Me.TabPage6.Size = New System.Drawing.Size(232, 216)
+        Me.TabPage6.Text = "关于"
+        '
+        'Label71
+        '
+        Me.Label71.Location = New System.Drawing.Point(40, 12)
+        Me.Label71.Name = "Label71"
+        Me.Label71.Size = New System.Drawing.Size(160, 18)
+        Me.Label71.Text = "道路分析掌测v1.62版"
+        '
+        'Label70
+        '
+        Me.Label70.Location = New System.Drawing.Point(12, 40)
+        Me.Label70.Name = "Label70"
+        Me.Label70.Size = New System.Drawing.Size(214, 60)
+        Me.Label70.Text = "主要功能为道路施工测量外业版，对应内业版软件为道路断面CAD分析，两个软件实现数据共享，内外业相互支持。"
+        '
+        'Label72
+        '
+        Me.Label72.Location = New System.Drawing.Point(60, 110)
+        Me.Label72.Name = "Label72"
+        Me.Label72.Size = New System.Drawing.Size(120, 16)
+        Me.Label72.Text = "作者：王明"
+        '
+        'Label75
+        '
+        Me.Label75.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.Label75.Location = New System.Drawing.Point(10, 140)
+        Me.Label75.Name = "Label75"
+        Me.Label75.Size = New System.Drawing.Size(216, 30)
+        Me.Label75.Text = " 保留本软件所有权利，本产品受国际产权法保护。"
+        '
+        'TabPage2
+        '
+        Me.TabPage2.BackColor = System.Drawing.Color.AliceBlue
+        Me.TabPage2.Controls.Add(Me.TabControl3)
+        Me.TabPage2.Location = New System.Drawing.Point(0, 0)
+        Me.TabPage2.Name = "TabPage2"
+        Me.TabPage2.Size = New System.Drawing.Size(232, 216)
+        Me.TabPage2.Text = "坐标"
+        '
+        'TabControl3
+        '
+        Me.TabControl3.Controls.Add(Me.TabPage8)
+        Me.TabControl3.Controls.Add(Me.TabPage9)
+        Me.TabControl3.Controls.Add(Me.TabPage10)
+        Me.TabControl3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl3.Location = New System.Drawing.Point(0, 0)
+        Me.TabControl3.Name = "TabControl3"
+        Me.TabControl3.SelectedIndex = 0
+        Me.TabControl3.Size = New System.Drawing.Size(240, 268)
+        Me.TabControl3.TabIndex = 0
+        '
+        'TabPage8
+        '
+        Me.TabPage8.BackColor = System.Drawing.Color.AliceBlue
+        Me.TabPage8.Controls.Add(Me.Label41)
+        Me.TabPage8.Controls.Add(Me.TextBox10)
+        Me.TabPage8.Controls.Add(Me.Label42)
+        Me.TabPage8.Controls.Add(Me.TextBox11)
+        Me.TabPage8.Controls.Add(Me.RadioButton1)
+        Me.TabPage8.Controls.Add(Me.RadioButton2)
+        Me.TabPage8.Controls.Add(Me.Label43)
+        Me.TabPage8.Controls.Add(Me.TextBox12)
+        Me.TabPage8.Controls.Add(Me.Label44)
+        Me.TabPage8.Controls.Add(Me.TextBox13)
+        Me.TabPage8.Controls.Add(Me.Label45)
+        Me.TabPage8.Controls.Add(Me.TextBox14)
+        Me.TabPage8.Controls.Add(Me.Label46)
+        Me.TabPage8.Controls.Add(Me.TextBox15)
+        Me.TabPage8.Controls.Add(Me.Label47)
+        Me.TabPage8.Controls.Add(Me.TextBox16)
+        Me.TabPage8.Controls.Add(Me.Button13)
+        Me.TabPage8.Location = New System.Drawing.Point(0, 0)
+        Me.TabPage8.Name = "TabPage8"
+        Me.TabPage8.Size = New System.Drawing.Size(232, 216)
+        Me.TabPage8.Text = "坐标计算"
+        '
+        'Label43
+        '
+        Me.Label43.Location = New System.Drawing.Point(26, 78)
+        Me.Label43.Name = "Label43"
+        Me.Label43.Size = New System.Drawing.Size(80, 21)
+        Me.TextBox12.Location = New System.Drawing.Point(107, 78)
+        '
+        'Label44
+        '
+        Me.Label44.Location = New System.Drawing.Point(26, 100)
+        Me.Label44.Name = "Label44"
+        Me.Label44.Size = New System.Drawing.Size(80, 21)
+        '
+        'TextBox13
+        '
+        Me.TextBox13.Location = New System.Drawing.Point(107, 100)
+        Me.TextBox13.Name = "TextBox13"
+        Me.TextBox13.Size = New System.Drawing.Size(96, 21)
+        Me.TextBox13.TabIndex = 14
+        '
+        'Label45
+        '
+        Me.Label45.Location = New System.Drawing.Point(26, 122)
+        Me.Label45.Name = "Label45"
+        Me.Label45.Size = New System.Drawing.Size(80, 21)
+        '
+        'TextBox14
+        '
+        Me.TextBox14.Location = New System.Drawing.Point(107, 122)
+        Me.TextBox14.Name = "TextBox14"
+        Me.TextBox14.Size = New System.Drawing.Size(96, 21)
+        Me.TextBox14.TabIndex = 15
+        '
+        'Label46
+        '
+        Me.Label46.Location = New System.Drawing.Point(26, 144)
+        Me.Label46.Name = "Label46"
+        Me.Label46.Size = New System.Drawing.Size(80, 21)
+        '
+        'TextBox15
+        '
+        Me.TextBox15.Location = New System.Drawing.Point(107, 144)
+        Me.TextBox15.Name = "TextBox15"
+        Me.TextBox15.Size = New System.Drawing.Size(96, 21)
+        Me.TextBox15.TabIndex = 16
+        '
+        'Label47
+        '
+        Me.Label47.Location = New System.Drawing.Point(26, 166)
+        Me.Label47.Name = "Label47"
+        Me.Label47.Size = New System.Drawing.Size(80, 21)
+        Me.Label47.Text = "方位角="
+        '
+        'TextBox16
+        '
+        Me.TextBox16.Location = New System.Drawing.Point(107, 166)
+        Me.TextBox16.Name = "TextBox16"
+        Me.TextBox16.Size = New System.Drawing.Size(96, 21)
+        Me.TextBox16.TabIndex = 17
+        '
+        'Button13
+        '
+        Me.Button13.Location = New System.Drawing.Point(138, 190)
+        Me.Button13.Name = "Button13"
+        Me.Button13.Size = New System.Drawing.Size(66, 20)
+        Me.Button13.TabIndex = 18
+        Me.Button13.Text = "计算"
+        Me.ComboBox13.Items.AddRange(New Object() {"5", "10", "20", "50", "100"})
+        Me.ComboBox13.SelectedIndex = 2
+        Me.HScrollBar1.Maximum = 100
+        Me.HScrollBar1.LargeChange = 1
+        Me.HScrollBar1.Value = 50
+        Call InitializeComponentPart2()
+        Call InitializeComponentPart3()
+        Call InitializeComponentPart4()
+    End Sub
 End Class
