@@ -79,7 +79,7 @@ Module CadDistanceMath
                 Y1(1) = XyBulge.Coord(2 * m + 1)
                 Y2(0) = XyBulge.Coord(2 * (m + 1))
                 Y2(1) = XyBulge.Coord(2 * (m + 1) + 1)
-            ElseIf XyBulge.ColseT Then
+            ElseIf XyBulge.Closed Then
                 Y1(0) = XyBulge.Coord(2 * m)
                 Y1(1) = XyBulge.Coord(2 * m + 1)
                 Y2(0) = XyBulge.Coord(0)

@@ -157,12 +157,12 @@ Module CoordinateMath
     ''' Formats a packed D.MMSS value as text without converting it. For example, 30.1530 becomes
     ''' "30°15′30.00″".
     ''' </summary>
-    Public Sub FormatDmsDecimal(ByVal zzzbb As Double, ByRef bsh As String)
+    Public Sub FormatDmsDecimal(ByVal packedDms As Double, ByRef bsh As String)
         '方位角显示
         Dim X As Double
         Dim D, F, M As Double
 
-        X = zzzbb
+        X = packedDms
         D = Fix(Format(X, "####0.000000"))
         F = Fix(Format((X - D) * 100, "####0.000000"))
         M = (X - D - F / 100) * 10000
@@ -188,12 +188,12 @@ Module CoordinateMath
     ''' Converts radians to "D.MMSS" text with seconds kept to hundredths. For example, 30.258333°
     ''' gives M = 3000 and the text "30.153000".
     ''' </summary>
-    Public Sub FormatRadiansDmsDot(ByVal zzzbb As Double, ByRef bsh As String)
+    Public Sub FormatRadiansDmsDot(ByVal radians As Double, ByRef bsh As String)
         '现显示方位角度分秒
         Dim X As Double
         Dim D, F, M As Double
 
-        X = zzzbb * 180 / Math.PI
+        X = radians * 180 / Math.PI
         D = Fix(Format(X, "####0.000000"))
         F = Fix(Format((X - D) * 60, "####0.000000"))
         M = Format(((X - D - F / 60) * 3600 * 100), "####0.000000")
@@ -203,12 +203,12 @@ Module CoordinateMath
     ''' <summary>
     ''' Converts radians to symbol text. For example, 30.258333° becomes "30°15′30.00″".
     ''' </summary>
-    Public Sub FormatRadiansDmsSymbols(ByVal zzzbb As Double, ByRef bsh As String)
+    Public Sub FormatRadiansDmsSymbols(ByVal radians As Double, ByRef bsh As String)
         '现显示方位角度分秒
         Dim X As Double
         Dim D, F, M As Double
 
-        X = zzzbb * 180 / Math.PI
+        X = radians * 180 / Math.PI
         D = Fix(Format(X, "####0.000000"))
         F = Fix(Format((X - D) * 60, "####0.000000"))
         M = Format(((X - D - F / 60) * 3600), "####0.000000")

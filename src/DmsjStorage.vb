@@ -76,7 +76,7 @@ Module DmsjStorage
         Dim dmReader As New System.IO.StreamReader(CurrtDM_sjx)
         f = Split(dmReader.ReadLine(), ",")
         XyBulge.objname = f(0)
-        XyBulge.ColseT = (Val(f(1)) <> 0)
+        XyBulge.Closed = (Val(f(1)) <> 0)
         f = Split(dmReader.ReadLine(), ",")
         DmBoundsData.up = CDbl(f(0))
         DmBoundsData.down = CDbl(f(1))

@@ -2,7 +2,7 @@ Imports System.Math
 Module EntityDistance
     ''' <summary>
     ''' Nearest distance from PT to the polyline held in XyBulge. There is one segment per vertex
-    ''' pair, plus the closing segment when ColseT is set. The bulge of the segment that starts at
+    ''' pair, plus the closing segment when Closed is set. The bulge of the segment that starts at
     ''' vertex i is read from d(i + 1). JxRadius ends as the radius of the nearest segment, which is
     ''' 0 for a straight one.
     ''' </summary>
@@ -25,7 +25,7 @@ Module EntityDistance
                 LineStart(1) = XyBulge.Coord(2 * i + 1)
                 LineEnd(0) = XyBulge.Coord(2 * (i + 1))
                 LineEnd(1) = XyBulge.Coord(2 * (i + 1) + 1)
-            ElseIf XyBulge.ColseT Then
+            ElseIf XyBulge.Closed Then
                 LineStart(0) = XyBulge.Coord(2 * i)
                 LineStart(1) = XyBulge.Coord(2 * i + 1)
                 LineEnd(0) = XyBulge.Coord(0)

@@ -18,7 +18,7 @@ Module RoadAlignment
         Dim i As Integer
         Dim use As Integer
         Dim bb As Double
-        Dim jjj As Double
+        Dim elementAzimuth As Double
         Dim tem1, tem2 As Double
         Dim xks, xkf, xkm As Double
         Dim use2, use3 As Double
@@ -88,23 +88,23 @@ Module RoadAlignment
                             xks = Int(Format$(XysjList(i).Fw, "####0.000000"))
                             xkf = Int(Format$((XysjList(i).Fw - xks) * 100, "####0.000000"))
                             xkm = Format$((XysjList(i).Fw - xks - xkf / 100) * 10000, "####0.000000")
-                            jjj = (xks + xkf / 60 + xkm / 3600) * PI / 180
+                            elementAzimuth = (xks + xkf / 60 + xkm / 3600) * PI / 180
 
                             ' The straight moves SGcd - kss along the azimuth from the element
                             ' start. In a descending element that distance is negative, so Fw
                             ' points toward rising chainage and the point is reached by stepping
                             ' back.
-                            DDxx1 = XysjList(i).X + (SGcd - kss) * Cos(jjj)
-                            DDyy1 = XysjList(i).Y + (SGcd - kss) * Sin(jjj)
+                            DDxx1 = XysjList(i).X + (SGcd - kss) * Cos(elementAzimuth)
+                            DDyy1 = XysjList(i).Y + (SGcd - kss) * Sin(elementAzimuth)
 
-                            tem2 = jjj
+                            tem2 = elementAzimuth
                             ' The offset is laid at azimuth + 90 degrees, so a positive SGyy is on
                             ' that side and a negative one on the other; in a descending straight
                             ' the side still follows Fw.
                             DDxx1 = DDxx1 + SGyy * Cos(tem2 + PI / 2)
                             DDyy1 = DDyy1 + SGyy * Sin(tem2 + PI / 2)
 
-                            DesignAzimuth = jjj
+                            DesignAzimuth = elementAzimuth
                             CurveTypeCode = "zxs"
 
                             GoTo 10
@@ -115,16 +115,16 @@ Module RoadAlignment
                             xks = Int(Format$(XysjList(i).Fw, "####0.000000"))
                             xkf = Int(Format$((XysjList(i).Fw - xks) * 100, "####0.000000"))
                             xkm = Format$((XysjList(i).Fw - xks - xkf / 100) * 10000, "####0.000000")
-                            jjj = (xks + xkf / 60 + xkm / 3600) * PI / 180
+                            elementAzimuth = (xks + xkf / 60 + xkm / 3600) * PI / 180
 
-                            DDxx1 = XysjList(i).X + (SGcd - kss) * Cos(jjj)
-                            DDyy1 = XysjList(i).Y + (SGcd - kss) * Sin(jjj)
+                            DDxx1 = XysjList(i).X + (SGcd - kss) * Cos(elementAzimuth)
+                            DDyy1 = XysjList(i).Y + (SGcd - kss) * Sin(elementAzimuth)
 
-                            tem2 = jjj
+                            tem2 = elementAzimuth
                             DDxx1 = DDxx1 + SGyy * Cos(tem2 + PI / 2)
                             DDyy1 = DDyy1 + SGyy * Sin(tem2 + PI / 2)
 
-                            DesignAzimuth = jjj
+                            DesignAzimuth = elementAzimuth
                             CurveTypeCode = "zxs"
                             GoTo 10
                         End If
@@ -160,7 +160,7 @@ Module RoadAlignment
                                 xks = Int(Format$(XysjList(i).Fw, "####0.000000"))
                                 xkf = Int(Format$((XysjList(i).Fw - xks) * 100, "####0.000000"))
                                 xkm = Format$((XysjList(i).Fw - xks - xkf / 100) * 10000, "####0.000000")
-                                jjj = (xks + xkf / 60 + xkm / 3600) * PI / 180
+                                elementAzimuth = (xks + xkf / 60 + xkm / 3600) * PI / 180
 
                                 let3 = use2 * use3 * ((let1 - 0.5 * let2) / R)
                                 let4 = use2 * (R * Sin(Abs(let3)) + let2 / 2 - let2 ^ 3 / (240 * R ^ 2))
@@ -174,13 +174,13 @@ Module RoadAlignment
                                 ' together; change them as a set.
                                 tem = GeometryAngles.ComputeAngle(0, 0, let4, tem1) - 2 * PI
                                 bb = Sqrt(let4 ^ 2 + tem1 ^ 2)
-                                DDxx1 = XysjList(i).X + bb * Cos(jjj + PI + Abs(let3 - tem))
-                                DDyy1 = XysjList(i).Y + bb * Sin(jjj + PI + Abs(let3 - tem))
+                                DDxx1 = XysjList(i).X + bb * Cos(elementAzimuth + PI + Abs(let3 - tem))
+                                DDyy1 = XysjList(i).Y + bb * Sin(elementAzimuth + PI + Abs(let3 - tem))
 
                                 ' Azimuth of the tangent at the spiral origin: the start azimuth
                                 ' less the angle gained over Lz. The shared code below then runs
                                 ' from the origin, not from the element start.
-                                tem = jjj - let3
+                                tem = elementAzimuth - let3
                                 ' Chainage of the spiral origin, so let1 below is measured from
                                 ' the origin.
                                 kss2 = kss - Lz
@@ -193,11 +193,11 @@ Module RoadAlignment
                                 xks = Int(Format$(XysjList(i).Fw, "####0.000000"))
                                 xkf = Int(Format$((XysjList(i).Fw - xks) * 100, "####0.000000"))
                                 xkm = Format$((XysjList(i).Fw - xks - xkf / 100) * 10000, "####0.000000")
-                                jjj = (xks + xkf / 60 + xkm / 3600) * PI / 180
+                                elementAzimuth = (xks + xkf / 60 + xkm / 3600) * PI / 180
                                 kss2 = kss
                                 DDxx1 = XysjList(i).X
                                 DDyy1 = XysjList(i).Y
-                                tem = jjj
+                                tem = elementAzimuth
                                 Ls = XysjList(i).Ls
                             End If
                             ' Distance from the spiral start or origin to the point. Up to Ls the
@@ -272,7 +272,7 @@ Module RoadAlignment
                                 xks = Int(Format$(XysjList(i).Fw, "####0.000000"))
                                 xkf = Int(Format$((XysjList(i).Fw - xks) * 100, "####0.000000"))
                                 xkm = Format$((XysjList(i).Fw - xks - xkf / 100) * 10000, "####0.000000")
-                                jjj = (xks + xkf / 60 + xkm / 3600) * PI / 180
+                                elementAzimuth = (xks + xkf / 60 + xkm / 3600) * PI / 180
 
                                 let3 = use2 * use3 * ((let1 - 0.5 * let2) / R)
                                 let4 = use2 * (R * Sin(Abs(let3)) + let2 / 2 - let2 ^ 3 / (240 * R ^ 2))
@@ -280,10 +280,10 @@ Module RoadAlignment
 
                                 tem = GeometryAngles.ComputeAngle(let4, tem1, 0, 0)
                                 bb = Sqrt(let4 ^ 2 + tem1 ^ 2)
-                                DDxx1 = XysjList(i).X + bb * Cos(jjj - Abs(let3 - tem))
-                                DDyy1 = XysjList(i).Y + bb * Sin(jjj - Abs(let3 - tem))
+                                DDxx1 = XysjList(i).X + bb * Cos(elementAzimuth - Abs(let3 - tem))
+                                DDyy1 = XysjList(i).Y + bb * Sin(elementAzimuth - Abs(let3 - tem))
 
-                                tem = jjj - let3
+                                tem = elementAzimuth - let3
                                 ' In a descending element the origin's chainage lies above kss.
                                 kss2 = kss + Lz
                                 DK = "z"
@@ -291,11 +291,11 @@ Module RoadAlignment
                                 xks = Int(Format$(XysjList(i).Fw, "####0.000000"))
                                 xkf = Int(Format$((XysjList(i).Fw - xks) * 100, "####0.000000"))
                                 xkm = Format$((XysjList(i).Fw - xks - xkf / 100) * 10000, "####0.000000")
-                                jjj = (xks + xkf / 60 + xkm / 3600) * PI / 180
+                                elementAzimuth = (xks + xkf / 60 + xkm / 3600) * PI / 180
                                 kss2 = kss
                                 DDxx1 = XysjList(i).X
                                 DDyy1 = XysjList(i).Y
-                                tem = jjj
+                                tem = elementAzimuth
                                 Ls = XysjList(i).Ls
                             End If
 
@@ -358,7 +358,7 @@ Module RoadAlignment
                                 xks = Int(Format$(XysjList(i).Fw, "####0.000000"))
                                 xkf = Int(Format$((XysjList(i).Fw - xks) * 100, "####0.000000"))
                                 xkm = Format$((XysjList(i).Fw - xks - xkf / 100) * 10000, "####0.000000")
-                                jjj = (xks + xkf / 60 + xkm / 3600) * PI / 180
+                                elementAzimuth = (xks + xkf / 60 + xkm / 3600) * PI / 180
 
                                 let3 = use2 * use3 * ((let1 - 0.5 * let2) / R)
                                 let4 = use2 * (R * Sin(Abs(let3)) + let2 / 2 - let2 ^ 3 / (240 * R ^ 2))
@@ -366,21 +366,21 @@ Module RoadAlignment
 
                                 tem = GeometryAngles.ComputeAngle(0, 0, let4, tem1)
                                 bb = Sqrt(let4 ^ 2 + tem1 ^ 2)
-                                DDxx1 = XysjList(i).X + bb * Cos(jjj + PI - Abs(let3 - tem))
-                                DDyy1 = XysjList(i).Y + bb * Sin(jjj + PI - Abs(let3 - tem))
+                                DDxx1 = XysjList(i).X + bb * Cos(elementAzimuth + PI - Abs(let3 - tem))
+                                DDyy1 = XysjList(i).Y + bb * Sin(elementAzimuth + PI - Abs(let3 - tem))
 
-                                tem = jjj - let3
+                                tem = elementAzimuth - let3
                                 kss2 = kss - Lz
                                 DK = "z"
                             Else
                                 xks = Int(Format$(XysjList(i).Fw, "####0.000000"))
                                 xkf = Int(Format$((XysjList(i).Fw - xks) * 100, "####0.000000"))
                                 xkm = Format$((XysjList(i).Fw - xks - xkf / 100) * 10000, "####0.000000")
-                                jjj = (xks + xkf / 60 + xkm / 3600) * PI / 180
+                                elementAzimuth = (xks + xkf / 60 + xkm / 3600) * PI / 180
                                 kss2 = kss
                                 DDxx1 = XysjList(i).X
                                 DDyy1 = XysjList(i).Y
-                                tem = jjj
+                                tem = elementAzimuth
                                 Ls = XysjList(i).Ls
                             End If
                             let1 = SGcd - kss2
@@ -435,7 +435,7 @@ Module RoadAlignment
                                 xks = Int(Format$(XysjList(i).Fw, "####0.000000"))
                                 xkf = Int(Format$((XysjList(i).Fw - xks) * 100, "####0.000000"))
                                 xkm = Format$((XysjList(i).Fw - xks - xkf / 100) * 10000, "####0.000000")
-                                jjj = (xks + xkf / 60 + xkm / 3600) * PI / 180
+                                elementAzimuth = (xks + xkf / 60 + xkm / 3600) * PI / 180
 
                                 let3 = use2 * use3 * ((let1 - 0.5 * let2) / R)
                                 let4 = use2 * (R * Sin(Abs(let3)) + let2 / 2 - let2 ^ 3 / (240 * R ^ 2))
@@ -443,21 +443,21 @@ Module RoadAlignment
 
                                 tem = GeometryAngles.ComputeAngle(let4, tem1, 0, 0) - 2 * PI
                                 bb = Sqrt(let4 ^ 2 + tem1 ^ 2)
-                                DDxx1 = XysjList(i).X + bb * Cos(jjj + Abs(let3 - tem))
-                                DDyy1 = XysjList(i).Y + bb * Sin(jjj + Abs(let3 - tem))
+                                DDxx1 = XysjList(i).X + bb * Cos(elementAzimuth + Abs(let3 - tem))
+                                DDyy1 = XysjList(i).Y + bb * Sin(elementAzimuth + Abs(let3 - tem))
 
-                                tem = jjj - let3
+                                tem = elementAzimuth - let3
                                 kss2 = kss + Lz
                                 DK = "z"
                             Else
                                 xks = Int(Format$(XysjList(i).Fw, "####0.000000"))
                                 xkf = Int(Format$((XysjList(i).Fw - xks) * 100, "####0.000000"))
                                 xkm = Format$((XysjList(i).Fw - xks - xkf / 100) * 10000, "####0.000000")
-                                jjj = (xks + xkf / 60 + xkm / 3600) * PI / 180
+                                elementAzimuth = (xks + xkf / 60 + xkm / 3600) * PI / 180
                                 kss2 = kss
                                 DDxx1 = XysjList(i).X
                                 DDyy1 = XysjList(i).Y
-                                tem = jjj
+                                tem = elementAzimuth
                                 Ls = XysjList(i).Ls
                             End If
                             let1 = kss2 - SGcd

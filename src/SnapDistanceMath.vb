@@ -55,9 +55,9 @@ Module SnapDistanceMath
                 Ventp(0) = XyBulge.Coord(2 * (j + 1))
                 Ventp(1) = XyBulge.Coord(2 * (j + 1) + 1)
             Else
-                ' The closing segment back to the first vertex is measured only when ColseT is
+                ' The closing segment back to the first vertex is measured only when Closed is
                 ' set.
-                If XyBulge.ColseT Then
+                If XyBulge.Closed Then
                     Venp(0) = XyBulge.Coord(2 * j)
                     Venp(1) = XyBulge.Coord(2 * j + 1)
                     Ventp(0) = XyBulge.Coord(0)

@@ -35,7 +35,7 @@ Partial Public Class StakeoutForm
     Private Sub HScrollBar1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HScrollBar1.ValueChanged
         On Error Resume Next
         Dim k As Double
-        Dim dddd, ddd As Double
+        Dim targetZh, firstZh As Double
         Dim Dl1 As Double
         Dim Dl2 As Double
         Dim I, N, ZB, q As Integer
@@ -47,16 +47,16 @@ Partial Public Class StakeoutForm
 
         DLWZ = TextBox21.Text
         Dl1 = DLWZ
-        dddd = DLWZ
+        targetZh = DLWZ
         ZB = XsjMode
         I = 0
         LeftText = ""
         If XysjList(1).Qd > XysjList(1).Zd Then
-            ddd = XysjList(1).Zd
+            firstZh = XysjList(1).Zd
         Else
-            ddd = XysjList(1).Qd
+            firstZh = XysjList(1).Qd
         End If
-        If DLWZ < ddd Then
+        If DLWZ < firstZh Then
             If DLWZ < 0 Then
 
                 LeftText = "dl+"
@@ -81,14 +81,14 @@ Partial Public Class StakeoutForm
             Case 49
                 ' An off-grid value is already one grid point down. A value on the grid steps a
                 ' whole N. A negative value was rounded up, so it takes N off.
-                If dddd <> DLWZ Then
-                    If dddd >= 0 Then
-                        dddd = DLWZ
+                If targetZh <> DLWZ Then
+                    If targetZh >= 0 Then
+                        targetZh = DLWZ
                     Else
-                        dddd = DLWZ - N
+                        targetZh = DLWZ - N
                     End If
                 Else
-                    dddd = DLWZ - N
+                    targetZh = DLWZ - N
                 End If
 
                 For I = 1 To ZB
@@ -110,12 +110,12 @@ Partial Public Class StakeoutForm
                                     Dl2 = ApplyBrokenChainage(RemoveBrokenChainage(ApplyBrokenChainage(XysjList(I).Qd) + XysjList(I).Ls))
                                     ' A step down stops at this inner point when it lies between
                                     ' the target and the current chainage.
-                                    If Dl2 < Dl1 And Dl2 > dddd Then dddd = Dl2
+                                    If Dl2 < Dl1 And Dl2 > targetZh Then targetZh = Dl2
                                 End If
                                 ' A step down is clamped to the element start unless the current
                                 ' chainage is already within 0.002 of it.
-                                If dddd < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then
-                                    dddd = XysjList(I).Qd
+                                If targetZh < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then
+                                    targetZh = XysjList(I).Qd
                                 End If
 
 
@@ -123,10 +123,10 @@ Partial Public Class StakeoutForm
                             If q = -1 Then
                                 If XysjList(I).A <> 0 Then
                                     Dl2 = ApplyBrokenChainage(RemoveBrokenChainage(ApplyBrokenChainage(XysjList(I).Qd) - XysjList(I).Ls))
-                                    If Dl2 < Dl1 And Dl2 > dddd Then dddd = Dl2
+                                    If Dl2 < Dl1 And Dl2 > targetZh Then targetZh = Dl2
                                 End If
-                                If dddd < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then
-                                    dddd = XysjList(I).Zd
+                                If targetZh < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then
+                                    targetZh = XysjList(I).Zd
                                 End If
 
 
@@ -134,12 +134,12 @@ Partial Public Class StakeoutForm
                             End If
                         Else
                             If q = 1 Then
-                                If dddd < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then
-                                    dddd = XysjList(I).Qd
+                                If targetZh < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then
+                                    targetZh = XysjList(I).Qd
                                 End If
                             Else
-                                If dddd < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then
-                                    dddd = XysjList(I).Zd
+                                If targetZh < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then
+                                    targetZh = XysjList(I).Zd
                                 End If
                             End If
                             Exit For
@@ -150,24 +150,24 @@ Partial Public Class StakeoutForm
 
                 Next
                 ' Never steps below the alignment start, except in the "dl+" state.
-                If dddd < ddd Then
+                If targetZh < firstZh Then
                     If LeftText <> "dl+" Then
-                        dddd = ddd
+                        targetZh = firstZh
                     End If
 
                 End If
-                TextBox21.Text = Format(dddd, "##########0.000")
+                TextBox21.Text = Format(targetZh, "##########0.000")
                 ' Called with Nothing for sender and e.
                 Call Button6_Click(Nothing, Nothing)
             Case 51
-                If dddd <> DLWZ Then
-                    If dddd >= 0 Then
-                        dddd = DLWZ + N
+                If targetZh <> DLWZ Then
+                    If targetZh >= 0 Then
+                        targetZh = DLWZ + N
                     Else
-                        dddd = DLWZ
+                        targetZh = DLWZ
                     End If
                 Else
-                    dddd = DLWZ + N
+                    targetZh = DLWZ + N
                 End If
                 For I = 1 To ZB
                     If (XysjList(I).Qd - Dl1) * (XysjList(I).Zd - Dl1) <= 0 Then '找到了要求的段落
@@ -180,27 +180,27 @@ Partial Public Class StakeoutForm
                             If q = 1 Then
                                 If XysjList(I).A <> 0 Then
                                     Dl2 = ApplyBrokenChainage(RemoveBrokenChainage(ApplyBrokenChainage(XysjList(I).Qd) + XysjList(I).Ls))
-                                    If Dl2 > Dl1 And Dl2 < dddd Then dddd = Dl2
+                                    If Dl2 > Dl1 And Dl2 < targetZh Then targetZh = Dl2
                                 End If
                                 ' A step up is clamped to the element end unless the current
                                 ' chainage is already within 0.002 of it.
-                                If dddd > XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then dddd = XysjList(I).Zd
+                                If targetZh > XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then targetZh = XysjList(I).Zd
                             End If
                             If q = -1 Then
                                 If XysjList(I).A <> 0 Then
                                     Dl2 = ApplyBrokenChainage(RemoveBrokenChainage(ApplyBrokenChainage(XysjList(I).Qd) - XysjList(I).Ls))
-                                    If Dl2 > Dl1 And Dl2 < dddd Then dddd = Dl2
+                                    If Dl2 > Dl1 And Dl2 < targetZh Then targetZh = Dl2
                                 End If
 
-                                If dddd > XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then dddd = XysjList(I).Qd
+                                If targetZh > XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then targetZh = XysjList(I).Qd
 
                                 Exit For
                             End If
                         Else
                             If q = 1 Then
-                                If dddd > XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then dddd = XysjList(I).Zd
+                                If targetZh > XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then targetZh = XysjList(I).Zd
                             Else
-                                If dddd > XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then dddd = XysjList(I).Qd
+                                If targetZh > XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then targetZh = XysjList(I).Qd
                             End If
                             Exit For
                         End If
@@ -215,8 +215,8 @@ Partial Public Class StakeoutForm
                     k = XysjList(XsjMode).Qd
                 Else : k = XysjList(XsjMode).Zd
                 End If
-                If dddd > k Then dddd = k
-                TextBox21.Text = Format(dddd, "##########0.000")
+                If targetZh > k Then targetZh = k
+                TextBox21.Text = Format(targetZh, "##########0.000")
                 Call Button6_Click(Nothing, Nothing)
         End Select
         ' Setting Value re-centres the bar so 49 and 51 keep meaning step down and step up. It

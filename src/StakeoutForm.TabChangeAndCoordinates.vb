@@ -8,7 +8,7 @@ Partial Public Class StakeoutForm
     ''' the same CurrentX/CurrentY. LeftText and Succ are reset first because the projection may set
     ''' LeftText to "dl+" and reports success through Succ.
     ''' </summary>
-    Private Sub TabControl5_SelectedIndexChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl5.SelectedIndexChanged
+    Private Sub TabControl5_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl5.SelectedIndexChanged
         LeftText = "" '清空查询结果
         Succ = False
 
@@ -446,7 +446,7 @@ Partial Public Class StakeoutForm
         End If
     End Sub
 
-    Private Sub Button17_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
+    Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
         Try
 
 

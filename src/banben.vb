@@ -19,16 +19,16 @@ Public Class banben
             Dim Y As Single = PictureBox2.Height / 2
             Dim kx As Single = PictureBox2.Width / 239
             Dim ky As Single = PictureBox2.Height / 11
-            Dim mysb222 As SolidBrush
+            Dim percentBrush As SolidBrush
             ' Text starts at the centre, so from 50% the blue fill lies under it and green keeps
             ' it visible.
             If ProgressRatioK < 50 Then
-                mysb222 = New SolidBrush(Color.Blue)
+                percentBrush = New SolidBrush(Color.Blue)
             Else
-                mysb222 = New SolidBrush(Color.SpringGreen)
+                percentBrush = New SolidBrush(Color.SpringGreen)
             End If
-            e.Graphics.DrawString(Format(ProgressRatioK, "##0") & "%", font, mysb222, X * kx, 0 * ky)
-            font.Dispose() : mysb222.Dispose()
+            e.Graphics.DrawString(Format(ProgressRatioK, "##0") & "%", font, percentBrush, X * kx, 0 * ky)
+            font.Dispose() : percentBrush.Dispose()
         End If
         mySB.Dispose() : myPen.Dispose()
     End Sub

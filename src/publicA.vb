@@ -20,7 +20,7 @@ Module publicA
         Public Cir_x As Double
         Public Cir_y As Double
         Public CircleH As Double
-        Public ColseT As Boolean
+        Public Closed As Boolean
     End Structure
     Structure DmBounds
         Public up As Double
@@ -171,92 +171,92 @@ Module publicA
 #Region "函数"
 
     ''' <summary>
-    ''' Restores a shortened X. xxxx carries the last five integer digits and three decimals, and
-    ''' the leading digits come from CurrentX. For example, CurrentX = 3456789.123 and xxxx =
-    ''' 56790.5 give 3456790.5. When CurrentX has at most nine characters, xxxx is returned
+    ''' Restores a shortened X. shortX carries the last five integer digits and three decimals, and
+    ''' the leading digits come from CurrentX. For example, CurrentX = 3456789.123 and shortX =
+    ''' 56790.5 give 3456790.5. When CurrentX has at most nine characters, shortX is returned
     ''' unchanged.
     ''' </summary>
-    Public Function Xlong(ByRef xxxx As Double) As Double
+    Public Function Xlong(ByRef shortX As Double) As Double
         Dim Xstr As String
         Dim Qxd As String
-        Dim kkkk As String
+        Dim tailText As String
         Xstr = Trim(Format(CurrentX, "##########0.000"))
-        kkkk = Trim(Format(xxxx, "00000.000"))
+        tailText = Trim(Format(shortX, "00000.000"))
         If Xstr.Length > 9 Then
             Qxd = Mid(Xstr, 1, Xstr.Length - 9)
-            Xstr = Qxd + kkkk
+            Xstr = Qxd + tailText
             ' The text is parsed with Val and then converted back to Double on return.
             Xlong = Format(Val(Xstr), "")
         Else
-            Xlong = xxxx
+            Xlong = shortX
         End If
     End Function
     ''' <summary>
     ''' Same as Xlong, but the leading digits come from CurrentY.
     ''' </summary>
-    Public Function Ylong(ByRef yyyy As Double) As Double
+    Public Function Ylong(ByRef shortY As Double) As Double
         Dim Ystr As String
         Dim Qxd As String
-        Dim kkkk As String
+        Dim tailText As String
         Ystr = Trim(Format(CurrentY, "##########0.000"))
-        kkkk = Trim(Format(yyyy, "00000.000"))
+        tailText = Trim(Format(shortY, "00000.000"))
         If Ystr.Length > 9 Then
             Qxd = Mid(Ystr, 1, Ystr.Length - 9)
-            Ystr = Qxd + kkkk
+            Ystr = Qxd + tailText
             Ylong = Format(Val(Ystr), "")
         Else
-            Ylong = yyyy
+            Ylong = shortY
         End If
     End Function
     ''' <summary>
     ''' Same as Xlong with a six-digit integer tail, so ten characters are replaced.
     ''' </summary>
-    Public Function BXlong(ByRef xxxx As Double) As Double
+    Public Function BXlong(ByRef shortX As Double) As Double
         Dim Xstr As String
         Dim Qxd As String
-        Dim kkkk As String
+        Dim tailText As String
         Xstr = Trim(Format(CurrentX, "##########0.000"))
-        kkkk = Trim(Format(xxxx, "000000.000"))
+        tailText = Trim(Format(shortX, "000000.000"))
         If Xstr.Length > 10 Then
             Qxd = Mid(Xstr, 1, Xstr.Length - 10)
-            Xstr = Qxd + kkkk
+            Xstr = Qxd + tailText
             BXlong = Format(Val(Xstr), "")
         Else
-            BXlong = xxxx
+            BXlong = shortX
         End If
     End Function
     ''' <summary>
     ''' Same as BXlong, using CurrentY.
     ''' </summary>
-    Public Function BYlong(ByRef yyyy As Double) As Double
+    Public Function BYlong(ByRef shortY As Double) As Double
         Dim Ystr As String
         Dim Qxd As String
-        Dim kkkk As String
+        Dim tailText As String
         Ystr = Trim(Format(CurrentY, "##########0.000"))
-        kkkk = Trim(Format(yyyy, "000000.000"))
+        tailText = Trim(Format(shortY, "000000.000"))
         If Ystr.Length > 10 Then
             Qxd = Mid(Ystr, 1, Ystr.Length - 10)
-            Ystr = Qxd + kkkk
+            Ystr = Qxd + tailText
             BYlong = Format(Val(Ystr), "")
         Else
-            BYlong = yyyy
+            BYlong = shortY
         End If
     End Function
     ''' <summary>
     ''' Same as Xlong with a seven-digit integer tail, using CurrentX.
     ''' </summary>
-    Public Function NXlong(ByRef xxxx As Double) As Double
+    Public Function NXlong(ByRef shortX As Double) As Double
         Dim Xstr As String
         Dim Qxd As String
-        Dim kkkk As String
+        Dim tailText As String
         Xstr = Trim(Format(CurrentX, "##########0.000"))
-        kkkk = Trim(Format(xxxx, "0000000.000"))
+        tailText = Trim(Format(shortX, "0000000.000"))
         If Xstr.Length > 11 Then
             Qxd = Mid(Xstr, 1, Xstr.Length - 11)
-            Xstr = Qxd + kkkk
+            Xstr = Qxd + tailText
             NXlong = Format(Val(Xstr), "")
         Else
-            NXlong = xxxx
+            NXlong = shortX
         End If
     End Function
 #End Region
