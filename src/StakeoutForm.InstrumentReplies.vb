@@ -527,7 +527,7 @@ CON33:
                     End Select
                 End If
 
-AAA:            Select Case Len(mg)
+                Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
@@ -618,7 +618,7 @@ AAA:            Select Case Len(mg)
                             GoTo CON4
                     End Select
                 End If
-BBB:            Select Case Len(mg)
+                Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
@@ -937,7 +937,7 @@ BBB:            Select Case Len(mg)
                 End Select
 
             Case "拓普康3"
-CCC:            Try
+                Try
                     dct = InStr(1, Read_D, sd1)
                 Catch ex As Exception
                 End Try
@@ -963,7 +963,7 @@ CCC:            Try
                     End Select
                 End If
 
-CCC1:           Select Case Len(mg)
+                Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
@@ -1022,7 +1022,7 @@ CCC1:           Select Case Len(mg)
                 End Select
 
             Case "索佳"
-CGGG:           Try
+                Try
                     mgA = InStr(1, mg, SerialPort1.NewLine)
                 Catch ex As Exception
                 End Try
@@ -1086,7 +1086,7 @@ CGGG:           Try
                 End Select
 
             Case "宾得"
-DDD:            Try
+                Try
                     mgA = InStr(1, mg, SerialPort1.NewLine)
                 Catch ex As Exception
                 End Try
@@ -1229,7 +1229,7 @@ DDD:            Try
                 End Select
 
             Case "宾得2"
-EEE:            Try
+                Try
                     mgA = InStr(1, mg, SerialPort1.NewLine)
                 Catch ex As Exception
                 End Try
@@ -1463,7 +1463,7 @@ EEE:            Try
 
 
             Case "南方"
-CGEE:           Try
+                Try
                     dct = InStr(1, Read_D, sd1)
                 Catch ex As Exception
                 End Try
@@ -1491,7 +1491,7 @@ CGEE:           Try
                     End Select
                 End If
 
-CGE1:           Select Case Len(mg)
+                Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
@@ -1654,7 +1654,7 @@ CGE1:           Select Case Len(mg)
                 End Select
 
             Case "南方2"
-CGFF:           Try
+                Try
                     dct = InStr(1, Read_D, sd1)
                 Catch ex As Exception
                 End Try
@@ -1681,7 +1681,7 @@ CGFF:           Try
                             GoTo CON4
                     End Select
                 End If
-CGF1:           Select Case Len(mg)
+                Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
@@ -2047,7 +2047,7 @@ CGF1:           Select Case Len(mg)
                     End If
                 End If
 
-GGGG:           Select Case Len(mg)
+                Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
@@ -2292,7 +2292,7 @@ GGGG:           Select Case Len(mg)
                 End Select
 
             Case "三鼎"
-SAND:           Try
+                Try
                     mgA = InStr(1, mg, SerialPort1.NewLine)
                 Catch ex As Exception
                 End Try
@@ -2445,7 +2445,7 @@ SAND:           Try
                 End Select
 
             Case "科维"
-GGGD:           Try
+                Try
                     dct = InStr(1, Read_D, sd1)
                 Catch ex As Exception
                 End Try
@@ -2474,7 +2474,7 @@ GGGD:           Try
                     End Select
                 End If
 
-GGGD1:          Select Case Len(mg)
+                Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
@@ -2796,7 +2796,7 @@ GGGD1:          Select Case Len(mg)
                 GoTo CON4
 
             Case "苏一光"
-CGHH:           Try
+                Try
                     mgA = InStr(1, mg, SerialPort1.NewLine)
                 Catch ex As Exception
                 End Try
@@ -2885,7 +2885,7 @@ CGHH:           Try
                 End Select
 
             Case "博飞"
-CHHH:           Try
+                Try
                     dct = InStr(1, Read_D, sd1)
                 Catch ex As Exception
                 End Try
@@ -2913,7 +2913,7 @@ CHHH:           Try
                     End Select
                 End If
 
-CHH1:           Select Case Len(mg)
+                Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
@@ -3342,7 +3342,7 @@ CHH1:           Select Case Len(mg)
                     End If
                 End If
 
-GGRD:           Select Case Len(mg)
+                Select Case Len(mg)
                     Case Is <= 2
                         If mg = vbCrLf Then
                             mg = ""
@@ -3436,7 +3436,7 @@ GGRD:           Select Case Len(mg)
                 End Select
 
             Case "科力达"
-CHJK:           Try
+                Try
                     mgA = InStr(1, mg, SerialPort1.NewLine)
                 Catch ex As Exception
                 End Try
@@ -3499,7 +3499,7 @@ CHJK:           Try
                 End Select
 
             Case "欧波"
-OUbO:           Select Case Len(mg)
+                Select Case Len(mg)
                     Case 4
                         If mg = Chr(2) + "RD" + Chr(13) Then
                             mgb = "配置未连接！"
