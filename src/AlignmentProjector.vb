@@ -562,7 +562,7 @@ Public Function ApplyStationOffset(ByVal kk As Double) As Double
     ApplyStationOffset = kk + publicA.XdlList(1).go - publicA.XdlList(1).come
     ' When come exceeds go, stations repeat after the break. LeftText flags results that fall
     ' inside the repeated range, with 0.002 tolerance at its top.
-    If publicA.XdlList(1).come > publicA.XdlList(1).go And publicA.XdlList(1).come + 0.002 >= ApplyStationOffset And publicA.XdlList(1).go < ApplyStationOffset Then
+    If publicA.XdlList(1).come > publicA.XdlList(1).go And publicA.XdlList(1).come + publicA.ZEROD >= ApplyStationOffset And publicA.XdlList(1).go < ApplyStationOffset Then
       publicA.LeftText = "dl+"
     End If
     Exit Function
@@ -578,7 +578,7 @@ Public Function ApplyStationOffset(ByVal kk As Double) As Double
       If idx = publicA.Degrees + 1 Then
         If kk > publicA.XdlList(idx - 1).go - publicA.XdlList(idx - 1).cd Then
           ApplyStationOffset = kk + publicA.XdlList(idx - 1).cd
-          If publicA.XdlList(idx - 1).come > publicA.XdlList(idx - 1).go And publicA.XdlList(idx - 1).come + 0.002 >= ApplyStationOffset And publicA.XdlList(idx - 1).go < ApplyStationOffset Then
+          If publicA.XdlList(idx - 1).come > publicA.XdlList(idx - 1).go And publicA.XdlList(idx - 1).come + publicA.ZEROD >= ApplyStationOffset And publicA.XdlList(idx - 1).go < ApplyStationOffset Then
             publicA.LeftText = "dl+"
           End If
           Exit Function
@@ -588,7 +588,7 @@ Public Function ApplyStationOffset(ByVal kk As Double) As Double
       ' on that scale, and cd of the earlier break is added.
       If kk <= publicA.XdlList(idx).come - publicA.XdlList(idx - 1).cd And kk > publicA.XdlList(idx - 1).go - publicA.XdlList(idx - 1).cd Then
         ApplyStationOffset = kk + publicA.XdlList(idx - 1).cd
-        If publicA.XdlList(idx - 1).come > publicA.XdlList(idx - 1).go And publicA.XdlList(idx - 1).come + 0.002 >= ApplyStationOffset And publicA.XdlList(idx - 1).go < ApplyStationOffset Then
+        If publicA.XdlList(idx - 1).come > publicA.XdlList(idx - 1).go And publicA.XdlList(idx - 1).come + publicA.ZEROD >= ApplyStationOffset And publicA.XdlList(idx - 1).go < ApplyStationOffset Then
           publicA.LeftText = "dl+"
         End If
         Exit Function

@@ -206,7 +206,7 @@ Module CadDistanceMath
                 ' With no wrap, this accepts dhd between dhd1 and dhd2. After a wrap, dhd2-dhd1
                 ' turns negative and the test accepts the wrapped range. The 1e-8 tolerance admits
                 ' the arc ends.
-                If (dhd - dhd1) * (dhd - dhd2) * (dhd2 - dhd1) < 0.00000001 Then
+                If (dhd - dhd1) * (dhd - dhd2) * (dhd2 - dhd1) < ZERO Then
                     Dd = Math.Sqrt(r * r - (PT(0) - cent(0)) * (PT(0) - cent(0))) - (PT(1) - cent(1))
                 Else
                     Dd = 10000
@@ -236,7 +236,7 @@ Module CadDistanceMath
                 If dhd2 > 2 * Math.PI Then
                     dhd2 = dhd2 - 2 * Math.PI
                 End If
-                If (dhd - dhd1) * (dhd - dhd2) * (dhd2 - dhd1) < 0.00000001 Then
+                If (dhd - dhd1) * (dhd - dhd2) * (dhd2 - dhd1) < ZERO Then
                     Dd = cent(1) - PT(1) - Math.Sqrt(r * r - (PT(0) - cent(0)) * (PT(0) - cent(0)))
                 Else
                     Dd = 10000

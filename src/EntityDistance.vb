@@ -183,7 +183,7 @@ Module EntityDistance
         ' The product is positive only when theta1 lies outside the sweep, even when the sweep
         ' wraps past 0. The tolerance keeps a point at an arc end on the arc. Outside the sweep,
         ' the nearer endpoint is used.
-        If (theta1 - thetacenter) * (theta1 - theta4) * (theta4 - thetacenter) > 0.00000001 Then
+        If (theta1 - thetacenter) * (theta1 - theta4) * (theta4 - thetacenter) > ZERO Then
             If d2 > dist Then
                 d1 = dist
                 Epoint0 = ptEnd(0)

@@ -660,7 +660,7 @@ Module RoadAlignment
                 ' The 0.002 lets a result just past come still count as repeated. With come = 1050
                 ' and go = 1000, 1070 gives 1020, which lies in (1000, 1050.002], so -1020 is
                 ' returned; 1150 gives 1100.
-                If XdlList(1).come > XdlList(1).go And XdlList(1).come + 0.002 >= RemoveBrokenChainage And XdlList(1).go < RemoveBrokenChainage Then RemoveBrokenChainage = -RemoveBrokenChainage
+                If XdlList(1).come > XdlList(1).go And XdlList(1).come + ZEROD >= RemoveBrokenChainage And XdlList(1).go < RemoveBrokenChainage Then RemoveBrokenChainage = -RemoveBrokenChainage
             End If
             Exit Function
 
@@ -676,7 +676,7 @@ Module RoadAlignment
                 If j = Degrees + 1 Then
                     If kk > (XdlList(j - 1).go - XdlList(j - 1).cd) Then
                         RemoveBrokenChainage = kk + XdlList(j - 1).cd
-                        If XdlList(j - 1).come > XdlList(j - 1).go And XdlList(j - 1).come + 0.002 >= RemoveBrokenChainage And XdlList(j - 1).go < RemoveBrokenChainage Then RemoveBrokenChainage = -RemoveBrokenChainage
+                        If XdlList(j - 1).come > XdlList(j - 1).go And XdlList(j - 1).come + ZEROD >= RemoveBrokenChainage And XdlList(j - 1).go < RemoveBrokenChainage Then RemoveBrokenChainage = -RemoveBrokenChainage
                         Exit Function
                     End If
                 End If
@@ -685,7 +685,7 @@ Module RoadAlignment
                 ' shifted back by break j-1's cd.
                 If kk <= XdlList(j).come - XdlList(j - 1).cd And kk > XdlList(j - 1).go - XdlList(j - 1).cd Then
                     RemoveBrokenChainage = kk + XdlList(j - 1).cd
-                    If XdlList(j - 1).come > XdlList(j - 1).go And XdlList(j - 1).come + 0.002 >= RemoveBrokenChainage And XdlList(j - 1).go < RemoveBrokenChainage Then RemoveBrokenChainage = -RemoveBrokenChainage
+                    If XdlList(j - 1).come > XdlList(j - 1).go And XdlList(j - 1).come + ZEROD >= RemoveBrokenChainage And XdlList(j - 1).go < RemoveBrokenChainage Then RemoveBrokenChainage = -RemoveBrokenChainage
                     Exit Function
                 End If
             End If

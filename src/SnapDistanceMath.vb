@@ -187,7 +187,7 @@ Module SnapDistanceMath
                 ' One test covers both cases. When R2 < Zx the product is negative only for R1
                 ' between them. When Zx wrapped below R2, it is negative only for R1 above R2 or
                 ' below Zx. The small tolerance lets the arc ends count as hits.
-                If (R1 - R2) * (R1 - Zx) * (Zx - R2) < 0.00000001 Then
+                If (R1 - R2) * (R1 - Zx) * (Zx - R2) < ZERO Then
                     ' Signed horizontal distance to the crossing on the point's side of the
                     ' centre; centre (0,0), R 5 and point (1,3) give 4 - 1 = 3.
                     t = Math.Sqrt(R * R - (PT(1) - PTc(1)) * (PT(1) - PTc(1))) - (PT(0) - PTc(0))
@@ -213,7 +213,7 @@ Module SnapDistanceMath
                 Zx = Zx - 2 * Pi
             End If
 
-            If (R1 - R2) * (R1 - Zx) * (Zx - R2) < 0.00000001 Then
+            If (R1 - R2) * (R1 - Zx) * (Zx - R2) < ZERO Then
                 t = Math.Sqrt(R * R - (PT(1) - PTc(1)) * (PT(1) - PTc(1))) - (PTc(0) - PT(0))
             Else
                 t = 10000.0#

@@ -157,7 +157,7 @@ Partial Public Class StakeoutForm
         ' dropped and the field is shown positive.
         If CurrentFyZh < 0 Then
             LeadingStation = ApplyBrokenChainage(-CurrentFyZh) : ddzz_Lxn = ApplyBrokenChainage(CurrentFyZh)
-            If Abs(ddzz_Lxn - LeadingStation) < 0.002 Then
+            If Abs(ddzz_Lxn - LeadingStation) < ZEROD Then
                 CurrentFyZh = -CurrentFyZh
                 TextBox21.Text = Format(CurrentFyZh, "##########0.000")
                 LeftText = ""
@@ -233,7 +233,7 @@ Partial Public Class StakeoutForm
         ComputeOffsetCoordinates(CurrentDmZh, CurrentJz, Dx, Ycjj, Succ)
         If CurrentDmZh < 0 Then
             LeadingStation = ApplyBrokenChainage(-CurrentDmZh) : ddzz_Lxn = ApplyBrokenChainage(CurrentDmZh)
-            If Abs(ddzz_Lxn - LeadingStation) < 0.002 Then
+            If Abs(ddzz_Lxn - LeadingStation) < ZEROD Then
                 CurrentDmZh = -CurrentDmZh
                 TextBox31.Text = Format(CurrentDmZh, "##########0.000")
                 LeftText = ""

@@ -114,7 +114,7 @@ Partial Public Class StakeoutForm
                                 End If
                                 ' A step down is clamped to the element start unless the current
                                 ' chainage is already within 0.002 of it.
-                                If targetZh < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then
+                                If targetZh < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > ZEROD Then
                                     targetZh = XysjList(I).Qd
                                 End If
 
@@ -125,7 +125,7 @@ Partial Public Class StakeoutForm
                                     Dl2 = ApplyBrokenChainage(RemoveBrokenChainage(ApplyBrokenChainage(XysjList(I).Qd) - XysjList(I).Ls))
                                     If Dl2 < Dl1 And Dl2 > targetZh Then targetZh = Dl2
                                 End If
-                                If targetZh < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then
+                                If targetZh < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > ZEROD Then
                                     targetZh = XysjList(I).Zd
                                 End If
 
@@ -134,11 +134,11 @@ Partial Public Class StakeoutForm
                             End If
                         Else
                             If q = 1 Then
-                                If targetZh < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then
+                                If targetZh < XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > ZEROD Then
                                     targetZh = XysjList(I).Qd
                                 End If
                             Else
-                                If targetZh < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then
+                                If targetZh < XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > ZEROD Then
                                     targetZh = XysjList(I).Zd
                                 End If
                             End If
@@ -184,7 +184,7 @@ Partial Public Class StakeoutForm
                                 End If
                                 ' A step up is clamped to the element end unless the current
                                 ' chainage is already within 0.002 of it.
-                                If targetZh > XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then targetZh = XysjList(I).Zd
+                                If targetZh > XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > ZEROD Then targetZh = XysjList(I).Zd
                             End If
                             If q = -1 Then
                                 If XysjList(I).A <> 0 Then
@@ -192,15 +192,15 @@ Partial Public Class StakeoutForm
                                     If Dl2 > Dl1 And Dl2 < targetZh Then targetZh = Dl2
                                 End If
 
-                                If targetZh > XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then targetZh = XysjList(I).Qd
+                                If targetZh > XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > ZEROD Then targetZh = XysjList(I).Qd
 
                                 Exit For
                             End If
                         Else
                             If q = 1 Then
-                                If targetZh > XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > 0.002 Then targetZh = XysjList(I).Zd
+                                If targetZh > XysjList(I).Zd And Math.Abs(XysjList(I).Zd - Dl1) > ZEROD Then targetZh = XysjList(I).Zd
                             Else
-                                If targetZh > XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > 0.002 Then targetZh = XysjList(I).Qd
+                                If targetZh > XysjList(I).Qd And Math.Abs(XysjList(I).Qd - Dl1) > ZEROD Then targetZh = XysjList(I).Qd
                             End If
                             Exit For
                         End If
