@@ -319,7 +319,7 @@ Module LineJoinData
     ' 由两点各自坐标求交点 按图2基线定义
     Public Function AddBgIntersection(ByVal Y1 As Double, ByVal H1 As Double, ByVal Y2 As Double, ByVal H2 As Double, ByVal Y3 As Double, ByVal H3 As Double, ByVal Y4 As Double, ByVal H4 As Double, ByRef Jdy As Double, ByRef Jdh As Double) As Boolean
 
-        Dim JmaxY, JminY, Jmaxh, Jminh As Double
+        Dim Jmaxh, Jminh As Double
         Dim sm As Long
         ' LeftLjPoints must be allocated before the call, since UBound raises on an unset array.
         ' It also needs an upper bound above 1, or the result is False.

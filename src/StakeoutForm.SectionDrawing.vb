@@ -1,6 +1,5 @@
 Imports System.Drawing.Imaging
 Imports System.Drawing.Drawing2D
-Imports TapiLib
 
 
 Partial Public Class StakeoutForm
