@@ -5,7 +5,7 @@ Public Sub ProjectPointToAlignment(ByVal DDxx As Double, ByVal DDyy As Double, B
   Dim IAJ As Double, AZJ As Double
   Dim xsjms As Integer
   On Error Resume Next
-  xsjms = publicA.XsjMode
+  xsjms = SharedState.XsjMode
   If xsjms = 0 Then
     SGxx = 0
     SGyy = 0
@@ -14,11 +14,11 @@ Public Sub ProjectPointToAlignment(ByVal DDxx As Double, ByVal DDyy As Double, B
   End If
   ' Elements are tried in list order, and the first one whose station and offset limits hold wins.
   For ii = 1 To xsjms
-    bx = RoadAlignment.ApplyBrokenChainage(publicA.XysjList(ii).Qd)
-    by = RoadAlignment.ApplyBrokenChainage(publicA.XysjList(ii).Zd)
+    bx = RoadAlignment.ApplyBrokenChainage(SharedState.XysjList(ii).Qd)
+    by = RoadAlignment.ApplyBrokenChainage(SharedState.XysjList(ii).Zd)
     Qszh = ""
-    publicA.LeftText = ""
-    With publicA.XysjList(ii)
+    SharedState.LeftText = ""
+    With SharedState.XysjList(ii)
       ' rw is -1 when chainage decreases along the element. It flips the along-track sign in every
       ' formula and the order of bx and by in the range tests.
       If bx > by Then rw = -1 Else rw = 1
@@ -42,11 +42,11 @@ Public Sub ProjectPointToAlignment(ByVal DDxx As Double, ByVal DDyy As Double, B
           kk = kl + bx
           If rw = 1 Then
             ' A single-element alignment is accepted with no station or offset range check.
-            If xsjms = 1 Then kk = ApplyStationOffset(kk) : publicA.DesignAzimuth = Fwj : publicA.CurveTypeCode = "zxs" : Exit For
-            If kk >= bx And kk <= by And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then kk = ApplyStationOffset(kk) : publicA.DesignAzimuth = Fwj : publicA.CurveTypeCode = "zxs" : Exit For
+            If xsjms = 1 Then kk = ApplyStationOffset(kk) : SharedState.DesignAzimuth = Fwj : SharedState.CurveTypeCode = "zxs" : Exit For
+            If kk >= bx And kk <= by And kr <= SharedState.RightLimit And kr >= SharedState.LeftLimit Then kk = ApplyStationOffset(kk) : SharedState.DesignAzimuth = Fwj : SharedState.CurveTypeCode = "zxs" : Exit For
           Else
-            If xsjms = 1 Then kk = ApplyStationOffset(kk) : publicA.DesignAzimuth = Fwj : publicA.CurveTypeCode = "zxs" : Exit For
-            If kk >= by And kk <= bx And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then kk = ApplyStationOffset(kk) : publicA.DesignAzimuth = Fwj : publicA.CurveTypeCode = "zxs" : Exit For
+            If xsjms = 1 Then kk = ApplyStationOffset(kk) : SharedState.DesignAzimuth = Fwj : SharedState.CurveTypeCode = "zxs" : Exit For
+            If kk >= by And kk <= bx And kr <= SharedState.RightLimit And kr >= SharedState.LeftLimit Then kk = ApplyStationOffset(kk) : SharedState.DesignAzimuth = Fwj : SharedState.CurveTypeCode = "zxs" : Exit For
           End If
         Case -1
           If rw = 1 Then
@@ -140,14 +140,14 @@ Public Sub ProjectPointToAlignment(ByVal DDxx As Double, ByVal DDyy As Double, B
             kk = Drc + kl
             ' Tolerance of 0.01 on each end lets points exactly at the spiral/arc junction or the
             ' element end match.
-            If kk >= bx + .Ls - 0.01 And kk <= by + 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
+            If kk >= bx + .Ls - 0.01 And kk <= by + 0.01 And kr <= SharedState.RightLimit And kr >= SharedState.LeftLimit Then
               kk = ApplyStationOffset(kk)
-              publicA.DesignAzimuth = Fwj + AZJ + Math.PI / 2
+              SharedState.DesignAzimuth = Fwj + AZJ + Math.PI / 2
               ' Keeps the azimuth in [0, 2π] after adding the quarter turn to the centre
               ' direction.
-              If publicA.DesignAzimuth < 0 Then publicA.DesignAzimuth = publicA.DesignAzimuth + 2 * Math.PI
-              If publicA.DesignAzimuth > 2 * Math.PI Then publicA.DesignAzimuth = publicA.DesignAzimuth - 2 * Math.PI
-              publicA.CurveTypeCode = "lyqx"
+              If SharedState.DesignAzimuth < 0 Then SharedState.DesignAzimuth = SharedState.DesignAzimuth + 2 * Math.PI
+              If SharedState.DesignAzimuth > 2 * Math.PI Then SharedState.DesignAzimuth = SharedState.DesignAzimuth - 2 * Math.PI
+              SharedState.CurveTypeCode = "lyqx"
               Exit For
             End If
 
@@ -171,17 +171,17 @@ LeftSpiralForward:
               If Math.Abs(kl) < 0.0001 Then
                 kl = rw * (kk + rw * kl)
                 kk = Drc + kl
-                If kk >= bx - 0.01 And kk <= bx + .Ls + 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
+                If kk >= bx - 0.01 And kk <= bx + .Ls + 0.01 And kr <= SharedState.RightLimit And kr >= SharedState.LeftLimit Then
                   kk = ApplyStationOffset(kk)
-                  publicA.DesignAzimuth = Fwj + br
-                  If publicA.DesignAzimuth < 0 Then publicA.DesignAzimuth = publicA.DesignAzimuth + 2 * Math.PI
-                  If publicA.DesignAzimuth > 2 * Math.PI Then publicA.DesignAzimuth = publicA.DesignAzimuth - 2 * Math.PI
+                  SharedState.DesignAzimuth = Fwj + br
+                  If SharedState.DesignAzimuth < 0 Then SharedState.DesignAzimuth = SharedState.DesignAzimuth + 2 * Math.PI
+                  If SharedState.DesignAzimuth > 2 * Math.PI Then SharedState.DesignAzimuth = SharedState.DesignAzimuth - 2 * Math.PI
                   ' Qszh is set only when the element uses a shifted spiral origin, and that
                   ' selects the alternative type code.
                   If Qszh = "z" Then
-                    publicA.CurveTypeCode = "zlhhqx"
+                    SharedState.CurveTypeCode = "zlhhqx"
                   Else
-                    publicA.CurveTypeCode = "lhhqx"
+                    SharedState.CurveTypeCode = "lhhqx"
                   End If
                   Exit For
                 Else
@@ -197,7 +197,7 @@ LeftSpiralForward:
                   kk = Math.Abs(kk + rw * kl)
                 End If
               End If
-            Loop Until kr >= 2 * publicA.RightLimit Or kr <= 2 * publicA.LeftLimit
+            Loop Until kr >= 2 * SharedState.RightLimit Or kr <= 2 * SharedState.LeftLimit
           Else
             If .R = 0 Then .R = 0.0001
             If .A > 0 And Math.Abs(.A * .A / .R - .Ls) > 0.03 Then
@@ -260,12 +260,12 @@ LeftSpiralForward:
             kl = rw * (Kdu + Math.Abs(AZJ - IAJ) * .R)
             kr = lw * (.R - c0)
             kk = Drc + kl
-            If kk <= bx - .Ls + 0.01 And kk >= by - 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
+            If kk <= bx - .Ls + 0.01 And kk >= by - 0.01 And kr <= SharedState.RightLimit And kr >= SharedState.LeftLimit Then
               kk = ApplyStationOffset(kk)
-              publicA.DesignAzimuth = Fwj + AZJ + Math.PI / 2
-              If publicA.DesignAzimuth < 0 Then publicA.DesignAzimuth = publicA.DesignAzimuth + 2 * Math.PI
-              If publicA.DesignAzimuth > 2 * Math.PI Then publicA.DesignAzimuth = publicA.DesignAzimuth - 2 * Math.PI
-              publicA.CurveTypeCode = "lyqx"
+              SharedState.DesignAzimuth = Fwj + AZJ + Math.PI / 2
+              If SharedState.DesignAzimuth < 0 Then SharedState.DesignAzimuth = SharedState.DesignAzimuth + 2 * Math.PI
+              If SharedState.DesignAzimuth > 2 * Math.PI Then SharedState.DesignAzimuth = SharedState.DesignAzimuth - 2 * Math.PI
+              SharedState.CurveTypeCode = "lyqx"
               Exit For
             End If
             GoTo NextElement
@@ -284,15 +284,15 @@ LeftSpiralBackward:
               If Math.Abs(kl) < 0.0001 Then
                 kl = rw * (kk + rw * kl)
                 kk = Drc + kl
-                If kk <= bx + 0.01 And kk >= bx - .Ls - 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
+                If kk <= bx + 0.01 And kk >= bx - .Ls - 0.01 And kr <= SharedState.RightLimit And kr >= SharedState.LeftLimit Then
                   kk = ApplyStationOffset(kk)
-                  publicA.DesignAzimuth = Fwj + br
-                  If publicA.DesignAzimuth < 0 Then publicA.DesignAzimuth = publicA.DesignAzimuth + 2 * Math.PI
-                  If publicA.DesignAzimuth > 2 * Math.PI Then publicA.DesignAzimuth = publicA.DesignAzimuth - 2 * Math.PI
+                  SharedState.DesignAzimuth = Fwj + br
+                  If SharedState.DesignAzimuth < 0 Then SharedState.DesignAzimuth = SharedState.DesignAzimuth + 2 * Math.PI
+                  If SharedState.DesignAzimuth > 2 * Math.PI Then SharedState.DesignAzimuth = SharedState.DesignAzimuth - 2 * Math.PI
                   If Qszh = "z" Then
-                    publicA.CurveTypeCode = "zlhhqx"
+                    SharedState.CurveTypeCode = "zlhhqx"
                   Else
-                    publicA.CurveTypeCode = "lhhqx"
+                    SharedState.CurveTypeCode = "lhhqx"
                   End If
                   Exit For
                 Else
@@ -305,7 +305,7 @@ LeftSpiralBackward:
                   kk = Math.Abs(kk + rw * kl)
                 End If
               End If
-            Loop Until kr >= 2 * publicA.RightLimit Or kr <= 2 * publicA.LeftLimit Or Math.Abs(kk) > .Ls + 0.05
+            Loop Until kr >= 2 * SharedState.RightLimit Or kr <= 2 * SharedState.LeftLimit Or Math.Abs(kk) > .Ls + 0.05
           End If
         Case 1
           If rw = 1 Then
@@ -370,12 +370,12 @@ LeftSpiralBackward:
             kl = rw * (Kdu + Math.Abs(AZJ - IAJ) * .R)
             kr = lw * (.R - c0)
             kk = Drc + kl
-            If kk >= bx + .Ls - 0.01 And kk <= by + 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
+            If kk >= bx + .Ls - 0.01 And kk <= by + 0.01 And kr <= SharedState.RightLimit And kr >= SharedState.LeftLimit Then
               kk = ApplyStationOffset(kk)
-              publicA.DesignAzimuth = Fwj + AZJ - Math.PI / 2
-              If publicA.DesignAzimuth < 0 Then publicA.DesignAzimuth = publicA.DesignAzimuth + 2 * Math.PI
-              If publicA.DesignAzimuth > 2 * Math.PI Then publicA.DesignAzimuth = publicA.DesignAzimuth - 2 * Math.PI
-              publicA.CurveTypeCode = "ryqx"
+              SharedState.DesignAzimuth = Fwj + AZJ - Math.PI / 2
+              If SharedState.DesignAzimuth < 0 Then SharedState.DesignAzimuth = SharedState.DesignAzimuth + 2 * Math.PI
+              If SharedState.DesignAzimuth > 2 * Math.PI Then SharedState.DesignAzimuth = SharedState.DesignAzimuth - 2 * Math.PI
+              SharedState.CurveTypeCode = "ryqx"
               Exit For
             End If
             GoTo NextElement
@@ -394,15 +394,15 @@ RightSpiralForward:
               If Math.Abs(kl) < 0.0001 Then
                 kl = rw * (kk + rw * kl)
                 kk = Drc + kl
-                If kk >= bx - 0.01 And kk <= bx + .Ls + 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
+                If kk >= bx - 0.01 And kk <= bx + .Ls + 0.01 And kr <= SharedState.RightLimit And kr >= SharedState.LeftLimit Then
                   kk = ApplyStationOffset(kk)
-                  publicA.DesignAzimuth = Fwj + br
-                  If publicA.DesignAzimuth < 0 Then publicA.DesignAzimuth = publicA.DesignAzimuth + 2 * Math.PI
-                  If publicA.DesignAzimuth > 2 * Math.PI Then publicA.DesignAzimuth = publicA.DesignAzimuth - 2 * Math.PI
+                  SharedState.DesignAzimuth = Fwj + br
+                  If SharedState.DesignAzimuth < 0 Then SharedState.DesignAzimuth = SharedState.DesignAzimuth + 2 * Math.PI
+                  If SharedState.DesignAzimuth > 2 * Math.PI Then SharedState.DesignAzimuth = SharedState.DesignAzimuth - 2 * Math.PI
                   If Qszh = "z" Then
-                    publicA.CurveTypeCode = "zrhhqx"
+                    SharedState.CurveTypeCode = "zrhhqx"
                   Else
-                    publicA.CurveTypeCode = "rhhqx"
+                    SharedState.CurveTypeCode = "rhhqx"
                   End If
                   Exit For
                 Else
@@ -415,7 +415,7 @@ RightSpiralForward:
                   kk = Math.Abs(kk + rw * kl)
                 End If
               End If
-            Loop Until kr >= 2 * publicA.RightLimit Or kr <= 2 * publicA.LeftLimit
+            Loop Until kr >= 2 * SharedState.RightLimit Or kr <= 2 * SharedState.LeftLimit
           Else
             If .R = 0 Then .R = 0.0001
             If .A > 0 And Math.Abs(.A * .A / .R - .Ls) > 0.03 Then
@@ -478,12 +478,12 @@ RightSpiralForward:
             kl = rw * (Kdu + Math.Abs(IAJ - AZJ) * .R)
             kr = lw * (.R - c0)
             kk = Drc + kl
-            If kk <= bx - .Ls + 0.01 And kk >= by - 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
+            If kk <= bx - .Ls + 0.01 And kk >= by - 0.01 And kr <= SharedState.RightLimit And kr >= SharedState.LeftLimit Then
               kk = ApplyStationOffset(kk)
-              publicA.DesignAzimuth = Fwj + AZJ - Math.PI / 2
-              If publicA.DesignAzimuth < 0 Then publicA.DesignAzimuth = publicA.DesignAzimuth + 2 * Math.PI
-              If publicA.DesignAzimuth > 2 * Math.PI Then publicA.DesignAzimuth = publicA.DesignAzimuth - 2 * Math.PI
-              publicA.CurveTypeCode = "ryqx"
+              SharedState.DesignAzimuth = Fwj + AZJ - Math.PI / 2
+              If SharedState.DesignAzimuth < 0 Then SharedState.DesignAzimuth = SharedState.DesignAzimuth + 2 * Math.PI
+              If SharedState.DesignAzimuth > 2 * Math.PI Then SharedState.DesignAzimuth = SharedState.DesignAzimuth - 2 * Math.PI
+              SharedState.CurveTypeCode = "ryqx"
               Exit For
             End If
             GoTo NextElement
@@ -502,15 +502,15 @@ RightSpiralBackward:
               If Math.Abs(kl) < 0.0001 Then
                 kl = rw * (kk + rw * kl)
                 kk = Drc + kl
-                If kk >= bx - .Ls - 0.01 And kk <= bx + 0.01 And kr <= publicA.RightLimit And kr >= publicA.LeftLimit Then
+                If kk >= bx - .Ls - 0.01 And kk <= bx + 0.01 And kr <= SharedState.RightLimit And kr >= SharedState.LeftLimit Then
                   kk = ApplyStationOffset(kk)
-                  publicA.DesignAzimuth = Fwj + br
-                  If publicA.DesignAzimuth < 0 Then publicA.DesignAzimuth = publicA.DesignAzimuth + 2 * Math.PI
-                  If publicA.DesignAzimuth > 2 * Math.PI Then publicA.DesignAzimuth = publicA.DesignAzimuth - 2 * Math.PI
+                  SharedState.DesignAzimuth = Fwj + br
+                  If SharedState.DesignAzimuth < 0 Then SharedState.DesignAzimuth = SharedState.DesignAzimuth + 2 * Math.PI
+                  If SharedState.DesignAzimuth > 2 * Math.PI Then SharedState.DesignAzimuth = SharedState.DesignAzimuth - 2 * Math.PI
                   If Qszh = "z" Then
-                    publicA.CurveTypeCode = "zrhhqx"
+                    SharedState.CurveTypeCode = "zrhhqx"
                   Else
-                    publicA.CurveTypeCode = "rhhqx"
+                    SharedState.CurveTypeCode = "rhhqx"
                   End If
                   Exit For
                 Else
@@ -523,7 +523,7 @@ RightSpiralBackward:
                   kk = Math.Abs(kk + rw * kl)
                 End If
               End If
-            Loop Until kr >= 2 * publicA.RightLimit Or kr <= 2 * publicA.LeftLimit Or Math.Abs(kk) > .Ls + 0.05
+            Loop Until kr >= 2 * SharedState.RightLimit Or kr <= 2 * SharedState.LeftLimit Or Math.Abs(kk) > .Ls + 0.05
           End If
       End Select
 NextElement:
@@ -544,52 +544,52 @@ End Sub
 ''' </summary>
 Public Function ApplyStationOffset(ByVal kk As Double) As Double
   On Error Resume Next
-  publicA.LeftText = ""
+  SharedState.LeftText = ""
   ' Rounds to six decimals through string formatting.
   kk = Format(kk, "###########0.000000")
   Dim idx As Long
   ' No breaks, so the chainage is returned unchanged.
-  If publicA.Degrees <= 0 Then
+  If SharedState.Degrees <= 0 Then
     ApplyStationOffset = kk
     Exit Function
   End If
-  If publicA.Degrees = 1 Then
-    If kk <= publicA.XdlList(1).come Then
+  If SharedState.Degrees = 1 Then
+    If kk <= SharedState.XdlList(1).come Then
       ApplyStationOffset = kk
       Exit Function
     End If
     ' With one break, come=1000 and go=1050 turn 1010 into 1060.
-    ApplyStationOffset = kk + publicA.XdlList(1).go - publicA.XdlList(1).come
+    ApplyStationOffset = kk + SharedState.XdlList(1).go - SharedState.XdlList(1).come
     ' When come exceeds go, stations repeat after the break. LeftText flags results that fall
     ' inside the repeated range, with 0.002 tolerance at its top.
-    If publicA.XdlList(1).come > publicA.XdlList(1).go And publicA.XdlList(1).come + publicA.ZEROD >= ApplyStationOffset And publicA.XdlList(1).go < ApplyStationOffset Then
-      publicA.LeftText = "dl+"
+    If SharedState.XdlList(1).come > SharedState.XdlList(1).go And SharedState.XdlList(1).come + SharedState.ZEROD >= ApplyStationOffset And SharedState.XdlList(1).go < ApplyStationOffset Then
+      SharedState.LeftText = "dl+"
     End If
     Exit Function
   End If
   ' Runs to Degrees+1 so the stretch after the last break is also covered.
-  For idx = 1 To publicA.Degrees + 1
+  For idx = 1 To SharedState.Degrees + 1
     If idx = 1 Then
-      If kk <= publicA.XdlList(idx).come Then
+      If kk <= SharedState.XdlList(idx).come Then
         ApplyStationOffset = kk
         Exit Function
       End If
     Else
-      If idx = publicA.Degrees + 1 Then
-        If kk > publicA.XdlList(idx - 1).go - publicA.XdlList(idx - 1).cd Then
-          ApplyStationOffset = kk + publicA.XdlList(idx - 1).cd
-          If publicA.XdlList(idx - 1).come > publicA.XdlList(idx - 1).go And publicA.XdlList(idx - 1).come + publicA.ZEROD >= ApplyStationOffset And publicA.XdlList(idx - 1).go < ApplyStationOffset Then
-            publicA.LeftText = "dl+"
+      If idx = SharedState.Degrees + 1 Then
+        If kk > SharedState.XdlList(idx - 1).go - SharedState.XdlList(idx - 1).cd Then
+          ApplyStationOffset = kk + SharedState.XdlList(idx - 1).cd
+          If SharedState.XdlList(idx - 1).come > SharedState.XdlList(idx - 1).go And SharedState.XdlList(idx - 1).come + SharedState.ZEROD >= ApplyStationOffset And SharedState.XdlList(idx - 1).go < ApplyStationOffset Then
+            SharedState.LeftText = "dl+"
           End If
           Exit Function
         End If
       End If
       ' Interval between breaks idx-1 and idx in continuous chainage. Each break lies at go - cd
       ' on that scale, and cd of the earlier break is added.
-      If kk <= publicA.XdlList(idx).come - publicA.XdlList(idx - 1).cd And kk > publicA.XdlList(idx - 1).go - publicA.XdlList(idx - 1).cd Then
-        ApplyStationOffset = kk + publicA.XdlList(idx - 1).cd
-        If publicA.XdlList(idx - 1).come > publicA.XdlList(idx - 1).go And publicA.XdlList(idx - 1).come + publicA.ZEROD >= ApplyStationOffset And publicA.XdlList(idx - 1).go < ApplyStationOffset Then
-          publicA.LeftText = "dl+"
+      If kk <= SharedState.XdlList(idx).come - SharedState.XdlList(idx - 1).cd And kk > SharedState.XdlList(idx - 1).go - SharedState.XdlList(idx - 1).cd Then
+        ApplyStationOffset = kk + SharedState.XdlList(idx - 1).cd
+        If SharedState.XdlList(idx - 1).come > SharedState.XdlList(idx - 1).go And SharedState.XdlList(idx - 1).come + SharedState.ZEROD >= ApplyStationOffset And SharedState.XdlList(idx - 1).go < ApplyStationOffset Then
+          SharedState.LeftText = "dl+"
         End If
         Exit Function
       End If

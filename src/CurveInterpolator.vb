@@ -3,11 +3,11 @@ Module CurveInterpolator
     ''' Station must lie within the first and last chainage and at least two points must exist, or
     ''' this returns False.
     ''' </summary>
-    Public Function TryInterpolate(ByRef zp() As publicA.ZpRecord, ByRef zkk As Double, ByRef zpi As Double) As Boolean
+    Public Function TryInterpolate(ByRef zp() As SharedState.ZpRecord, ByRef zkk As Double, ByRef zpi As Double) As Boolean
         Dim zh(), zk(), zg() As Double, pd() As String
         Dim i, j As Integer
         Dim gj, c1, c2 As Double
-        j = publicA.ZpMode
+        j = SharedState.ZpMode
         If j <= 1 Then TryInterpolate = False : Exit Function
         ReDim Preserve pd(j), zk(j), zg(j), zh(j)
         For i = 1 To j

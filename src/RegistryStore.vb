@@ -6,7 +6,7 @@ Module RegistryStore
     Public Const PI As Double = 3.1415926535897931
     Public Const MY_SQM = 3656767012.0#
     ''' <summary>
-    ''' The restore functions in publicA use this same pattern, and their character counts depend on
+    ''' The restore functions in SharedState use this same pattern, and their character counts depend on
     ''' its three decimals.
     ''' </summary>
     Public Const CoordFormat As String = "##########0.000"                          '数据文件显示方式

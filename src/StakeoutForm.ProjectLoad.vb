@@ -127,7 +127,7 @@ Partial Public Class StakeoutForm
         Dim shbh_bdh_HGD1 As Double
 
         ppcpath = "" '程序路径
-        ppcpath = publicA.LzhRecord.ProjectFilePath
+        ppcpath = SharedState.LzhRecord.ProjectFilePath
         ' An existing project path of four or more characters is kept. Otherwise the demo project
         ' beside the executable is tried, then the one under the current directory. The registry
         ' is updated only when one of those exists.
@@ -140,7 +140,7 @@ Partial Public Class StakeoutForm
         Dim workingRectangle As Rectangle = Screen.PrimaryScreen.WorkingArea
         Location = New Point((workingRectangle.Width - Size.Width) / 2, (workingRectangle.Height - Size.Height) / 2)
 
-        publicA.LzhRecord.ProjectFilePath = ppcpath
+        SharedState.LzhRecord.ProjectFilePath = ppcpath
 
         ChainageConverter.SetupPath.mmc = ppcpath
         ChainageConverter.LoadProjectSetup()
@@ -157,10 +157,10 @@ Partial Public Class StakeoutForm
             Dim fileName As String = Path.GetFileName(ppcpath)
             ' The project name is the file name without its last four characters, so lzh.obj gives
             ' lzh.
-            publicA.Xm_name = Microsoft.VisualBasic.Left(fileName, Len(fileName) - 4)
+            SharedState.Xm_name = Microsoft.VisualBasic.Left(fileName, Len(fileName) - 4)
         Else
             TextBox65.Text = "没有发现项目"
-            publicA.Xm_name = ""
+            SharedState.Xm_name = ""
         End If
 
         TextBox64.ReadOnly = True
@@ -170,8 +170,8 @@ Partial Public Class StakeoutForm
 
         ReDim str_buf(10)
         j = 0
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 15
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 15
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -190,7 +190,7 @@ Partial Public Class StakeoutForm
         TextBox68.ReadOnly = True
         ' The chain-break count starts at 0 on every call, so a reload rebuilds the table instead
         ' of appending to it.
-        publicA.Degrees = 0
+        SharedState.Degrees = 0
         Dim ddlReader As StreamReader
 
         If File.Exists(txt) = True Then
@@ -213,18 +213,18 @@ Partial Public Class StakeoutForm
                 ' here). j starts again at 0 on each line. str_buf has slots 0 to 10, so at most
                 ' ten comma positions fit.
                 If j = 1 Then
-                    publicA.Degrees = publicA.Degrees + 1
-                    ReDim Preserve publicA.XdlList(publicA.Degrees)
-                    publicA.XdlList(publicA.Degrees).come = CDbl(Mid(rstr, 1, str_buf(1) - 1))
-                    publicA.XdlList(publicA.Degrees).go = CDbl(Mid(rstr, str_buf(1) + 1, Len(rstr) - str_buf(1)))
+                    SharedState.Degrees = SharedState.Degrees + 1
+                    ReDim Preserve SharedState.XdlList(SharedState.Degrees)
+                    SharedState.XdlList(SharedState.Degrees).come = CDbl(Mid(rstr, 1, str_buf(1) - 1))
+                    SharedState.XdlList(SharedState.Degrees).go = CDbl(Mid(rstr, str_buf(1) + 1, Len(rstr) - str_buf(1)))
                     ' SegmentLength is the running total of (departure - come) over all breaks so
                     ' far. Breaks (100,105) and (200,198) give 5 and then 5 + (-2) = 3. The list
                     ' is 1-based and slot 0 stays unused.
-                    D0 = publicA.XdlList(publicA.Degrees).go - publicA.XdlList(publicA.Degrees).come
-                    If publicA.Degrees = 1 Then
-                        publicA.XdlList(publicA.Degrees).cd = D0
+                    D0 = SharedState.XdlList(SharedState.Degrees).go - SharedState.XdlList(SharedState.Degrees).come
+                    If SharedState.Degrees = 1 Then
+                        SharedState.XdlList(SharedState.Degrees).cd = D0
                     Else
-                        publicA.XdlList(publicA.Degrees).cd = D0 + publicA.XdlList(publicA.Degrees - 1).cd
+                        SharedState.XdlList(SharedState.Degrees).cd = D0 + SharedState.XdlList(SharedState.Degrees - 1).cd
                     End If
                     j = 0
                 End If
@@ -234,15 +234,15 @@ Partial Public Class StakeoutForm
 
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 20
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 20
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
 
         obj = ""
         obj = Microsoft.VisualBasic.Left(ppcpath, Len(ppcpath) - 4) & ".xsj"
-        publicA.FileSettingsData.PlanElementFile = obj
+        SharedState.FileSettingsData.PlanElementFile = obj
         If File.Exists(obj) = True Then
             TextBox66.Text = obj
         Else
@@ -252,8 +252,8 @@ Partial Public Class StakeoutForm
 
         KH = 0
 
-        If File.Exists(publicA.FileSettingsData.PlanElementFile) = True Then
-            Dim xsjReader As New StreamReader(publicA.FileSettingsData.PlanElementFile)
+        If File.Exists(SharedState.FileSettingsData.PlanElementFile) = True Then
+            Dim xsjReader As New StreamReader(SharedState.FileSettingsData.PlanElementFile)
             While xsjReader.Peek <> -1
                 rstr = xsjReader.ReadLine()
                 j = 0
@@ -270,22 +270,22 @@ Partial Public Class StakeoutForm
                 If j = 8 Then
                     KH = KH + 1
 
-                    ReDim Preserve publicA.XysjList(KH)
+                    ReDim Preserve SharedState.XysjList(KH)
                     n = KH
-                    publicA.XysjList(n).Qd = CDbl(Mid(rstr, 1, str_buf(1) - 1))
+                    SharedState.XysjList(n).Qd = CDbl(Mid(rstr, 1, str_buf(1) - 1))
 
-                    publicA.XysjList(n).X = CDbl(Mid(rstr, str_buf(1) + 1, (str_buf(2) - str_buf(1) - 1)))
-                    publicA.XysjList(n).Y = CDbl(Mid(rstr, str_buf(2) + 1, (str_buf(3) - str_buf(2) - 1)))
-                    publicA.XysjList(n).Fw = CDbl(Mid(rstr, str_buf(3) + 1, (str_buf(4) - str_buf(3) - 1)))
-                    publicA.XysjList(n).Tz = CDbl(Mid(rstr, str_buf(4) + 1, (str_buf(5) - str_buf(4) - 1)))
-                    publicA.XysjList(n).Zd = CDbl(Mid(rstr, str_buf(5) + 1, (str_buf(6) - str_buf(5) - 1)))
-                    publicA.XysjList(n).Ls = CDbl(Mid(rstr, str_buf(6) + 1, (str_buf(7) - str_buf(6) - 1)))
-                    publicA.XysjList(n).R = CDbl(Mid(rstr, str_buf(7) + 1, (str_buf(8) - str_buf(7) - 1)))
+                    SharedState.XysjList(n).X = CDbl(Mid(rstr, str_buf(1) + 1, (str_buf(2) - str_buf(1) - 1)))
+                    SharedState.XysjList(n).Y = CDbl(Mid(rstr, str_buf(2) + 1, (str_buf(3) - str_buf(2) - 1)))
+                    SharedState.XysjList(n).Fw = CDbl(Mid(rstr, str_buf(3) + 1, (str_buf(4) - str_buf(3) - 1)))
+                    SharedState.XysjList(n).Tz = CDbl(Mid(rstr, str_buf(4) + 1, (str_buf(5) - str_buf(4) - 1)))
+                    SharedState.XysjList(n).Zd = CDbl(Mid(rstr, str_buf(5) + 1, (str_buf(6) - str_buf(5) - 1)))
+                    SharedState.XysjList(n).Ls = CDbl(Mid(rstr, str_buf(6) + 1, (str_buf(7) - str_buf(6) - 1)))
+                    SharedState.XysjList(n).R = CDbl(Mid(rstr, str_buf(7) + 1, (str_buf(8) - str_buf(7) - 1)))
 
                     ' A curve element (non-zero CurveType) never keeps a radius of exactly 0; it
                     ' is stored as 0.001. Straight elements (type 0) keep 0.
-                    If publicA.XysjList(n).R = 0 And publicA.XysjList(n).Tz <> 0 Then publicA.XysjList(n).R = 0.001
-                    publicA.XysjList(n).A = CDbl(Mid(rstr, str_buf(8) + 1, Len(rstr) - str_buf(8)))
+                    If SharedState.XysjList(n).R = 0 And SharedState.XysjList(n).Tz <> 0 Then SharedState.XysjList(n).R = 0.001
+                    SharedState.XysjList(n).A = CDbl(Mid(rstr, str_buf(8) + 1, Len(rstr) - str_buf(8)))
                     j = 0
                 End If
             End While
@@ -296,31 +296,31 @@ Partial Public Class StakeoutForm
         If KH <= 0 Then
             KH = KH + 1
 
-            ReDim Preserve publicA.XysjList(KH)
+            ReDim Preserve SharedState.XysjList(KH)
             n = KH
-            publicA.XysjList(n).Qd = 380
-            publicA.XysjList(n).X = 5000
-            publicA.XysjList(n).Y = 10000
-            publicA.XysjList(n).Fw = 276.05452
-            publicA.XysjList(n).Tz = 0
-            publicA.XysjList(n).Zd = 616.712
-            publicA.XysjList(n).Ls = 0
-            publicA.XysjList(n).R = 0
-            publicA.XysjList(n).A = 0
+            SharedState.XysjList(n).Qd = 380
+            SharedState.XysjList(n).X = 5000
+            SharedState.XysjList(n).Y = 10000
+            SharedState.XysjList(n).Fw = 276.05452
+            SharedState.XysjList(n).Tz = 0
+            SharedState.XysjList(n).Zd = 616.712
+            SharedState.XysjList(n).Ls = 0
+            SharedState.XysjList(n).R = 0
+            SharedState.XysjList(n).A = 0
         End If
 
         ' XsjMode holds the number of plan elements, counted from 1.
-        publicA.XsjMode = KH
+        SharedState.XsjMode = KH
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 25
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 25
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
 
         PMWJ = ""
         PMWJ = Microsoft.VisualBasic.Left(ppcpath, Len(ppcpath) - 4) & ".zp"
-        publicA.FileSettingsData.ProfileFile = PMWJ
+        SharedState.FileSettingsData.ProfileFile = PMWJ
         If File.Exists(PMWJ) = True Then
             TextBox67.Text = PMWJ
         Else
@@ -328,9 +328,9 @@ Partial Public Class StakeoutForm
         End If
 
         TextBox67.ReadOnly = True
-        publicA.ZpMode = 0
-        If File.Exists(publicA.FileSettingsData.ProfileFile) = True Then
-            Dim zpReader As New StreamReader(publicA.FileSettingsData.ProfileFile)
+        SharedState.ZpMode = 0
+        If File.Exists(SharedState.FileSettingsData.ProfileFile) = True Then
+            Dim zpReader As New StreamReader(SharedState.FileSettingsData.ProfileFile)
 
             While zpReader.Peek <> -1
                 rstr = zpReader.ReadLine()
@@ -345,18 +345,18 @@ Partial Public Class StakeoutForm
 
                 If j = 3 Then
 
-                    publicA.ZpMode = publicA.ZpMode + 1
+                    SharedState.ZpMode = SharedState.ZpMode + 1
 
-                    ReDim Preserve publicA.ZpList(publicA.ZpMode)
-                    n = publicA.ZpMode
-                    publicA.ZpList(n).Serial = Mid(rstr, 1, str_buf(1) - 1)
+                    ReDim Preserve SharedState.ZpList(SharedState.ZpMode)
+                    n = SharedState.ZpMode
+                    SharedState.ZpList(n).Serial = Mid(rstr, 1, str_buf(1) - 1)
 
-                    publicA.ZpList(n).Chainage = CDbl(Mid(rstr, str_buf(1) + 1, (str_buf(2) - str_buf(1) - 1)))
-                    publicA.ZpList(n).Elevation = CDbl(Mid(rstr, str_buf(2) + 1, (str_buf(3) - str_buf(2) - 1)))
-                    publicA.ZpList(n).Offset = CDbl(Mid(rstr, str_buf(3) + 1, Len(rstr) - str_buf(3)))
+                    SharedState.ZpList(n).Chainage = CDbl(Mid(rstr, str_buf(1) + 1, (str_buf(2) - str_buf(1) - 1)))
+                    SharedState.ZpList(n).Elevation = CDbl(Mid(rstr, str_buf(2) + 1, (str_buf(3) - str_buf(2) - 1)))
+                    SharedState.ZpList(n).Offset = CDbl(Mid(rstr, str_buf(3) + 1, Len(rstr) - str_buf(3)))
                     ' Profile chainages go through ApplyBrokenChainage, and this runs after the
                     ' chain-break table above is filled. Keep the .dl load ahead of this one.
-                    publicA.ZpList(n).Chainage = RoadAlignment.ApplyBrokenChainage(publicA.ZpList(n).Chainage)
+                    SharedState.ZpList(n).Chainage = RoadAlignment.ApplyBrokenChainage(SharedState.ZpList(n).Chainage)
                     j = 0
                 End If
 
@@ -367,34 +367,34 @@ Partial Public Class StakeoutForm
         ' At least two profile points always exist after this block. With none loaded, the first
         ' branch adds point 1 and then the second branch also runs and adds point 2. With one
         ' loaded, only point 2 is added.
-        If publicA.ZpMode <= 1 Then
-            If publicA.ZpMode = 0 Then
-                publicA.ZpMode = publicA.ZpMode + 1
-                ReDim Preserve publicA.ZpList(publicA.ZpMode)
-                n = publicA.ZpMode
-                publicA.ZpList(n).Serial = "1"
-                publicA.ZpList(n).Chainage = 0
-                publicA.ZpList(n).Elevation = 357
-                publicA.ZpList(n).Offset = 0
-                publicA.ZpList(n).Chainage = RoadAlignment.ApplyBrokenChainage(publicA.ZpList(n).Chainage)
+        If SharedState.ZpMode <= 1 Then
+            If SharedState.ZpMode = 0 Then
+                SharedState.ZpMode = SharedState.ZpMode + 1
+                ReDim Preserve SharedState.ZpList(SharedState.ZpMode)
+                n = SharedState.ZpMode
+                SharedState.ZpList(n).Serial = "1"
+                SharedState.ZpList(n).Chainage = 0
+                SharedState.ZpList(n).Elevation = 357
+                SharedState.ZpList(n).Offset = 0
+                SharedState.ZpList(n).Chainage = RoadAlignment.ApplyBrokenChainage(SharedState.ZpList(n).Chainage)
             End If
 
-            If publicA.ZpMode = 1 Then
-                publicA.ZpMode = publicA.ZpMode + 1
-                ReDim Preserve publicA.ZpList(publicA.ZpMode)
-                n = publicA.ZpMode
-                publicA.ZpList(n).Serial = "2"
-                publicA.ZpList(n).Chainage = 415
-                publicA.ZpList(n).Elevation = 333.5
-                publicA.ZpList(n).Offset = 2000
-                publicA.ZpList(n).Chainage = RoadAlignment.ApplyBrokenChainage(publicA.ZpList(n).Chainage)
+            If SharedState.ZpMode = 1 Then
+                SharedState.ZpMode = SharedState.ZpMode + 1
+                ReDim Preserve SharedState.ZpList(SharedState.ZpMode)
+                n = SharedState.ZpMode
+                SharedState.ZpList(n).Serial = "2"
+                SharedState.ZpList(n).Chainage = 415
+                SharedState.ZpList(n).Elevation = 333.5
+                SharedState.ZpList(n).Offset = 2000
+                SharedState.ZpList(n).Chainage = RoadAlignment.ApplyBrokenChainage(SharedState.ZpList(n).Chainage)
             End If
 
 
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 30
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 30
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -412,8 +412,8 @@ Partial Public Class StakeoutForm
         ComboBox9.Text = "开挖"
         TextBox69.ReadOnly = True
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 35
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 35
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -559,8 +559,8 @@ Partial Public Class StakeoutForm
             LineJoinData.HdmLjCount = 6
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 40
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 40
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -602,8 +602,8 @@ Partial Public Class StakeoutForm
 
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 45
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 45
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -643,8 +643,8 @@ Partial Public Class StakeoutForm
             lbpReader.Close()
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 50
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 50
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -686,8 +686,8 @@ Partial Public Class StakeoutForm
 
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 55
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 55
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -726,8 +726,8 @@ Partial Public Class StakeoutForm
             ltfReader.Close()
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 60
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 60
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -764,8 +764,8 @@ Partial Public Class StakeoutForm
             rtfReader.Close()
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 65
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 65
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -803,8 +803,8 @@ Partial Public Class StakeoutForm
             lbgReader.Close()
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 70
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 70
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -841,93 +841,93 @@ Partial Public Class StakeoutForm
         TestUM = Microsoft.VisualBasic.Left(ppcpath, Len(ppcpath) - 4) + "_hdm.rdq"
         FYpre = Microsoft.VisualBasic.Left(ppcpath, Len(ppcpath) - 4) + "_hdm.pjx"
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 75
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 75
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
 
 
-        publicA.FileSettingsData.MeasureCoordFile = "测量坐标采集.dat"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.MeasureCoordFile)
-        publicA.FileSettingsData.StakeoutCoordFile = "放样坐标采集.dat"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.StakeoutCoordFile)
-        publicA.FileSettingsData.SectionCoordFile = "断面坐标采集.dat"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.SectionCoordFile)
-        publicA.FileSettingsData.TunnelCoordFile = "隧道坐标采集.dat"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.TunnelCoordFile)
-        publicA.FileSettingsData.Test = "联机测试.txt"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.Test)
-        publicA.FileSettingsData.Coord3DFile = "三维坐标采集.dat"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.Coord3DFile)
-        publicA.FileSettingsData.Station = "测站文件.dat"
+        SharedState.FileSettingsData.MeasureCoordFile = "测量坐标采集.dat"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.MeasureCoordFile)
+        SharedState.FileSettingsData.StakeoutCoordFile = "放样坐标采集.dat"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.StakeoutCoordFile)
+        SharedState.FileSettingsData.SectionCoordFile = "断面坐标采集.dat"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.SectionCoordFile)
+        SharedState.FileSettingsData.TunnelCoordFile = "隧道坐标采集.dat"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.TunnelCoordFile)
+        SharedState.FileSettingsData.Test = "联机测试.txt"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.Test)
+        SharedState.FileSettingsData.Coord3DFile = "三维坐标采集.dat"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.Coord3DFile)
+        SharedState.FileSettingsData.Station = "测站文件.dat"
         ' Station and PipelineFile are opened later in this routine, so these assignments must
         ' stay ahead of those reads.
-        DatPathBuilder.NNdat(publicA.FileSettingsData.Station)
-        publicA.FileSettingsData.PipelineFile = "管线文件.dat"
-        DatPathBuilder.NNdat(publicA.FileSettingsData.PipelineFile)
+        DatPathBuilder.NNdat(SharedState.FileSettingsData.Station)
+        SharedState.FileSettingsData.PipelineFile = "管线文件.dat"
+        DatPathBuilder.NNdat(SharedState.FileSettingsData.PipelineFile)
 
-        publicA.FileSettingsData.cl_txt = "反算.txt"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.cl_txt)
-        publicA.FileSettingsData.fy_txt = "正算.txt"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.fy_txt)
-        publicA.FileSettingsData.dm_txt = "断面.txt"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.dm_txt)
-        publicA.FileSettingsData.sd_txt = "隧道.txt"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.sd_txt)
-        publicA.FileSettingsData.bp_txt = "边坡.txt"
-        DatPathBuilder.Ndat(publicA.FileSettingsData.bp_txt)
+        SharedState.FileSettingsData.cl_txt = "反算.txt"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.cl_txt)
+        SharedState.FileSettingsData.fy_txt = "正算.txt"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.fy_txt)
+        SharedState.FileSettingsData.dm_txt = "断面.txt"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.dm_txt)
+        SharedState.FileSettingsData.sd_txt = "隧道.txt"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.sd_txt)
+        SharedState.FileSettingsData.bp_txt = "边坡.txt"
+        DatPathBuilder.Ndat(SharedState.FileSettingsData.bp_txt)
 
-        publicA.ClMode = 1
-        publicA.FyMode = 1
-        publicA.DmMode = 1
-        publicA.SdMode = 1
-        publicA.BpMode = 1
-        publicA.SD_old_LXK = ""
+        SharedState.ClMode = 1
+        SharedState.FyMode = 1
+        SharedState.DmMode = 1
+        SharedState.SdMode = 1
+        SharedState.BpMode = 1
+        SharedState.SD_old_LXK = ""
 
         '**********************   测量反算置初值         **************************
-        publicA.CurrentZh = CDbl(Format((publicA.XysjList(1).Qd + publicA.XysjList(1).Zd) / 2, "##########0.000"))
+        SharedState.CurrentZh = CDbl(Format((SharedState.XysjList(1).Qd + SharedState.XysjList(1).Zd) / 2, "##########0.000"))
         ' StartCoordX and EndCoordX always hold the smaller and the larger station of the first
         ' element, whichever direction the element runs.
-        If publicA.XysjList(1).Qd > publicA.XysjList(1).Zd Then
-            publicA.StartCoordX = publicA.XysjList(1).Zd
-            publicA.EndCoordX = publicA.XysjList(1).Qd
+        If SharedState.XysjList(1).Qd > SharedState.XysjList(1).Zd Then
+            SharedState.StartCoordX = SharedState.XysjList(1).Zd
+            SharedState.EndCoordX = SharedState.XysjList(1).Qd
         Else
-            publicA.StartCoordX = publicA.XysjList(1).Qd
-            publicA.EndCoordX = publicA.XysjList(1).Zd
+            SharedState.StartCoordX = SharedState.XysjList(1).Qd
+            SharedState.EndCoordX = SharedState.XysjList(1).Zd
         End If
-        ChainageConverter.ComputeDesignStake(publicA.CurrentZh, publicA.CurrentText)
-        publicA.CurrentJz = 0
+        ChainageConverter.ComputeDesignStake(SharedState.CurrentZh, SharedState.CurrentText)
+        SharedState.CurrentJz = 0
 
-        RoadAlignment.ComputeOffsetCoordinates(publicA.CurrentZh, publicA.CurrentJz, publicA.CurrentX, publicA.CurrentY, publicA.Succ)
+        RoadAlignment.ComputeOffsetCoordinates(SharedState.CurrentZh, SharedState.CurrentJz, SharedState.CurrentX, SharedState.CurrentY, SharedState.Succ)
 
-        CoordinateMath.FormatRadiansDmsSymbols(publicA.DesignAzimuth, publicA.AzimuthText)
-        CoordinateMath.CurveTypeName(publicA.CurveTypeCode, publicA.CurveTypeText)
+        CoordinateMath.FormatRadiansDmsSymbols(SharedState.DesignAzimuth, SharedState.AzimuthText)
+        CoordinateMath.CurveTypeName(SharedState.CurveTypeCode, SharedState.CurveTypeText)
 
-        publicA.LeadingStation = RoadAlignment.ApplyBrokenChainage(publicA.CurrentZh)
-        publicA.ddzz_zpYES = CurveInterpolator.TryInterpolate(publicA.ZpList, publicA.LeadingStation, publicA.CurrentZpIndex)
-        publicA.CurrentH = publicA.CurrentZpIndex + 2
+        SharedState.LeadingStation = RoadAlignment.ApplyBrokenChainage(SharedState.CurrentZh)
+        SharedState.ddzz_zpYES = CurveInterpolator.TryInterpolate(SharedState.ZpList, SharedState.LeadingStation, SharedState.CurrentZpIndex)
+        SharedState.CurrentH = SharedState.CurrentZpIndex + 2
 
-        TextBox1.Text = Format(publicA.CurrentX, "##########0.000")
-        TextBox2.Text = Format(publicA.CurrentY, "##########0.000")
-        TextBox3.Text = Format(publicA.CurrentH, "##########0.000")
-        TextBox4.Text = publicA.CurrentText
-        TextBox5.Text = Format(publicA.CurrentJz, "##########0.000")
-        TextBox6.Text = Format(publicA.CurrentZpIndex, "##########0.000")
-        TextBox7.Text = Format(publicA.CurrentH - publicA.CurrentZpIndex, "##########0.000")
+        TextBox1.Text = Format(SharedState.CurrentX, "##########0.000")
+        TextBox2.Text = Format(SharedState.CurrentY, "##########0.000")
+        TextBox3.Text = Format(SharedState.CurrentH, "##########0.000")
+        TextBox4.Text = SharedState.CurrentText
+        TextBox5.Text = Format(SharedState.CurrentJz, "##########0.000")
+        TextBox6.Text = Format(SharedState.CurrentZpIndex, "##########0.000")
+        TextBox7.Text = Format(SharedState.CurrentH - SharedState.CurrentZpIndex, "##########0.000")
         TextBox7.ForeColor = Color.Red
         TextBox90.ForeColor = Color.Red
-        TextBox8.Text = publicA.AzimuthText
+        TextBox8.Text = SharedState.AzimuthText
         ' The status text has a fixed precedence: a plan range message first, then a profile range
         ' message, and only then the curve type name. The same order is repeated for every screen
         ' below.
-        If publicA.Succ = False Then
+        If SharedState.Succ = False Then
             TextBox9.Text = "平面桩号超限！"
         Else
-            If publicA.ddzz_zpYES = False Then
+            If SharedState.ddzz_zpYES = False Then
                 TextBox9.Text = "纵坡桩号超限！"
             Else
-                TextBox9.Text = publicA.CurveTypeText
+                TextBox9.Text = SharedState.CurveTypeText
             End If
         End If
         TextBox4.ReadOnly = True
@@ -937,34 +937,34 @@ Partial Public Class StakeoutForm
         TextBox8.ReadOnly = True
         TextBox9.ReadOnly = True
 
-        publicA.CurrentDistance = Math.Sqrt((publicA.PanX - publicA.CurrentX) ^ 2 + (publicA.PanY - publicA.CurrentY) ^ 2)
+        SharedState.CurrentDistance = Math.Sqrt((SharedState.PanX - SharedState.CurrentX) ^ 2 + (SharedState.PanY - SharedState.CurrentY) ^ 2)
         ' LeadingStation is used here to hold an angle. The chainage stored in it above is
         ' overwritten.
-        publicA.LeadingStation = GeometryAngles.ComputeAngle(publicA.PanX, publicA.PanY, publicA.CurrentX, publicA.CurrentY)
+        SharedState.LeadingStation = GeometryAngles.ComputeAngle(SharedState.PanX, SharedState.PanY, SharedState.CurrentX, SharedState.CurrentY)
 
-        CoordinateMath.FormatRadiansDmsSymbols(publicA.LeadingStation, publicA.CurrentF)
+        CoordinateMath.FormatRadiansDmsSymbols(SharedState.LeadingStation, SharedState.CurrentF)
 
         '******************            放样正算置初值          ***********************
 
-        TextBox21.Text = Format(publicA.CurrentZh, "##########0.000")
-        TextBox22.Text = Format(publicA.CurrentJz, "##########0.000")
-        TextBox23.Text = publicA.CurrentF
-        TextBox24.Text = Format(publicA.CurrentDistance, "##########0.000")
+        TextBox21.Text = Format(SharedState.CurrentZh, "##########0.000")
+        TextBox22.Text = Format(SharedState.CurrentJz, "##########0.000")
+        TextBox23.Text = SharedState.CurrentF
+        TextBox24.Text = Format(SharedState.CurrentDistance, "##########0.000")
 
         TextBox23.ForeColor = Color.Red
         TextBox24.ForeColor = Color.Red
 
-        TextBox25.Text = Format(publicA.CurrentX, "##########0.000")
-        TextBox26.Text = Format(publicA.CurrentY, "##########0.000")
-        TextBox27.Text = publicA.AzimuthText
-        TextBox28.Text = Format(publicA.CurrentH, "##########0.000")
-        If publicA.Succ = False Then
+        TextBox25.Text = Format(SharedState.CurrentX, "##########0.000")
+        TextBox26.Text = Format(SharedState.CurrentY, "##########0.000")
+        TextBox27.Text = SharedState.AzimuthText
+        TextBox28.Text = Format(SharedState.CurrentH, "##########0.000")
+        If SharedState.Succ = False Then
             TextBox29.Text = "平面桩号超限！"
         Else
-            If publicA.ddzz_zpYES = False Then
+            If SharedState.ddzz_zpYES = False Then
                 TextBox29.Text = "纵坡桩号超限！"
             Else
-                TextBox29.Text = publicA.CurveTypeText
+                TextBox29.Text = SharedState.CurveTypeText
             End If
         End If
 
@@ -980,27 +980,27 @@ Partial Public Class StakeoutForm
         TextBox30.ReadOnly = True
 
         '**********   断面置初值          ****************
-        TextBox31.Text = Format(publicA.CurrentZh, "##########0.000")
-        TextBox32.Text = Format(publicA.CurrentX, "##########0.000")
-        TextBox33.Text = Format(publicA.CurrentY, "##########0.000")
+        TextBox31.Text = Format(SharedState.CurrentZh, "##########0.000")
+        TextBox32.Text = Format(SharedState.CurrentX, "##########0.000")
+        TextBox33.Text = Format(SharedState.CurrentY, "##########0.000")
 
-        TextBox34.Text = Format(publicA.CurrentH, "##########0.000")
+        TextBox34.Text = Format(SharedState.CurrentH, "##########0.000")
         TextBox35.Text = Format(0, "##########0.000")
-        TextBox36.Text = Format(publicA.CurrentJz, "##########0.000")
+        TextBox36.Text = Format(SharedState.CurrentJz, "##########0.000")
 
         TextBox35.ForeColor = Color.Red
         TextBox36.ForeColor = Color.Red
 
-        TextBox37.Text = Format(publicA.CurrentZpIndex, "##########0.000")
-        TextBox38.Text = Format(publicA.CurrentZpIndex - publicA.CurrentH, "##########0.000")
-        TextBox39.Text = publicA.AzimuthText
-        If publicA.Succ = False Then
+        TextBox37.Text = Format(SharedState.CurrentZpIndex, "##########0.000")
+        TextBox38.Text = Format(SharedState.CurrentZpIndex - SharedState.CurrentH, "##########0.000")
+        TextBox39.Text = SharedState.AzimuthText
+        If SharedState.Succ = False Then
             TextBox40.Text = "平面桩号超限！"
         Else
-            If publicA.ddzz_zpYES = False Then
+            If SharedState.ddzz_zpYES = False Then
                 TextBox40.Text = "纵坡桩号超限！"
             Else
-                TextBox40.Text = publicA.CurveTypeText
+                TextBox40.Text = SharedState.CurveTypeText
             End If
         End If
 
@@ -1026,19 +1026,19 @@ Partial Public Class StakeoutForm
         TextBox71.ForeColor = Color.Red
         TextBox72.ForeColor = Color.Red
 
-        TextBox41.Text = Format(publicA.CurrentX, "##########0.000")
-        TextBox42.Text = Format(publicA.CurrentY, "##########0.000")
-        TextBox43.Text = Format(publicA.CurrentH, "##########0.000")
-        TextBox44.Text = publicA.CurrentText
-        TextBox45.Text = Format(publicA.CurrentJz, "##########0.000")
-        TextBox46.Text = Format(publicA.CurrentZpIndex, "##########0.000")
+        TextBox41.Text = Format(SharedState.CurrentX, "##########0.000")
+        TextBox42.Text = Format(SharedState.CurrentY, "##########0.000")
+        TextBox43.Text = Format(SharedState.CurrentH, "##########0.000")
+        TextBox44.Text = SharedState.CurrentText
+        TextBox45.Text = Format(SharedState.CurrentJz, "##########0.000")
+        TextBox46.Text = Format(SharedState.CurrentZpIndex, "##########0.000")
         TextBox145.Text = Format(0, "##########0.000")
-        TextBox47.Text = Format(publicA.CurrentZpIndex + 0 - publicA.CurrentH, "##########0.000")
+        TextBox47.Text = Format(SharedState.CurrentZpIndex + 0 - SharedState.CurrentH, "##########0.000")
 
-        If publicA.Succ = False Then
+        If SharedState.Succ = False Then
             TextBox70.Text = "平面桩号超限！"
         Else
-            If publicA.ddzz_zpYES = False Then
+            If SharedState.ddzz_zpYES = False Then
                 TextBox70.Text = "纵坡桩号超限！"
             Else
                 TextBox70.Text = Format(0, "##########0.000")
@@ -1058,43 +1058,43 @@ Partial Public Class StakeoutForm
 
         '**********************   边坡置初值          ****************
 
-        TextBox77.Text = Format(publicA.CurrentX, "##########0.000")
-        TextBox79.Text = Format(publicA.CurrentY, "##########0.000")
-        TextBox80.Text = Format(publicA.CurrentH, "##########0.000")
-        TextBox75.Text = publicA.CurrentText
-        TextBox76.Text = Format(publicA.CurrentJz, "##########0.000")
-        If publicA.Succ = False Then
+        TextBox77.Text = Format(SharedState.CurrentX, "##########0.000")
+        TextBox79.Text = Format(SharedState.CurrentY, "##########0.000")
+        TextBox80.Text = Format(SharedState.CurrentH, "##########0.000")
+        TextBox75.Text = SharedState.CurrentText
+        TextBox76.Text = Format(SharedState.CurrentJz, "##########0.000")
+        If SharedState.Succ = False Then
             TextBox78.Text = "平面超限！"
         Else
-            If publicA.ddzz_zpYES = False Then
+            If SharedState.ddzz_zpYES = False Then
                 TextBox78.Text = "纵坡超限！"
             Else
                 TextBox78.Text = Format(0, "##########0.000")
             End If
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 80
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 80
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
 
-        TextBox10.Text = Format(publicA.PanX, "##########0.000")
-        TextBox11.Text = Format(publicA.PanY, "##########0.000")
-        TextBox12.Text = Format(publicA.CurrentX, "##########0.000")
-        TextBox13.Text = Format(publicA.CurrentY, "##########0.000")
+        TextBox10.Text = Format(SharedState.PanX, "##########0.000")
+        TextBox11.Text = Format(SharedState.PanY, "##########0.000")
+        TextBox12.Text = Format(SharedState.CurrentX, "##########0.000")
+        TextBox13.Text = Format(SharedState.CurrentY, "##########0.000")
 
         If RadioButton1.Checked = True Then
             Label43.Text = "后视点X坐标="
             Label44.Text = "后视点Y坐标="
             Label45.Text = "计算方位角="
             Label46.Text = "计算距离="
-            publicA.CurrentDistance = Math.Sqrt((publicA.PanX - publicA.CurrentX) ^ 2 + (publicA.PanY - publicA.CurrentY) ^ 2)
-            publicA.LeadingStation = GeometryAngles.ComputeAngle(publicA.PanX, publicA.PanY, publicA.CurrentX, publicA.CurrentY)
-            CoordinateMath.FormatRadiansDmsSymbols(publicA.LeadingStation, publicA.CurrentF)
-            TextBox14.Text = publicA.CurrentF
-            TextBox15.Text = Format(publicA.CurrentDistance, "##########0.000")
-            TextBox16.Text = publicA.CurrentF
+            SharedState.CurrentDistance = Math.Sqrt((SharedState.PanX - SharedState.CurrentX) ^ 2 + (SharedState.PanY - SharedState.CurrentY) ^ 2)
+            SharedState.LeadingStation = GeometryAngles.ComputeAngle(SharedState.PanX, SharedState.PanY, SharedState.CurrentX, SharedState.CurrentY)
+            CoordinateMath.FormatRadiansDmsSymbols(SharedState.LeadingStation, SharedState.CurrentF)
+            TextBox14.Text = SharedState.CurrentF
+            TextBox15.Text = Format(SharedState.CurrentDistance, "##########0.000")
+            TextBox16.Text = SharedState.CurrentF
         Else
             RadioButton1.Checked = True
         End If
@@ -1103,21 +1103,21 @@ Partial Public Class StakeoutForm
         TextBox16.ReadOnly = True
 
         '******************                坐标准换里程          ****************************
-        TextBox54.Text = Format(publicA.XysjList(1).X, "##########0.000")
-        TextBox53.Text = Format(publicA.XysjList(1).Y, "##########0.000")
-        TextBox55.Text = Format(publicA.XysjList(1).Qd, "##########0.000")
-        TextBox52.Text = Format(publicA.XysjList(1).Fw, "####0.000000")
-        TextBox51.Text = Format(publicA.CurrentX, "##########0.000")
-        TextBox17.Text = Format(publicA.CurrentY, "##########0.000")
+        TextBox54.Text = Format(SharedState.XysjList(1).X, "##########0.000")
+        TextBox53.Text = Format(SharedState.XysjList(1).Y, "##########0.000")
+        TextBox55.Text = Format(SharedState.XysjList(1).Qd, "##########0.000")
+        TextBox52.Text = Format(SharedState.XysjList(1).Fw, "####0.000000")
+        TextBox51.Text = Format(SharedState.CurrentX, "##########0.000")
+        TextBox17.Text = Format(SharedState.CurrentY, "##########0.000")
 
         ' The inputs are rounded to the precision shown in the text boxes, so the conversion works
         ' on exactly the numbers the user sees.
-        X0 = CDbl(Format(publicA.XysjList(1).X, "##########0.000"))
-        Y0 = CDbl(Format(publicA.XysjList(1).Y, "##########0.000"))
-        _chainage = CDbl(Format(publicA.XysjList(1).Qd, "##########0.000"))
-        PmF = CDbl(Format(publicA.XysjList(1).Fw, "####0.000000"))
-        X1 = CDbl(Format(publicA.CurrentX, "##########0.000"))
-        Y1 = CDbl(Format(publicA.CurrentY, "##########0.000"))
+        X0 = CDbl(Format(SharedState.XysjList(1).X, "##########0.000"))
+        Y0 = CDbl(Format(SharedState.XysjList(1).Y, "##########0.000"))
+        _chainage = CDbl(Format(SharedState.XysjList(1).Qd, "##########0.000"))
+        PmF = CDbl(Format(SharedState.XysjList(1).Fw, "####0.000000"))
+        X1 = CDbl(Format(SharedState.CurrentX, "##########0.000"))
+        Y1 = CDbl(Format(SharedState.CurrentY, "##########0.000"))
 
         If RadioButton3.Checked = True Then
             Label51.Text = "大地X坐标="
@@ -1138,14 +1138,14 @@ Partial Public Class StakeoutForm
         End If
         TextBox50.ReadOnly = True
         TextBox18.ReadOnly = True
-        TextBox63.Text = Format(publicA.XysjList(1).X, "##########0.000")
-        TextBox62.Text = Format(publicA.XysjList(1).Y, "##########0.000")
-        TextBox56.Text = Format(publicA.XysjList(1).Qd, "##########0.000")
+        TextBox63.Text = Format(SharedState.XysjList(1).X, "##########0.000")
+        TextBox62.Text = Format(SharedState.XysjList(1).Y, "##########0.000")
+        TextBox56.Text = Format(SharedState.XysjList(1).Qd, "##########0.000")
         TextBox61.Text = Format(0, "##########0.000")
-        TextBox48.Text = Format(publicA.CurrentX, "##########0.000")
-        TextBox49.Text = Format(publicA.CurrentY, "##########0.000")
-        TextBox73.Text = Format(publicA.CurrentZh, "##########0.000")
-        TextBox74.Text = Format(publicA.CurrentJz, "##########0.000")
+        TextBox48.Text = Format(SharedState.CurrentX, "##########0.000")
+        TextBox49.Text = Format(SharedState.CurrentY, "##########0.000")
+        TextBox73.Text = Format(SharedState.CurrentZh, "##########0.000")
+        TextBox74.Text = Format(SharedState.CurrentJz, "##########0.000")
         ' The values are read back from the text boxes so the solve uses the three-decimal figures
         ' on screen, not the full-precision values.
         Sx = CDbl(TextBox63.Text)
@@ -1158,11 +1158,11 @@ Partial Public Class StakeoutForm
         Eb = CDbl(TextBox74.Text)
 
         Call CoordinateMath.SolveOriginAndAngle(Sx, Sy, Sa, Sb, Ex, Ey, Ea, Eb, X0, Y0, FwA, Ds)
-        Call CoordinateMath.FormatDmsDecimal(FwA, publicA.LeftText)
+        Call CoordinateMath.FormatDmsDecimal(FwA, SharedState.LeftText)
         TextBox60.Text = Format(X0, "##########0.000")
         TextBox57.Text = Format(Y0, "##########0.000")
         TextBox59.Text = Format(FwA, "####0.000000")
-        TextBox58.Text = publicA.LeftText
+        TextBox58.Text = SharedState.LeftText
         TextBox60.ReadOnly = True
         TextBox57.ReadOnly = True
         TextBox59.ReadOnly = True
@@ -1170,8 +1170,8 @@ Partial Public Class StakeoutForm
 
         Label92.Text = "计算成功！坐标系点位残差:" + Format(Ds, "##########0.000") + "m"
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 85
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 85
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -1193,10 +1193,10 @@ Partial Public Class StakeoutForm
         ' from the file. They are the candidates saved as new records further down.
         Station = ComboBox7.Text.ToString
         Houshi = ComboBox8.Text.ToString
-        If File.Exists(publicA.FileSettingsData.Station) = True Then
+        If File.Exists(SharedState.FileSettingsData.Station) = True Then
             ComboBox7.Items.Clear()
             ComboBox8.Items.Clear()
-            Dim cllxReader0 As New StreamReader(publicA.FileSettingsData.Station)
+            Dim cllxReader0 As New StreamReader(SharedState.FileSettingsData.Station)
 
             While cllxReader0.Peek <> -1
 
@@ -1237,8 +1237,8 @@ Partial Public Class StakeoutForm
 
                 If stationCount >= 2 Then
                     prevName = hdh_dj
-                    publicA.PanX = tmp4
-                    publicA.PanY = tmp6
+                    SharedState.PanX = tmp4
+                    SharedState.PanY = tmp6
                     stationH = bsHeight
                     tmp4 = tmp8
                     tmp6 = tmp3
@@ -1258,8 +1258,8 @@ Partial Public Class StakeoutForm
         TextBox83.Text = Format(0, "##########0.000")
         If stationCount >= 2 Then
             ' Only empty fields are filled, so values typed earlier are kept.
-            If TextBox19.Text = "" Then TextBox19.Text = Format(publicA.PanX, "##########0.000")
-            If TextBox20.Text = "" Then TextBox20.Text = Format(publicA.PanY, "##########0.000")
+            If TextBox19.Text = "" Then TextBox19.Text = Format(SharedState.PanX, "##########0.000")
+            If TextBox20.Text = "" Then TextBox20.Text = Format(SharedState.PanY, "##########0.000")
             If TextBox81.Text = "" Then TextBox81.Text = Format(stationH, "##########0.000")
             If TextBox84.Text = "" Then TextBox84.Text = Format(tmp4, "##########0.000")
             If TextBox85.Text = "" Then TextBox85.Text = Format(tmp6, "##########0.000")
@@ -1268,11 +1268,11 @@ Partial Public Class StakeoutForm
             If Station = "" Then ComboBox7.Text = prevName
             If Houshi = "" Then ComboBox8.Text = hdh_dj
         Else
-            If TextBox19.Text = "" Then TextBox19.Text = Format(publicA.PanX, "##########0.000")
-            If TextBox20.Text = "" Then TextBox20.Text = Format(publicA.PanY, "##########0.000")
-            If TextBox81.Text = "" Then TextBox81.Text = Format(publicA.CurrentH, "##########0.000")
-            If TextBox84.Text = "" Then TextBox84.Text = Format(publicA.CurrentX, "##########0.000")
-            If TextBox85.Text = "" Then TextBox85.Text = Format(publicA.CurrentY, "##########0.000")
+            If TextBox19.Text = "" Then TextBox19.Text = Format(SharedState.PanX, "##########0.000")
+            If TextBox20.Text = "" Then TextBox20.Text = Format(SharedState.PanY, "##########0.000")
+            If TextBox81.Text = "" Then TextBox81.Text = Format(SharedState.CurrentH, "##########0.000")
+            If TextBox84.Text = "" Then TextBox84.Text = Format(SharedState.CurrentX, "##########0.000")
+            If TextBox85.Text = "" Then TextBox85.Text = Format(SharedState.CurrentY, "##########0.000")
             If TextBox86.Text = "" Then TextBox86.Text = Format(0, "##########0.000")
             If stationCount = 0 Then
                 ComboBox7.Items.Clear()
@@ -1292,8 +1292,8 @@ Partial Public Class StakeoutForm
 
         ' From here the text boxes are the source of the values. Whatever the user entered, or the
         ' defaults just filled, replaces the values read from the file.
-        publicA.PanX = CDbl(TextBox19.Text)
-        publicA.PanY = CDbl(TextBox20.Text)
+        SharedState.PanX = CDbl(TextBox19.Text)
+        SharedState.PanY = CDbl(TextBox20.Text)
         stationH = CDbl(TextBox81.Text)
 
         instHeight = CDbl(TextBox82.Text)
@@ -1303,29 +1303,29 @@ Partial Public Class StakeoutForm
         tmp6 = CDbl(TextBox85.Text)
         bsHeight = CDbl(TextBox86.Text)
 
-        publicA.CurrentDistance = Math.Sqrt((publicA.PanX - tmp4) ^ 2 + (publicA.PanY - tmp6) ^ 2)
-        publicA.LeadingStation = GeometryAngles.ComputeAngle(publicA.PanX, publicA.PanY, tmp4, tmp6)
+        SharedState.CurrentDistance = Math.Sqrt((SharedState.PanX - tmp4) ^ 2 + (SharedState.PanY - tmp6) ^ 2)
+        SharedState.LeadingStation = GeometryAngles.ComputeAngle(SharedState.PanX, SharedState.PanY, tmp4, tmp6)
 
-        CoordinateMath.FormatRadiansDmsSymbols(publicA.LeadingStation, publicA.CurrentF)
-        TextBox19.Text = Format(publicA.PanX, "##########0.000")
-        TextBox20.Text = Format(publicA.PanY, "##########0.000")
+        CoordinateMath.FormatRadiansDmsSymbols(SharedState.LeadingStation, SharedState.CurrentF)
+        TextBox19.Text = Format(SharedState.PanX, "##########0.000")
+        TextBox20.Text = Format(SharedState.PanY, "##########0.000")
 
         TextBox84.Text = Format(tmp4, "##########0.000")
         TextBox85.Text = Format(tmp6, "##########0.000")
-        TextBox87.Text = publicA.CurrentF
-        TextBox88.Text = Format(publicA.CurrentDistance, "##########0.000")
+        TextBox87.Text = SharedState.CurrentF
+        TextBox88.Text = Format(SharedState.CurrentDistance, "##########0.000")
 
         roi = 0
 
         ' A zero horizontal distance would divide by zero, so the angle is fixed at π/2.
-        If publicA.CurrentDistance = 0 Then
+        If SharedState.CurrentDistance = 0 Then
             roi = Math.PI / 2
         Else
             ' The angle is π/2 plus the arctangent of the height difference over the distance. The
             ' height difference is (station height + instrument height) - (backsight height +
             ' target height). For example, 100 + 1.5 - 98 - 0 = 3.5 over 35 m gives π/2 +
             ' atan(0.1), about 1.6705 rad.
-            roi = Math.PI / 2 + Math.Atan((stationH + instHeight - bsHeight - targetHeight) / publicA.CurrentDistance)
+            roi = Math.PI / 2 + Math.Atan((stationH + instHeight - bsHeight - targetHeight) / SharedState.CurrentDistance)
         End If
 
         Dim Devisor4 As String
@@ -1358,17 +1358,17 @@ Partial Public Class StakeoutForm
         ' New station and backsight records are appended to the station file only when the project
         ' file exists. A name already in the list is not written again, and a backsight with the
         ' same name as the station is never written.
-        If File.Exists(publicA.LzhRecord.ProjectFilePath) = True Then
+        If File.Exists(SharedState.LzhRecord.ProjectFilePath) = True Then
 
-            Dim pcllxwriter0 As New StreamWriter(publicA.FileSettingsData.Station, True)
+            Dim pcllxwriter0 As New StreamWriter(SharedState.FileSettingsData.Station, True)
 
             str_obj = ""
             If Pretag = False And Station <> "" Then
                 ComboBox7.Items.Add(Station)
                 ComboBox8.Items.Add(Station)
                 str_obj = Station + ",," _
-                + CStr(Format(publicA.PanY, "##########0.000")) + "," _
-                + CStr(Format(publicA.PanX, "##########0.000")) + "," _
+                + CStr(Format(SharedState.PanY, "##########0.000")) + "," _
+                + CStr(Format(SharedState.PanX, "##########0.000")) + "," _
                 + CStr(Format(stationH, "##########0.000"))
                 pcllxwriter0.WriteLine(str_obj)
             End If
@@ -1388,8 +1388,8 @@ Partial Public Class StakeoutForm
 
         End If
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 90
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 90
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
@@ -1423,10 +1423,10 @@ Partial Public Class StakeoutForm
 
         names = ComboBox10.Text.ToString
         perlan = ComboBox11.Text.ToString
-        If File.Exists(publicA.FileSettingsData.PipelineFile) = True Then
+        If File.Exists(SharedState.FileSettingsData.PipelineFile) = True Then
             ComboBox10.Items.Clear()
             ComboBox11.Items.Clear()
-            Dim zxyReader0 As New StreamReader(publicA.FileSettingsData.PipelineFile)
+            Dim zxyReader0 As New StreamReader(SharedState.FileSettingsData.PipelineFile)
 
             j = 0
 
@@ -1510,12 +1510,12 @@ Partial Public Class StakeoutForm
 
             If perlan = "" Then ComboBox11.Text = SLJstr
         Else
-            If TextBox91.Text = "" Then TextBox91.Text = Format(publicA.XysjList(1).X, "##########0.000")
-            If TextBox92.Text = "" Then TextBox92.Text = Format(publicA.XysjList(1).Y, "##########0.000")
+            If TextBox91.Text = "" Then TextBox91.Text = Format(SharedState.XysjList(1).X, "##########0.000")
+            If TextBox92.Text = "" Then TextBox92.Text = Format(SharedState.XysjList(1).Y, "##########0.000")
             If TextBox93.Text = "" Then TextBox93.Text = Format(100, "##########0.000")
-            If TextBox94.Text = "" Then TextBox94.Text = Format(publicA.XysjList(1).Qd, "##########0.000")
-            If TextBox95.Text = "" Then TextBox95.Text = Format(publicA.CurrentX, "##########0.000")
-            If TextBox96.Text = "" Then TextBox96.Text = Format(publicA.CurrentY, "##########0.000")
+            If TextBox94.Text = "" Then TextBox94.Text = Format(SharedState.XysjList(1).Qd, "##########0.000")
+            If TextBox95.Text = "" Then TextBox95.Text = Format(SharedState.CurrentX, "##########0.000")
+            If TextBox96.Text = "" Then TextBox96.Text = Format(SharedState.CurrentY, "##########0.000")
             If TextBox97.Text = "" Then TextBox97.Text = Format(102, "##########0.000")
 
             If pipeCount = 0 Then
@@ -1575,9 +1575,9 @@ Partial Public Class StakeoutForm
 
         ' New pipeline records are appended only when the project file exists. Known names are
         ' skipped, and the end point is not written when its name equals the start point's.
-        If File.Exists(publicA.LzhRecord.ProjectFilePath) = True Then
+        If File.Exists(SharedState.LzhRecord.ProjectFilePath) = True Then
 
-            Dim pzxywriter0 As New StreamWriter(publicA.FileSettingsData.PipelineFile, True)
+            Dim pzxywriter0 As New StreamWriter(SharedState.FileSettingsData.PipelineFile, True)
 
             pipeStr = ""
             If namesFound = False And names <> "" Then
@@ -1610,15 +1610,15 @@ Partial Public Class StakeoutForm
         End If
 
 
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 95
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 95
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
         End If
 
-        FY_D = publicA.CurrentX
-        FY_F = publicA.CurrentY
-        FY_ZH = publicA.CurrentJz
+        FY_D = SharedState.CurrentX
+        FY_F = SharedState.CurrentY
+        FY_ZH = SharedState.CurrentJz
         FY_A90 = 0
         FY_jd = 0
         FY_gc = 0
@@ -1630,15 +1630,15 @@ Partial Public Class StakeoutForm
         FyDist = 0
 
         If CheckBox4.Checked = True Then
-            TextBox133.Text = Format(publicA.CurrentZh, "##########0.000")
-            TextBox146.Text = Format(publicA.CurrentJz, "##########0.000")
-            TextBox134.Text = Format(publicA.CurrentX, "##########0.000")
-            TextBox135.Text = Format(publicA.CurrentY, "##########0.000")
+            TextBox133.Text = Format(SharedState.CurrentZh, "##########0.000")
+            TextBox146.Text = Format(SharedState.CurrentJz, "##########0.000")
+            TextBox134.Text = Format(SharedState.CurrentX, "##########0.000")
+            TextBox135.Text = Format(SharedState.CurrentY, "##########0.000")
             TextBox134.ReadOnly = True
             TextBox135.ReadOnly = True
             TextBox136.ReadOnly = True
-            If publicA.Succ = True Then
-                TextBox136.Text = publicA.AzimuthText
+            If SharedState.Succ = True Then
+                TextBox136.Text = SharedState.AzimuthText
             Else
                 TextBox142.Text = "平面桩号超限！"
             End If
@@ -1646,17 +1646,17 @@ Partial Public Class StakeoutForm
             If TextBox133.Text = "" Then
                 TextBox133.Text = Format(0, "##########0.000")
             Else
-                TextBox133.Text = Format(publicA.CurrentZh, "##########0.000")
+                TextBox133.Text = Format(SharedState.CurrentZh, "##########0.000")
             End If
             If TextBox134.Text = "" Then
                 TextBox134.Text = Format(0, "##########0.000")
             Else
-                TextBox134.Text = Format(publicA.CurrentX, "##########0.000")
+                TextBox134.Text = Format(SharedState.CurrentX, "##########0.000")
             End If
             If TextBox135.Text = "" Then
                 TextBox135.Text = Format(0, "##########0.000")
             Else
-                TextBox135.Text = Format(publicA.CurrentY, "##########0.000")
+                TextBox135.Text = Format(SharedState.CurrentY, "##########0.000")
             End If
             TextBox136.Text = Format(0, "####0.000000")
             TextBox134.ReadOnly = False
@@ -1668,23 +1668,23 @@ Partial Public Class StakeoutForm
         TextBox139.Text = Format(FY_bj, "##########0.000")
         TextBox140.ReadOnly = True
         TextBox141.ReadOnly = True
-        publicA.GzwDistance = publicA.DesignAzimuth
+        SharedState.GzwDistance = SharedState.DesignAzimuth
         ' The 90 in TextBox137 is converted from degrees to radians and added to the design
         ' azimuth.
         CoordinateMath.DmsToRadians((CDbl(TextBox137.Text)), FY_jd)
-        FY_A90 = publicA.DesignAzimuth + FY_jd
+        FY_A90 = SharedState.DesignAzimuth + FY_jd
 
         Call CoordinateMath.AbToXyRad(FY_D, FY_F, 0, FY_A90, FY_gc, FY_bj, FyA, FyB)
 
         TextBox140.Text = Format(FyA, "##########0.000")
         TextBox141.Text = Format(FyB, "##########0.000")
 
-        publicA.PanX = CDbl(TextBox19.Text)
-        publicA.PanY = CDbl(TextBox20.Text)
+        SharedState.PanX = CDbl(TextBox19.Text)
+        SharedState.PanY = CDbl(TextBox20.Text)
 
         ' AngleAndLength returns the direction, so Fy_Len holds an angle. The distance comes back
         ' through FyDist.
-        Fy_Len = GeometryAngles.AngleAndLength(publicA.PanX, publicA.PanY, FyA, FyB, FyDist)
+        Fy_Len = GeometryAngles.AngleAndLength(SharedState.PanX, SharedState.PanY, FyA, FyB, FyDist)
         TextBox142.ReadOnly = True
         TextBox143.ReadOnly = True
 
@@ -1694,32 +1694,32 @@ Partial Public Class StakeoutForm
         TextBox143.Text = Format(FyDist, "##########0.000")
 
         If CheckBox3.Checked = True Then
-            TextBox129.Text = Format(publicA.CurrentX, "##########0.000")
-            TextBox130.Text = Format(publicA.CurrentY, "##########0.000")
+            TextBox129.Text = Format(SharedState.CurrentX, "##########0.000")
+            TextBox130.Text = Format(SharedState.CurrentY, "##########0.000")
             ' The two slope sections default to 10 before and 10 after the current chainage, with
             ' the test chainage halfway between them.
-            TextBox117.Text = Format(publicA.CurrentZh - 10, "##########0.000")
-            TextBox118.Text = Format(publicA.CurrentJz, "##########0.000")
+            TextBox117.Text = Format(SharedState.CurrentZh - 10, "##########0.000")
+            TextBox118.Text = Format(SharedState.CurrentJz, "##########0.000")
             TextBox125.ReadOnly = True
             TextBox126.ReadOnly = True
         Else
-            TextBox117.Text = Format(publicA.CurrentZh - 10, "##########0.000")
-            TextBox118.Text = Format(publicA.CurrentJz, "##########0.000")
+            TextBox117.Text = Format(SharedState.CurrentZh - 10, "##########0.000")
+            TextBox118.Text = Format(SharedState.CurrentJz, "##########0.000")
             TextBox125.ReadOnly = False
             TextBox126.ReadOnly = False
         End If
 
 
-        TextBox119.Text = Format(publicA.CurrentZpIndex, "##########0.000")
+        TextBox119.Text = Format(SharedState.CurrentZpIndex, "##########0.000")
         TextBox120.Text = Format(0.5, "##########0.000")
-        TextBox121.Text = Format(publicA.CurrentZh + 10, "##########0.000")
-        TextBox122.Text = Format(publicA.CurrentJz, "##########0.000")
-        TextBox123.Text = Format(publicA.CurrentZpIndex, "##########0.000")
+        TextBox121.Text = Format(SharedState.CurrentZh + 10, "##########0.000")
+        TextBox122.Text = Format(SharedState.CurrentJz, "##########0.000")
+        TextBox123.Text = Format(SharedState.CurrentZpIndex, "##########0.000")
 
         TextBox124.Text = Format(0.75, "##########0.000")
-        TextBox125.Text = Format(publicA.CurrentZh, "##########0.000")
-        TextBox126.Text = Format(publicA.CurrentJz, "##########0.000")
-        TextBox127.Text = Format(publicA.CurrentZpIndex + 2, "##########0.000")
+        TextBox125.Text = Format(SharedState.CurrentZh, "##########0.000")
+        TextBox126.Text = Format(SharedState.CurrentJz, "##########0.000")
+        TextBox127.Text = Format(SharedState.CurrentZpIndex + 2, "##########0.000")
 
         FY_H1 = CDbl(TextBox117.Text)
         FY_H2 = CDbl(TextBox118.Text)
@@ -1813,14 +1813,14 @@ Partial Public Class StakeoutForm
         End If
         TextBox144.ReadOnly = True
 
-        shbdd_D = publicA.CurrentZh
-        shbdd_H = publicA.CurrentZpIndex
+        shbdd_D = SharedState.CurrentZh
+        shbdd_H = SharedState.CurrentZpIndex
         shbdd_XGD = -0.1
-        shbdd_X = publicA.CurrentX
-        shbdd_Y = publicA.CurrentY
-        shbh_bdd_H = publicA.CurrentZpIndex + 2
-        shbh_bdd_D = publicA.CurrentZh
-        shbh_bdd_HGD = publicA.CurrentJz
+        shbdd_X = SharedState.CurrentX
+        shbdd_Y = SharedState.CurrentY
+        shbh_bdd_H = SharedState.CurrentZpIndex + 2
+        shbh_bdd_D = SharedState.CurrentZh
+        shbh_bdd_HGD = SharedState.CurrentJz
         shbh_bdh_h1 = 0
         shbh_bdh_HGD1 = 0
 
@@ -1835,7 +1835,7 @@ Partial Public Class StakeoutForm
             TextBox112.Text = Format(shbh_bdd_HGD, "##########0.000")
             TextBox116.ReadOnly = True
             TextBox112.ReadOnly = True
-            If publicA.Succ = False Then
+            If SharedState.Succ = False Then
                 TextBox114.Text = ("平面桩号超限！")
                 ' Leaving here skips the final progress block. Run_m stays 0, the form is not
                 ' shown by this call and banben stays open, so anything added below this point is
@@ -1872,11 +1872,11 @@ Partial Public Class StakeoutForm
         ' This block runs only on the first call. Setting Run_m to 1 turns off every progress
         ' update above on later calls, and the form is shown only after all screens have been
         ' filled.
-        If publicA.LzhRecord.Run_m = 0 Then
-            publicA.ProgressRatioK = 100
+        If SharedState.LzhRecord.Run_m = 0 Then
+            SharedState.ProgressRatioK = 100
             Call banben.PictureBox2.Invalidate()
             Call banben.Refresh()
-            publicA.LzhRecord.Run_m = 1
+            SharedState.LzhRecord.Run_m = 1
             Me.Show()
             banben.Close()
         End If

@@ -488,11 +488,11 @@ Partial Public Class StakeoutForm
         TextBox105.ReadOnly = True
 
         ' The direction is returned and the horizontal length from start to end is written to SD2.
-        publicA.LeadingStation = GeometryAngles.AngleAndLength(X0, Y0, X2, Y2, SD2)
+        SharedState.LeadingStation = GeometryAngles.AngleAndLength(X0, Y0, X2, Y2, SD2)
 
-        CoordinateMath.FormatRadiansDmsSymbols(publicA.LeadingStation, publicA.CurrentF)
+        CoordinateMath.FormatRadiansDmsSymbols(SharedState.LeadingStation, SharedState.CurrentF)
 
-        TextBox103.Text = publicA.CurrentF
+        TextBox103.Text = SharedState.CurrentF
 
         TextBox103.ReadOnly = True
         TextBox104.ReadOnly = True

@@ -128,7 +128,7 @@ Public Class LinkTests
         App.Ui(Sub() f.ComboBox1.Text = "徕卡2")
         App.Show(f.TabPage15)
         App.Ui(Sub()
-                   publicA.CurrentH = 0
+                   SharedState.CurrentH = 0
                    f.TextBox19.Text = "3456000.000" : f.TextBox20.Text = "512000.000"
                    f.TextBox21.Text = "360" : f.TextBox22.Text = "-2"
                End Sub)

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Shared state read and written across the program. The values last as long as the process.
 ''' </summary>
-Module publicA
+Module SharedState
 
     ''' <summary>
     ''' The array fields are references. Assigning one XYBulgeAd to another makes both share the
